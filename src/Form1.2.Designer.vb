@@ -1,0 +1,49 @@
+Partial Class Form1
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Button29 As System.Windows.Forms.Button
+    Friend WithEvents Button30 As System.Windows.Forms.Button
+    Friend WithEvents Button31 As System.Windows.Forms.Button
+    Friend WithEvents Button32 As System.Windows.Forms.Button
+    Friend WithEvents Button33 As System.Windows.Forms.Button
+    Friend WithEvents Button34 As System.Windows.Forms.Button
+    Friend WithEvents Button35 As System.Windows.Forms.Button
+    Friend WithEvents Button36 As System.Windows.Forms.Button
+    Friend WithEvents Button37 As System.Windows.Forms.Button
+    Friend WithEvents Button38 As System.Windows.Forms.Button
+    Friend WithEvents Button39 As System.Windows.Forms.Button
+    Friend WithEvents Button40 As System.Windows.Forms.Button
+    Friend WithEvents Button41 As System.Windows.Forms.Button
+    Friend WithEvents Button42 As System.Windows.Forms.Button
+    Friend WithEvents Button43 As System.Windows.Forms.Button
+    Friend WithEvents Button44 As System.Windows.Forms.Button
+    Friend WithEvents Button45 As System.Windows.Forms.Button
+    Friend WithEvents Button46 As System.Windows.Forms.Button
+    Friend WithEvents Button47 As System.Windows.Forms.Button
+    Friend WithEvents Button48 As System.Windows.Forms.Button
+    Friend WithEvents Button49 As System.Windows.Forms.Button
+    Friend WithEvents Button50 As System.Windows.Forms.Button
+    Friend WithEvents Button51 As System.Windows.Forms.Button
+    Friend WithEvents Button52 As System.Windows.Forms.Button
+    Friend WithEvents Button53 As System.Windows.Forms.Button
+    Friend WithEvents Button57 As System.Windows.Forms.Button
+    Friend WithEvents Button59 As System.Windows.Forms.Button
+    Friend WithEvents Button60 As System.Windows.Forms.Button
+    Friend WithEvents Button61 As System.Windows.Forms.Button
+    Friend WithEvents Button62 As System.Windows.Forms.Button
+    Friend WithEvents Button65 As System.Windows.Forms.Button
+    Friend WithEvents CheckBox1 As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox2 As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox3 As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox4 As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox5 As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox6 As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox7 As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox8 As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox9 As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox10 As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckedListBox2 As System.Windows.Forms.CheckedListBox
+    Friend WithEvents ColorDialog1 As System.Windows.Forms.ColorDialog
+    Friend WithEvents ColorDialog2 As System.Windows.Forms.ColorDialog
+    Friend WithEvents ComboBox1 As System.Windows.Forms.ComboBox
+End Class

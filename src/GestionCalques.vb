@@ -1,0 +1,1375 @@
+Module GestionCalques
+    ''' <summary>
+    ''' Returns -1 when ListBox1 has no selection. The same index addresses TabCalques,
+    ''' TabCalquesCheck and TabCalquesCouleur.
+    ''' </summary>
+    Public Function FN_NumCalqueSelectionne() As Long
+        ' retourne l'index du calque actif dans ListBox1
+        ' index = 0 dans le tableau et 0 dans la listbox
+        FN_NumCalqueSelectionne = Fform1.ListBox1.SelectedIndex
+    End Function
+
+    ''' <summary>
+    ''' Used as the layer count, since the layer arrays are sized to match ListBox1.
+    ''' </summary>
+    Public Function FN_NbCalquesTotal() As Long
+        ' retourne le nombre de calques existants 
+        ' index = index de la listbox + 1
+        FN_NbCalquesTotal = Fform1.ListBox1.Items.Count
+    End Function
+
+    Public Function FN_NumCalqueAssocie(ByVal NomCalqueAssocie As String) As Long
+        ' retourne l'index du calque correspondant au nom donné en paramètre
+        FN_NumCalqueAssocie = -1
+        For i As Long = 1 To Fform1.ListBox1.Items.Count
+
+            ' There is no Exit For, so with duplicate names the last match wins. The result is -1
+            ' when nothing matches.
+            If CStr(Fform1.ListBox1.Items(i - 1)) = NomCalqueAssocie Then FN_NumCalqueAssocie = i - 1
+        Next
+        Return FN_NumCalqueAssocie
+    End Function
+
+    Public Function FN_TypeCalqueSelectionne(ByVal Calque As Long) As String
+        ' déterminer si le type de calque est Segments, Polygones ou Lignes.
+        ' lire le suffixe du nom du calque, si c'est .S , .L , .P
+        Dim NomComplet As String
+        Dim s As String
+
+        If Calque < 0 Then
+            FN_TypeCalqueSelectionne = vbNullString
+            Exit Function
+        End If
+
+        ' Trailing spaces are trimmed first, so a padded name still ends in its suffix.
+        NomComplet = RTrim(TabCalques(Calque).NomCalque)
+        If NomComplet = "" Then
+            FN_TypeCalqueSelectionne = vbNullString
+            Exit Function
+        End If
+        ' Reversing and cutting at the first dot of the reversed string yields the text from the
+        ' last dot: "Roads.v2.S" gives ".S". This differs from RadicalSuffixeCalque, which splits
+        ' at the first dot. With no dot InStr returns 0, Mid takes zero characters and the result
+        ' is "".
+        s = StrReverse(NomComplet)
+        FN_TypeCalqueSelectionne = StrReverse(Mid(s, 1, InStr(1, s, ".")))
+    End Function
+
+    Public Function FN_TypeCalqueParNom(ByVal NomCalque As String) As String
+        ' déterminer si le type de calque est Segments, Polygones ou Lignes.
+        ' lire le suffixe du nom du calque, si c'est .S , .L , .P
+        Dim s As String
+        If NomCalque = "" Then
+            FN_TypeCalqueParNom = vbNullString
+        Else
+            ' Same last-dot rule as FN_TypeCalqueSelectionne: a name without a dot gives "".
+            s = StrReverse(NomCalque)
+            FN_TypeCalqueParNom = StrReverse(Mid(s, 1, InStr(1, s, ".")))
+        End If
+    End Function
+
+    ''' <summary>
+    ''' Mode "Manuel" asks for confirmation, and any other value deletes without asking. The
+    ''' associated layer, if any, is removed together with the selected one.
+    ''' </summary>
+    Public Sub SupprimerCalque(ByVal Mode As String)
+        ' supprimer le calque actif dans la listbox1 
+        Dim NomCalque As String
+        Dim IndexCalque As Long
+        Dim IndexAssocie As Long
+        Dim Calq As Calque
+        Dim Rep As String
+        Dim Y As String
+        Dim y1 As String
+        Dim y2 As String
+        Dim j As Long
+        Dim CItem As Object
+        Dim JS As Long
+
+        IndexCalque = FN_NumCalqueSelectionne()
+
+        If IndexCalque < 0 Then GoTo SupprimerCalqueSortie
+
+        Calq = New Calque
+        ReInitialiserVarBoutons()
+
+        NomCalque = TabCalques(IndexCalque).NomCalque
+        CalqueEnCours = TabCalques(IndexCalque)
+        Calq = TabCalques(IndexCalque)
+
+        ' si le calque est un calque de centroïdes et qu'il existe toujours un calque de polygones 
+        ' associé à ce calque de centroïdes, on le supprimera automatiquement.
+
+        IndexAssocie = FN_NumCalqueAssocie(CalqueEnCours.NomCalqueAssocie)
+
+        ' Layers whose name contains " Gen[" or the T0104 text are deleted without asking, even in
+        ' manual mode.
+        If InStr(1, NomCalque, " Gen[") = 0 And InStr(1, NomCalque, RechercheResource("T0104")) = 0 Then
+            If Mode = "Manuel" Then
+                y1 = RechercheResource("T0140")
+                y2 = RechercheResource("T0141")
+                Y = RechercheResource("T0142")
+                Y = y1 & NomCalque & y2 & vbCrLf & Y
+                Rep = MsgBox(Y, vbOKCancel + vbQuestion, "Lanlero")
+                Fform1.PictureBox1.Refresh()
+                ' MsgBox returns a MsgBoxResult. Converted to String, Cancel becomes "2", so this
+                ' line exits on Cancel. ReInitialiserVarBoutons has already run by then.
+                If Rep = "2" Then Exit Sub
+            End If
+        End If
+
+        Dim NewTabCalques(UBound(TabCalques)) As Calque
+        Dim NewTabCalquesCheck(UBound(TabCalques)) As Boolean
+        Dim NewTabCalquesCouleur(UBound(TabCalques)) As Color
+
+        nCalques = Fform1.ListBox1.Items.Count
+        j = 0
+        For i = 0 To nCalques - 1
+
+            Calq = TabCalques(i)
+            ' IndexAssocie is -1 when there is no associated layer, so it never matches an index
+            ' here.
+            If i = IndexCalque Or i = IndexAssocie Then
+                '  no copy
+            Else
+                j = j + 1
+                NewTabCalques(j - 1) = Calq
+                NewTabCalquesCheck(j - 1) = TabCalquesCheck(i)
+                NewTabCalquesCouleur(j - 1) = TabCalquesCouleur(i)
+            End If
+        Next i
+        nCalques = j
+
+        Fform1.ListBox1.Items.Clear()
+        Fform1.CheckedListBox2.Items.Clear()
+
+        ' When every layer is removed, j is 0 and the bound becomes -1, which gives empty arrays
+        ' rather than an error.
+        ReDim Preserve NewTabCalques(j - 1)
+        ReDim Preserve NewTabCalquesCheck(j - 1)
+        ReDim Preserve NewTabCalquesCouleur(j - 1)
+        ReDim TabCalques(j - 1)
+        ReDim TabCalquesCheck(j - 1)
+        ReDim TabCalquesCouleur(j - 1)
+        For i = 0 To j - 1
+            Calq = NewTabCalques(i)
+            TabCalques(i) = Calq
+            TabCalquesCheck(i) = NewTabCalquesCheck(i)
+            TabCalquesCouleur(i) = NewTabCalquesCouleur(i)
+            Fform1.ListBox1.Items.Add(Calq.NomCalque)
+            Fform1.CheckedListBox2.Items.Add(Calq.NomCalque)
+            ' Both states are set because the items were just re-added. Check marks come from
+            ' TabCalquesCheck, not from the old list.
+            If TabCalquesCheck(i) = True Then
+                Fform1.CheckedListBox2.SetItemChecked(i, True)
+            Else
+                Fform1.CheckedListBox2.SetItemChecked(i, False)
+            End If
+        Next i
+
+        ' GroupBox6 is hidden when no layer remains.
+        If nCalques = 0 Then
+            Fform1.GroupBox6.Hide()
+        Else
+            CItem = -1
+            ' Leaves the last checked index in IndexCalque. When no item is checked, CItem stays
+            ' -1 and nothing is selected.
+            For Each JS In Fform1.CheckedListBox2.CheckedIndices
+                CItem = JS
+                IndexCalque = CType(CItem, Long)
+            Next
+            If CItem >= 0 Then
+                Fform1.ListBox1.SetSelected(IndexCalque, True)
+                Fform1.CheckedListBox2.SetSelected(IndexCalque, True)
+            End If
+        End If
+
+        Application.DoEvents()
+
+SupprimerCalqueSortie:
+    End Sub
+
+    ''' <summary>
+    ''' Takes a snapshot of all layers, their check states and colours for one level of undo. With
+    ''' no layers the arrays are empty and UndonCalques is 0, so CopierDepuisUndo then does nothing.
+    ''' </summary>
+    Public Sub CopierVersUndo()
+        Dim Calq As Calque
+        Dim i As Long
+
+        Calq = New Calque
+
+        nCalques = Fform1.ListBox1.Items.Count
+
+        ReDim UndoTabCalques(nCalques - 1)
+        ReDim UndoTabCalquesCheck(nCalques - 1)
+        ReDim UndoTabCalquesCouleur(nCalques - 1)
+        For i = 0 To nCalques - 1
+            CopierCalque(TabCalques(i), Calq)
+            UndoTabCalques(i) = Calq
+            UndoTabCalquesCheck(i) = TabCalquesCheck(i)
+            UndoTabCalquesCouleur(i) = TabCalquesCouleur(i)
+        Next
+
+        UndonCalques = nCalques
+        YaUndo = True
+
+        ' Button14 is shown here and hidden again in CopierDepuisUndo.
+        Fform1.Button14.Show()
+    End Sub
+
+    ''' <summary>
+    ''' Restores the snapshot, redraws, and then saves through EnregistrerDigitalisation.
+    ''' </summary>
+    Public Sub CopierDepuisUndo()
+        Dim Calq As Calque
+
+        If UndonCalques <= 0 Then
+            Exit Sub
+        End If
+
+        ReInitialiserVarBoutons()
+
+        Calq = New Calque
+
+        ReDim TabCalques(UndonCalques - 1)
+        ReDim TabCalquesCheck(UndonCalques - 1)
+        ReDim TabCalquesCouleur(UndonCalques - 1)
+        For i = 0 To UndonCalques - 1
+            CopierCalque(UndoTabCalques(i), Calq)
+            TabCalques(i) = Calq
+            TabCalquesCheck(i) = UndoTabCalquesCheck(i)
+            TabCalquesCouleur(i) = UndoTabCalquesCouleur(i)
+        Next
+
+        nCalques = UndonCalques
+        DessinerFond()
+
+        Fform1.Button14.Hide()
+
+        ' s'il y a eu une sauvegarde, l'enregistrer.
+        EnregistrerDigitalisation()
+        YaUndo = False
+    End Sub
+
+    ''' <summary>
+    ''' FondPolygone and Coord are 1-based here, and element 0 is neither read nor written.
+    ''' </summary>
+    Private Sub CopierCalque(ByVal CalqueEntree As Calque, ByRef CalqueSortie As Calque)
+        ' copier sans lien (VB ne fait que des QC (copies légères) donc il faut faire une vraie copie pour créer une nouvelle instance
+
+        Dim j As Long
+        Dim k As Long
+
+        CalqueSortie.NomCalque = CalqueEntree.NomCalque
+        CalqueSortie.NomCalqueAssocie = CalqueEntree.NomCalqueAssocie
+
+        CalqueSortie.nPolygones = CalqueEntree.nPolygones
+        k = CalqueEntree.nPolygones
+        CalqueSortie.nPolygones = k
+        ReDim CalqueSortie.FondPolygone(k)
+
+        For i = 1 To k
+            With CalqueSortie.FondPolygone(i)
+                ' Polygons without points are left at their default values in the copy, including
+                ' the identifier and Inactif.
+                If CalqueEntree.FondPolygone(i).nPointsPoly > 0 Then
+                    .Iden = CalqueEntree.FondPolygone(i).Iden
+                    .Inactif = CalqueEntree.FondPolygone(i).Inactif
+                    .nPointsPoly = CalqueEntree.FondPolygone(i).nPointsPoly
+                    ' The copy follows the allocated bound of Coord, not nPointsPoly, so spare
+                    ' trailing slots are copied too.
+                    j = UBound(CalqueEntree.FondPolygone(i).Coord)
+                    ReDim .Coord(j)
+                    For m = 1 To j
+                        .Coord(m).X = CalqueEntree.FondPolygone(i).Coord(m).X
+                        .Coord(m).Y = CalqueEntree.FondPolygone(i).Coord(m).Y
+                    Next
+                End If
+            End With
+        Next i
+    End Sub
+
+    ''' <summary>
+    ''' Builds a ".P" layer from the selected ".S" layer. It holds one point per identifier key: the
+    ''' centroid of the largest-area polygon carrying that key.
+    ''' </summary>
+    Public Sub AjouterCalqueCentroide()
+        Dim IndexCalque As Long
+        Dim NomCalque As String
+        Dim IndexPointVirgule As Long
+        Dim NomCalqueGenere As String
+        Dim CalqueCentroides As Calque
+
+        Dim NombrePolygonesCalquePolygone As Long
+        Dim IdenCourant As String
+        Dim IdenCentroide As String
+        Dim TailleCourante As Double
+        Dim NombreIdensUniques As Long
+        Dim ListeIdens() As String
+        Dim ListeIndex() As Long
+        Dim ListeTailles() As Double
+        Dim ListeIndexIdens As Long
+        Dim TailleRef As Double
+        Dim Compteur As Long
+        Dim IndexPolygonePlusGrand As Long
+        Dim Retour As String
+
+        IndexCalque = FN_NumCalqueSelectionne()
+        If IndexCalque < 0 Then GoTo CreerCalqueCentroidesFin
+
+        NomCalque = TabCalques(IndexCalque).NomCalque
+        ' Only a name containing ".S" is accepted. The radical is the text before its first
+        ' occurrence.
+        IndexPointVirgule = InStr(1, NomCalque, ".S")
+        If IndexPointVirgule = 0 Then GoTo CreerCalqueCentroidesFin
+
+        IndexPointVirgule = InStr(1, NomCalque, ".S")
+        NomCalqueGenere = Mid(NomCalque, 1, IndexPointVirgule - 1) & ".P"
+
+        ' Beeps and stops if the ".P" layer for this radical already exists.
+        For i = 1 To TabCalques.Length
+            ' verifier si le calque polygone a été généré et existe déjà. 
+            If TabCalques(i - 1).NomCalque = NomCalqueGenere Then
+                Beep()
+                GoTo CreerCalqueCentroidesFin
+            End If
+        Next i
+
+        ' déterminer la nom du calque des centroïdes à afficher dans la listbox
+        NomCalqueGenere = FN_NomCalqueCentroides(NomCalque)
+
+        ' création du calque de centroïdes.   lire et garder l'adresse du calque de lignes
+        CalqueCentroides = TabCalques(FN_NumCalqueSelectionne())
+
+        ' rajout du calque de polygones généré et vierge
+        nCalques = Fform1.ListBox1.Items.Count + 1
+        ' The source layer was read above while it was still selected. After the selection change
+        ' below, FN_NumCalqueSelectionne points at the new layer, which is why CalqueEnCours and
+        ' the final write use the new index.
+        ReDim Preserve TabCalques(nCalques - 1)
+        ReDim Preserve TabCalquesCheck(nCalques - 1)
+        ReDim Preserve TabCalquesCouleur(nCalques - 1)
+        TabCalques(nCalques - 1).NomCalque = NomCalqueGenere
+        TabCalquesCouleur(nCalques - 1) = FN_ChoixCouleurCalque()
+        Fform1.ListBox1.Items.Add(NomCalqueGenere)
+        Fform1.ListBox1.Refresh()
+
+        nCalques = Fform1.ListBox1.Items.Count
+
+        Fform1.CheckedListBox2.Items.Add(NomCalqueGenere)
+        Fform1.CheckedListBox2.SetItemChecked(nCalques - 1, True)
+        Fform1.CheckedListBox2.SetSelected(nCalques - 1, True)
+        Fform1.CheckedListBox2.Refresh()
+
+        Fform1.ListBox1.SetSelected(nCalques - 1, True)
+        Fform1.ListBox1.Refresh()
+
+        ' définir CalquePolygone comme le calque en cours
+        CalqueEnCours = TabCalques(FN_NumCalqueSelectionne())
+
+        ' déterminer le nombre de polygone par identifiant
+        ' ajouter au calque de polygones le polygone de + grande taille par identifiant
+        NombrePolygonesCalquePolygone = CalqueCentroides.nPolygones
+        ' The lists are 1-based and sized for the worst case of one key per polygon, then trimmed
+        ' to the number of keys found.
+        ReDim ListeIdens(NombrePolygonesCalquePolygone)
+        ReDim ListeIndex(NombrePolygonesCalquePolygone)
+        ReDim ListeTailles(NombrePolygonesCalquePolygone)
+        NombreIdensUniques = 0
+        For i = 1 To NombrePolygonesCalquePolygone
+            TailleCourante = FN_PolygonArea(CalqueCentroides.FondPolygone(i))
+            IdenCourant = CalqueCentroides.FondPolygone(i).Iden
+            ' The identifier key is the text before the first "-", unless the dash comes first:
+            ' "12-3" and "12-7" share the key "12", while "-5" stays "-5".
+            IndexPointVirgule = InStr(1, IdenCourant, "-")
+            If IndexPointVirgule > 1 Then
+                IdenCentroide = Mid(IdenCourant, 1, IndexPointVirgule - 1)
+            Else
+                IdenCentroide = IdenCourant
+            End If
+            For j = 1 To NombreIdensUniques
+                ListeIndexIdens = 0
+                If ListeIdens(j) = IdenCentroide Then
+                    ListeIndexIdens = j
+                    Exit For
+                End If
+            Next
+            If ListeIndexIdens = 0 Then
+                NombreIdensUniques = NombreIdensUniques + 1
+                ListeIdens(NombreIdensUniques) = IdenCentroide
+                ListeIndex(NombreIdensUniques) = i
+                ListeTailles(NombreIdensUniques) = TailleCourante
+            Else
+                TailleRef = ListeTailles(ListeIndexIdens)
+                ' The comparison is strict, so on equal areas the polygon met first is kept.
+                If TailleCourante > TailleRef Then
+                    ' bingo. on remplace le vieux par le nouveau
+                    ListeIndex(ListeIndexIdens) = i
+                    ListeTailles(ListeIndexIdens) = TailleCourante
+                End If
+            End If
+        Next
+
+        ReDim Preserve ListeIdens(NombreIdensUniques)
+        ReDim Preserve ListeIndex(NombreIdensUniques)
+        ReDim Preserve ListeTailles(NombreIdensUniques)
+
+        Compteur = 0
+        For i = 1 To NombrePolygonesCalquePolygone
+            IdenCourant = CalqueCentroides.FondPolygone(i).Iden
+            IndexPointVirgule = InStr(1, IdenCourant, "-")
+            If IndexPointVirgule > 1 Then
+                IdenCentroide = Mid(IdenCourant, 1, IndexPointVirgule - 1)
+            Else
+                IdenCentroide = IdenCourant
+            End If
+            For j = 1 To NombreIdensUniques
+                If ListeIdens(j) = IdenCentroide Then
+                    IndexPolygonePlusGrand = ListeIndex(j)
+                    Exit For
+                End If
+            Next
+            ' Polygons are visited in source order, so centroids come out in the order in which
+            ' each winning polygon appears, not in key order.
+            If i = IndexPolygonePlusGrand Then
+                AjouterCentroides(Compteur, CalqueCentroides, CalqueEnCours, i)
+                If CalqueCentroides.FondPolygone(i).Inactif = True Then
+                    CalqueEnCours.FondPolygone(Compteur).Inactif = True
+                End If
+            End If
+        Next i
+
+        ' Compteur equals the number of distinct keys. Example: 10 source polygons under 7 keys
+        ' give Compteur 7, and the first message then starts with 3.
+        CalqueEnCours.nPolygones = Compteur
+        TabCalques(FN_NumCalqueSelectionne()) = CalqueEnCours
+        DessinerFond()
+        EnregistrerDigitalisation()
+        GestionBarreOutils()
+
+        Retour = ""
+        Dim s1 As String = RechercheResource("T0143")
+        Dim s3 As String = RechercheResource("T0144")
+        Dim s5 As String = RechercheResource("T0258")
+        Dim s7 As String = RechercheResource("T0270")
+        Dim s8 As String = RechercheResource("T0271")
+        If Compteur <> NombrePolygonesCalquePolygone Then
+            Retour = CStr(NombrePolygonesCalquePolygone - Compteur) & s1 & vbCrLf
+            Retour = Retour & s3 & vbCrLf & vbCrLf & vbCrLf & s5
+        Else
+            Retour = s7 & NombrePolygonesCalquePolygone.ToString & s8
+        End If
+
+        MsgBox(Retour, MsgBoxStyle.Information, "Lanlero")
+
+CreerCalqueCentroidesFin:
+    End Sub
+
+    ''' <summary>
+    ''' nCentroides is incremented and becomes the 1-based slot that is written. Each centroid is
+    ''' stored as a one-point polygon.
+    ''' </summary>
+    Private Sub AjouterCentroides(ByRef nCentroides As Long, ByVal CalquePolygones As Calque, ByRef CalqueEnCours As Calque, ByVal PolygoneEnCours As Long)
+        ' ajouter un centroide au calque de centroides
+        Dim Vrep
+
+        nCentroides = nCentroides + 1
+
+        ReDim Preserve CalqueEnCours.FondPolygone(nCentroides)
+        ReDim Preserve CalqueEnCours.FondPolygone(nCentroides).Coord(1)
+        With CalqueEnCours.FondPolygone(nCentroides)
+            .nPointsPoly = 1
+            Vrep = CalculerCentroide(CalquePolygones, PolygoneEnCours)
+            .Coord(1) = Vrep
+            ' PointHorsPolygone is read right after CalculerCentroide, so it reflects that call.
+            .CentreHorsPolygone = PointHorsPolygone
+        End With
+
+        ' l'iden du centroide est soit exactement l'iden d'origine soit l'iden d'origine suffixé de "-1"
+
+        Dim Iden As String
+        Dim IndexTiret As Long
+        Dim IdenCentroide As String
+
+        Iden = CalquePolygones.FondPolygone(PolygoneEnCours).Iden
+        IndexTiret = InStr(1, Iden, "-")
+        If IndexTiret > 1 Then
+            IdenCentroide = Mid(Iden, 1, IndexTiret - 1)
+        Else
+            IdenCentroide = Iden
+        End If
+        ' "-1" is always appended to the key: both "12-3" and "12" give "12-1".
+        IdenCentroide = IdenCentroide & "-1"
+        CalqueEnCours.FondPolygone(nCentroides).Iden = IdenCentroide
+    End Sub
+
+    Private Function FN_NomCalqueCentroides(ByVal NomCalque As String) As String
+        ' définir un nom de calque de centroïdes à partir du nom du calque 
+        ' de l'utilisateur
+
+        Dim s1 As String
+        Dim s2 As String
+        Dim K As Long
+        Dim Nom As String
+        Dim i As Long
+        Dim Result As Long
+
+        s1 = ""
+        s2 = ""
+
+        ' The loop runs from the end and never stops at a match, so the last assignment is made at
+        ' the first dot: "Zone.v2.S" gives "Zone.P". A name without a dot gives ".P".
+        For K = Len(NomCalque) To 1 Step -1
+            If Mid(NomCalque, K, 1) = "." Then
+                s2 = Mid(NomCalque, K)
+                s1 = Mid(NomCalque, 1, K - 1)
+            End If
+        Next K
+
+        Nom = s1 & ".P"
+
+        For i = 1 To Fform1.ListBox1.Items.Count
+            If UCase(CStr(Fform1.ListBox1.Items(i - 1))) = UCase(Nom) Then
+                ' An existing layer with this name, compared case-insensitively, makes the result
+                ' "". GererBoutonsCalques hides Button22 on that result.
+                FN_NomCalqueCentroides = ""
+                Exit Function
+            End If
+        Next
+
+        FN_NomCalqueCentroides = Nom
+    End Function
+
+    Public Sub RadicalSuffixeCalque(ByVal NomCalqueSelectionne As String, ByRef RadicalCalqueSelectionne As String, ByRef SuffixeCalqueSelectionne As String)
+        ' Splits at the first dot, as FN_NomCalqueCentroides does: "A.B.S" gives radical "A" and
+        ' suffix ".B.S". With no dot both ByRef arguments keep what the caller passed, which is
+        ' why callers preset them.
+        For K As Long = Len(NomCalqueSelectionne) To 1 Step -1
+            If Mid(NomCalqueSelectionne, K, 1) = "." Then
+                RadicalCalqueSelectionne = Mid(NomCalqueSelectionne, 1, K - 1)
+                SuffixeCalqueSelectionne = Mid(NomCalqueSelectionne, K)
+            End If
+        Next K
+    End Sub
+
+
+    Public Sub GererBoutonsCalques()
+        Dim IndexCalque As Long
+        Dim NomCalque As String
+
+        ' masquer ou afficher les boutons des calques en fonction du nombre de calques
+
+        CompterCalquesParType()
+        ' Button38 is shown only when at least one type has two or more layers.
+        If nCalquesP <= 1 And nCalquesL <= 1 And nCalquesS <= 1 Then
+            Fform1.Button38.Hide()
+        Else
+            Fform1.Button38.Show()
+        End If
+
+        ' While GroupBox12 or GroupBox2 is visible, all layer buttons are hidden and nothing below
+        ' runs.
+        If Fform1.GroupBox12.Visible = True Then
+            Fform1.Button2.Hide()
+            Fform1.Button3.Hide()
+            Fform1.Button22.Hide()
+            Fform1.Button34.Hide()
+            Fform1.Button36.Hide()
+            Fform1.Button23.Hide()
+            Fform1.Button42.Hide()
+            Fform1.Button11.Hide()
+            Fform1.Refresh()
+            Exit Sub
+        End If
+
+        If Fform1.GroupBox2.Visible = True Then
+            Fform1.Button2.Hide()
+            Fform1.Button3.Hide()
+            Fform1.Button22.Hide()
+            Fform1.Button34.Hide()
+            Fform1.Button36.Hide()
+            Fform1.Button23.Hide()
+            Fform1.Button42.Hide()
+            Fform1.Button11.Hide()
+            Fform1.Refresh()
+            Exit Sub
+        End If
+
+
+        If Fform1.ListBox1.Items.Count < 1 Then
+            Fform1.Button2.Show()
+            Fform1.Button3.Hide()
+            Fform1.Button22.Hide()
+            Fform1.Button34.Hide()
+            Fform1.Button36.Hide()
+            Fform1.Button23.Hide()
+            Fform1.Button42.Hide()
+            Fform1.Button11.Hide()
+        Else
+            Fform1.Button2.Show()
+            Fform1.Button3.Show()
+            If FN_TypeCalqueSelectionne(IndexCalque) = ".S" Then
+                Fform1.Button22.Show()
+            Else
+                Fform1.Button22.Hide()
+            End If
+            Fform1.Button34.Show()
+            Fform1.Button36.Show()
+            Fform1.Button23.Show()
+            Fform1.Button42.Show()
+            Fform1.Button11.Show()
+        End If
+
+        IndexCalque = FN_NumCalqueSelectionne()
+        If IndexCalque > -1 Then
+            CalqueEnCours = TabCalques(IndexCalque)
+            NomCalque = CalqueEnCours.NomCalque
+            NomCalque = FN_NomCalqueCentroides(NomCalque)
+            If NomCalque = "" Then
+                Fform1.Button22.Hide()
+            Else
+                Fform1.Button22.Show()
+            End If
+
+            If FN_TypeCalqueSelectionne(IndexCalque) = ".S" Then
+                Fform1.Button34.Show()
+                Fform1.Button36.Show()
+            Else
+                Fform1.Button34.Hide()
+                Fform1.Button36.Hide()
+            End If
+        End If
+
+
+        ' These later checks override the Show and Hide calls made above for Button22, Button34
+        ' and Button36, so their final state is set here.
+        If nCalquesS = 0 Then
+            Fform1.Button22.Hide()
+        Else
+            If FN_TypeCalqueSelectionne(IndexCalque) = ".S" Then
+                Fform1.Button22.Show()
+            Else
+                Fform1.Button22.Hide()
+            End If
+        End If
+
+        If nCalquesS = 0 Then
+            Fform1.Button34.Hide()
+        Else
+            If FN_TypeCalqueSelectionne(IndexCalque) = ".S" Then
+                Fform1.Button34.Show()
+            Else
+                Fform1.Button34.Hide()
+            End If
+        End If
+
+        If nCalquesS = 0 Then
+            Fform1.Button36.Hide()
+        Else
+            If FN_TypeCalqueSelectionne(IndexCalque) = ".S" Then
+                Fform1.Button36.Show()
+            Else
+                Fform1.Button36.Hide()
+            End If
+        End If
+
+        ' Button42 needs at least one ".S" and one ".P" layer, and Button11 needs a ".S" or ".L"
+        ' layer. Both are only hidden here; they are shown above whenever a layer exists.
+        If nCalquesS = 0 Or nCalquesP = 0 Then
+            Fform1.Button42.Hide()
+        End If
+
+        If nCalquesS = 0 And nCalquesL = 0 Then
+            Fform1.Button11.Hide()
+        End If
+    End Sub
+
+    Public Sub ChangerNomCalque()
+        Dim Result As String
+        Dim RadicalCalque As String
+        Dim SuffixeCalque As String
+
+        Dim sNewRad As String
+        Dim sNewSuff As String
+        Dim NouveauNom As String
+        Dim IndexCalque As Long
+        Dim NomActuel As String
+        Dim RadicalCalqueSelectionne As String
+        Dim SuffixeCalqueSelectionne As String
+        Dim NomAssocie As String
+        Dim IAssocie As Long
+        Dim a As String
+        Dim Calq As Calque = New Calque
+
+        Result = Fform1.TextBox5.Text
+        If Result = "" Then
+            Beep()
+            Exit Sub
+        End If
+
+        RadicalCalque = ""
+        SuffixeCalque = ""
+        RadicalSuffixeCalque(Result, RadicalCalque, SuffixeCalque)
+        ' The typed extension is dropped: "Rivers.L" typed for a ".S" layer gives "Rivers.S". A
+        ' typed name without a dot is used whole.
+        If RadicalCalque <> "" Then Result = RadicalCalque
+
+        IndexCalque = FN_NumCalqueSelectionne()
+        If IndexCalque < 0 Then
+            Beep()
+            Exit Sub
+        End If
+
+        NomActuel = TabCalques(IndexCalque).NomCalque
+        RadicalCalqueSelectionne = ""
+        SuffixeCalqueSelectionne = ""
+        RadicalSuffixeCalque(NomActuel, RadicalCalqueSelectionne, SuffixeCalqueSelectionne)
+
+        NouveauNom = Result & SuffixeCalqueSelectionne
+        ' VerifNomCalque runs after the suffix is added, so disallowed characters are stripped
+        ' from the whole name.
+        NouveauNom = VerifNomCalque(NouveauNom)
+
+        ' verifier si il existe un calque associé. si c'est le cas, le calque associé
+        ' change lui aussi de nom en remplaçant uniquement le radical. on conserve le suffixe.
+
+        NomAssocie = TabCalques(IndexCalque).NomCalqueAssocie
+        If NomAssocie <> "" Then
+            Try
+                sNewRad = ""
+                sNewSuff = ""
+                RadicalSuffixeCalque(NomAssocie, sNewRad, sNewSuff)
+                ' The associated layer keeps its own suffix and takes the new radical. The two
+                ' layers then name each other in NomCalqueAssocie.
+                a = Result & sNewSuff
+                IAssocie = FN_NumCalqueAssocie(NomAssocie)
+                Fform1.ListBox1.Items(IAssocie) = a
+                Calq = TabCalques(IAssocie)
+                Calq.NomCalque = a
+                Calq.NomCalqueAssocie = NouveauNom
+                TabCalques(IAssocie) = Calq
+            Catch ex As Exception
+
+            End Try
+        End If
+
+        Try
+            Fform1.ListBox1.Items(IndexCalque) = NouveauNom
+            Calq = TabCalques(IndexCalque)
+            Calq.NomCalque = NouveauNom
+            Calq.NomCalqueAssocie = a
+            TabCalques(IndexCalque) = Calq
+            EnregistrerDigitalisation()
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Sens is "VersLeHaut" or "VersLeBas". The selected layer is swapped with its neighbour in
+    ''' ListBox1, in the CheckedListBox2 check state, and in TabCalques, TabCalquesCheck and
+    ''' TabCalquesCouleur, so all stay aligned by index.
+    ''' </summary>
+    Public Sub DeplacerCalque(ByVal Sens As String)
+        Dim IndexCalqueSelectionne As Object
+        Dim IndexCalqueDestination As Long
+        Dim NomCalque As String
+        Dim NomCalqueDestination As String
+        Dim CalqueEchange As Calque
+        Dim Checked1 As Object
+        Dim Checked2 As Object
+        Dim COuleur1 As Object
+        Dim Couleur2 As Object
+
+        IndexCalqueSelectionne = Fform1.ListBox1.SelectedIndex
+
+        ' Tester les anormalités
+        If IndexCalqueSelectionne < 0 Then
+            Beep()
+            Exit Sub
+        End If
+
+        If Sens = "VersLeHaut" Then
+            If IndexCalqueSelectionne <= 0 Then
+                Beep()
+                Exit Sub
+            End If
+        End If
+        If Sens = "VersLeBas" Then
+            If IndexCalqueSelectionne >= Fform1.ListBox1.Items.Count - 1 Then
+                Beep()
+                Exit Sub
+            End If
+        End If
+
+        ' Tout est OK ( ou presque )
+        NomCalque = TabCalques(IndexCalqueSelectionne).NomCalque
+        Checked1 = Fform1.CheckedListBox2.GetItemCheckState(IndexCalqueSelectionne)
+
+        Select Case Sens
+            Case "VersLeHaut"
+                IndexCalqueDestination = IndexCalqueSelectionne - 1
+                If IndexCalqueDestination < 0 Then
+                    Beep()
+                    Exit Sub
+                End If
+            Case "VersLeBas"
+                IndexCalqueDestination = IndexCalqueSelectionne + 1
+                If IndexCalqueDestination > Fform1.ListBox1.Items.Count - 1 Then
+                    Beep()
+                    Exit Sub
+                End If
+        End Select
+
+        ' The flag is 1 only while the entries are swapped. It returns to 0 before the final
+        ' SetSelected.
+        YaDeplacementCalqueEnCours = 1
+
+
+        NomCalqueDestination = TabCalques(IndexCalqueDestination).NomCalque
+        Checked2 = Fform1.CheckedListBox2.GetItemCheckState(IndexCalqueDestination)
+
+        ' Intervertir les 2 NomCalques
+        Fform1.CheckedListBox2.SetItemCheckState(IndexCalqueSelectionne, Checked2)
+        ' CBool on a CheckState gives False for Unchecked and True for both Checked and
+        ' Indeterminate.
+        TabCalquesCheck(IndexCalqueSelectionne) = CBool(Checked2)
+        Fform1.CheckedListBox2.SetItemCheckState(IndexCalqueDestination, Checked1)
+        TabCalquesCheck(IndexCalqueDestination) = CBool(Checked1)
+        Fform1.ListBox1.Items(IndexCalqueSelectionne) = NomCalqueDestination
+        Fform1.ListBox1.Items(IndexCalqueDestination) = NomCalque
+        Fform1.ListBox1.SelectedIndex = IndexCalqueDestination
+        CalqueEchange = TabCalques(IndexCalqueSelectionne)
+        TabCalques(IndexCalqueSelectionne) = TabCalques(IndexCalqueDestination)
+        TabCalques(IndexCalqueDestination) = CalqueEchange
+        COuleur1 = TabCalquesCouleur(IndexCalqueSelectionne)
+        TabCalquesCouleur(IndexCalqueSelectionne) = TabCalquesCouleur(IndexCalqueDestination)
+        TabCalquesCouleur(IndexCalqueDestination) = CType(COuleur1, Color)
+
+        YaDeplacementCalqueEnCours = 0
+
+        Fform1.ListBox1.SetSelected(IndexCalqueDestination, True)
+
+        ' Dessiner le fond de la surface de création
+        EnregistrerDigitalisation()
+        DessinerFond()
+
+        GestionBarreOutils()
+
+    End Sub
+
+    ''' <summary>
+    ''' Returns the full path of the chosen file. The checked radio button sets the title and
+    ''' filter. OKFichierSHP is set only for SHP and GPKG and keeps its previous value otherwise.
+    ''' </summary>
+    Public Function NommerFichierImporter() As String
+        ' choix du format de fichier à importer et l'IHM associée
+
+        Dim Repertoire As String
+        Dim Resource0 As String
+        Dim Resource1 As String
+
+        Dim Dialog1 As OpenFileDialog = New OpenFileDialog
+
+        Dialog1.FileName = ""
+
+        Resource0 = RechercheResource("T0145")
+        Resource1 = RechercheResource("T0146")
+
+        If Fform1.RadioButton20.Checked = True Then
+            Dialog1.Title = RechercheResource("T0311") & " (.MIF)"
+            Dialog1.Filter = "MIF/MID (*.mif)|*.mif"
+        ElseIf Fform1.RadioButton21.Checked = True Then
+            Dialog1.Title = RechercheResource("T0312") & " (.TXT)"
+            Dialog1.Filter = "Texte (*.txt)|*.txt"
+        ElseIf Fform1.RadioButton16.Checked = True Then
+            Dialog1.FileName = ""
+            Dialog1.Title = RechercheResource("T0313") & " (.AI)"
+            Dialog1.Filter = "Illustration (*.ai)|*.ai"
+        ElseIf Fform1.RadioButton32.Checked = True Then
+            OKFichierSHP = "SHP"
+            Dialog1.FileName = ""
+            Dialog1.Title = RechercheResource("T0257") & " (.SHP)"
+            Dialog1.Filter = "SHP (*.shp)|*.shp"
+        ElseIf Fform1.RadioButton13.Checked = True Then
+            OKFichierSHP = "GPKG"
+            Dialog1.FileName = ""
+            Dialog1.Title = RechercheResource("T0439") & " (.GPKG)"
+            Dialog1.Filter = "GPKG (*.gpkg)|*.gpkg"
+        End If
+
+        ' Cancelling shows a message, and End stops the whole application, so the function never
+        ' returns without a file.
+        If Dialog1.ShowDialog = DialogResult.OK Then
+            Repertoire = Dialog1.FileName
+        Else
+            MsgBox(Resource0 & vbCrLf & vbCrLf & Resource1, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Lanlero")
+            End
+        End If
+
+        Return Repertoire
+    End Function
+
+    Public Function VerifNomCalque(ByVal NomCalque As String) As String
+        ' vérifier et corriger si nécessaire le nom de calque
+        ' autorisé uniquement les caractères alphanumériques
+
+        Dim s As String
+        Dim Len1 As Long
+        Dim Asc1 As Long
+        Dim IndexPointVirgule As Long
+
+        ' The first backslash and the three characters after it are removed: "Roads\012.S" gives
+        ' "Roads.S".
+        IndexPointVirgule = InStr(1, NomCalque, "\")
+        If IndexPointVirgule > 0 Then
+            If IsNumeric(CLng(Val(Mid(NomCalque, IndexPointVirgule + 1, 3)))) Then
+                NomCalque = Mid(NomCalque, 1, IndexPointVirgule - 1) & Mid(NomCalque, IndexPointVirgule + 4)
+            End If
+        End If
+
+        Len1 = Len(NomCalque)
+        s = ""
+
+        ' caract A-Z a-z 0-9 .
+        Dim c As String
+        For i = 1 To Len1
+            c = Mid(NomCalque, i, 1)
+            Asc1 = Asc(c)
+            ' Keeps A-Z, a-z, 0-9, "." and "_". Spaces, dashes and accented letters are dropped:
+            ' "Mon calque-1.s" gives "Moncalque1.S". The result can be "".
+            If Asc1 = 46 Or (Asc1 >= 48 And Asc1 <= 57) Or _
+            (Asc1 >= 65 And Asc1 <= 90) Or _
+            (Asc1 >= 97 And Asc1 <= 122) Then s = s & c
+            If Asc1 = 95 Then s = s & c
+        Next
+
+        ' Replace acts on every occurrence, not only on the suffix: "a.sb.l" gives "a.Sb.L".
+        s = Replace(s, ".s", ".S")
+        s = Replace(s, ".l", ".L")
+        s = Replace(s, ".p", ".P")
+
+        VerifNomCalque = s
+    End Function
+
+    Private Sub CompterCalquesParType()
+
+        Dim IndexCalque As Long
+        Dim Iend As Long
+        Dim Calc As String
+
+        nCalquesP = 0
+        nCalquesL = 0
+        nCalquesS = 0
+
+        For i = 1 To FN_NbCalquesTotal()
+            IndexCalque = i - 1
+            ' Leaves CalqueEnCours on the last layer. GererBoutonsCalques resets it afterwards
+            ' only when a layer is selected.
+            CalqueEnCours = TabCalques(IndexCalque)
+            Calc = CStr(FN_TypeCalqueSelectionne(IndexCalque))
+            ' Suffixes other than ".P", ".L" and ".S" are not counted.
+            Select Case Calc
+                Case ".P"
+                    nCalquesP = nCalquesP + 1
+                Case ".L"
+                    nCalquesL = nCalquesL + 1
+                Case ".S"
+                    nCalquesS = nCalquesS + 1
+            End Select
+        Next i
+    End Sub
+
+
+    ''' <summary>
+    ''' Appends matching names to ListBox5 without clearing it. With no radio button checked the
+    ''' type is "", so only layers whose name has no dot match.
+    ''' </summary>
+    Public Sub ListerCalquesAFusionner()
+        Dim ITI As Long
+        Dim IndexCalque As Long
+        Dim NomCalque As String
+        Dim TypeDeCalque As String
+
+        TypeDeCalque = ""
+        If Fform1.RadioButton24.Checked = True Then
+            TypeDeCalque = ".S"
+        End If
+        If Fform1.RadioButton25.Checked = True Then
+            TypeDeCalque = ".L"
+        End If
+        If Fform1.RadioButton26.Checked = True Then
+            TypeDeCalque = ".P"
+        End If
+
+        ITI = FN_NbCalquesTotal()
+        For i = 1 To ITI
+            IndexCalque = i - 1
+            CalqueEnCours = TabCalques(IndexCalque)
+            If FN_TypeCalqueSelectionne(IndexCalque) = TypeDeCalque Then
+                CalqueEnCours = TabCalques(IndexCalque)
+                NomCalque = CalqueEnCours.NomCalque
+                Fform1.ListBox5.Items.Add(NomCalque)
+            End If
+        Next i
+    End Sub
+
+    ''' <summary>
+    ''' Creates a new layer named from TextBox9, with its suffix forced by the radio button, and
+    ''' appends to it copies of every polygon of the layers selected in ListBox5.
+    ''' </summary>
+    Public Sub FusionnerCalques()
+        Dim i As Long
+        Dim RadicalCalque As String
+        Dim SuffixeCalque As String
+        Dim NomCalque As String
+        Dim Rep As Boolean
+        Dim Rs1 As String
+        Dim Rs2 As String
+        Dim Rs3 As String
+        Dim ITITI As Long
+        Dim CITEM As Object
+        Dim IndexCalque As Long
+        Dim IndexAddition As Long
+        Dim PolygoneAFusionner As Calque = New Calque
+        Dim PolygoneFusionne As Calque = New Calque
+
+        NomCalque = Fform1.TextBox9.Text
+        NomCalque = VerifNomCalque(NomCalque)
+        If NomCalque = "" Then
+            Beep()
+            Fform1.TextBox1.Focus()
+            Exit Sub
+        End If
+
+        RadicalCalque = NomCalque
+        SuffixeCalque = ""
+        RadicalSuffixeCalque(NomCalque, RadicalCalque, SuffixeCalque)
+        If Fform1.RadioButton24.Checked = True Then NomCalque = RadicalCalque & ".S"
+        If Fform1.RadioButton25.Checked = True Then NomCalque = RadicalCalque & ".L"
+        If Fform1.RadioButton26.Checked = True Then NomCalque = RadicalCalque & ".P"
+
+        ' An existing name aborts with a message and clears TextBox9.
+        Rep = FN_NomCalqueExisteDeja(NomCalque)
+
+        Rs1 = RechercheResource("T0147")
+        Rs2 = RechercheResource("T0148")
+        Rs3 = RechercheResource("T0149")
+
+        If Rep = True Then
+            Rs1 = Rs1 & vbCrLf & NomCalque & vbCrLf
+            Rs2 = Rs2 & vbCrLf & vbCrLf
+            Rs3 = Rs3 & vbCrLf
+            MsgBox(Rs1 & Rs2 & Rs3, MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation, "Lanlero")
+            Fform1.TextBox9.Text = ""
+            Fform1.TextBox9.Refresh()
+            Exit Sub
+        End If
+
+        Fform1.ListBox1.Items.Add(NomCalque)
+        Fform1.CheckedListBox2.Items.Add(NomCalque)
+
+        nCalques = Fform1.ListBox1.Items.Count
+        ReDim Preserve TabCalques(nCalques - 1)
+        ReDim Preserve TabCalquesCheck(nCalques - 1)
+        ReDim Preserve TabCalquesCouleur(nCalques - 1)
+        TabCalques(nCalques - 1).NomCalque = NomCalque
+        TabCalquesCouleur(nCalques - 1) = FN_ChoixCouleurCalque()
+
+        Fform1.ListBox1.SetSelected(nCalques - 1, True)
+        Fform1.CheckedListBox2.SetItemChecked(nCalques - 1, True)
+
+        ITITI = Fform1.ListBox5.SelectedItems.Count
+        IndexAddition = 0
+
+        PolygoneFusionne = TabCalques(nCalques - 1)
+        PolygoneAFusionner.nPolygones = 0
+
+        With PolygoneFusionne
+
+            For Each CITEM In Fform1.ListBox5.SelectedItems
+                NomCalque = CStr(CITEM)
+                ' The search stops before the last slot, which is the new layer.
+                For j As Long = 1 To nCalques - 1
+                    If NomCalque = TabCalques(j - 1).NomCalque Then
+                        IndexCalque = j - 1
+                    End If
+                Next j
+
+                PolygoneAFusionner = TabCalques(IndexCalque)
+
+                ' recopier le contenu du polygone originel vers le nouveau
+                Dim BasePointPolygoneFusionne As Long
+                Dim SommetsPolygoneFusionne As Long
+                Dim SommetsPolygoneAFusionner As Long
+
+                ' Each layer is appended after the polygons already merged: layers of 3 and 5
+                ' polygons fill slots 1-3 and then 4-8.
+                BasePointPolygoneFusionne = PolygoneFusionne.nPolygones
+
+                SommetsPolygoneFusionne = PolygoneFusionne.nPolygones
+                SommetsPolygoneAFusionner = PolygoneAFusionner.nPolygones
+                PolygoneFusionne.nPolygones = SommetsPolygoneFusionne + SommetsPolygoneAFusionner
+
+                ReDim Preserve PolygoneFusionne.FondPolygone(SommetsPolygoneFusionne + SommetsPolygoneAFusionner)
+                For SPA As Long = 1 To SommetsPolygoneAFusionner
+                    PolygoneFusionne.FondPolygone(SPA + BasePointPolygoneFusionne).Iden = PolygoneAFusionner.FondPolygone(SPA).Iden
+                    PolygoneFusionne.FondPolygone(SPA + BasePointPolygoneFusionne).Inactif = PolygoneAFusionner.FondPolygone(SPA).Inactif
+                    PolygoneFusionne.FondPolygone(SPA + BasePointPolygoneFusionne).nPointsPoly = PolygoneAFusionner.FondPolygone(SPA).nPointsPoly
+                    Dim NombreDePointsSurPolygoneFusionne As Long = UBound(PolygoneAFusionner.FondPolygone(SPA).Coord)
+                    ReDim PolygoneFusionne.FondPolygone(SPA + BasePointPolygoneFusionne).Coord(NombreDePointsSurPolygoneFusionne)
+                    For NDP As Long = 1 To NombreDePointsSurPolygoneFusionne
+                        PolygoneFusionne.FondPolygone(SPA + BasePointPolygoneFusionne).Coord(NDP).X = PolygoneAFusionner.FondPolygone(SPA).Coord(NDP).X
+                        PolygoneFusionne.FondPolygone(SPA + BasePointPolygoneFusionne).Coord(NDP).Y = PolygoneAFusionner.FondPolygone(SPA).Coord(NDP).Y
+                    Next NDP
+                Next SPA
+
+            Next
+        End With
+
+        ' The merged layer is written back into the last slot of TabCalques.
+        TabCalques(nCalques - 1) = PolygoneFusionne
+
+        Rs1 = RechercheResource("T0150")
+        Rs2 = RechercheResource("T0151")
+        Rs3 = RechercheResource("T0152")
+
+        Dim Preblablabla1 As String
+        Dim Preblablabla2 As String
+        Dim Preblablabla3 As String
+
+        Preblablabla1 = RechercheResource("T0153")
+        Preblablabla2 = RechercheResource("T0154")
+        Preblablabla3 = RechercheResource("T0155")
+        Dim Reponse As String = RechercheResource("T0156")
+
+
+        ' Only ".P" and ".S" merges show a message; ".L" merges end silently.
+        If Fform1.RadioButton26.Checked = True Then
+
+            Rs1 += vbCrLf : Rs2 += vbCrLf : Rs3 += vbCrLf & vbCrLf
+            Preblablabla1 += vbCrLf
+            Preblablabla2 += ""
+            MsgBox(Rs1 & Rs2 & Rs3 & Preblablabla1 & Preblablabla2, MsgBoxStyle.Information, "Lanlero")
+        End If
+
+        If Fform1.RadioButton24.Checked = True Then
+            Rs1 = Preblablabla3 & vbCrLf
+            Rs2 = Reponse & vbCrLf
+            Rs3 += vbCrLf & vbCrLf
+            Preblablabla1 += vbCrLf
+            Preblablabla2 += ""
+            MsgBox(Rs1 & Rs2 & Rs3 & Preblablabla1 & Preblablabla2, MsgBoxStyle.Information, "Lanlero")
+        End If
+
+        Fform1.GroupBox4.Show()
+        Fform1.GroupBox5.Show()
+        Fform1.GroupBox6.Show()
+        Fform1.GroupBox19.Hide()
+        Application.DoEvents()
+
+        EnregistrerDigitalisation()
+        DessinerFond()
+        ' modifier les boutons et lignes de menus associées.
+        GestionBarreOutils()
+    End Sub
+
+    Private Function FN_NomCalqueExisteDeja(ByVal NomCalque As String) As Boolean
+        For Each s As Object In Fform1.ListBox1.Items
+            If s = NomCalque Then
+                FN_NomCalqueExisteDeja = True
+                Exit Function
+            End If
+        Next
+        FN_NomCalqueExisteDeja = False
+    End Function
+
+    Public Sub AfficherNombrePointsCalqueSelectionne()
+        ' dénombrement de l'ensemble de points du calque 
+        ' sélectionné dans la listbox1
+        Dim IndexCalque As Long
+        Dim NombrePointsTotal As Long
+        Dim SommetsCalque As Long
+        Dim PolygonesCalque As Long
+        Dim s0 As String
+        Dim s As String
+        Dim s1 As String
+        Dim x As Double
+        Dim x2 As String
+
+        IndexCalque = FN_NumCalqueSelectionne()
+        If IndexCalque < 0 Then
+            Beep()
+            Exit Sub
+        End If
+
+        CalqueEnCours = TabCalques(IndexCalque)
+
+        NombrePointsTotal = 0
+        PolygonesCalque = 0
+
+        ' Only active polygons with at least one point count, for both totals.
+        For i = 1 To CalqueEnCours.nPolygones
+            With CalqueEnCours.FondPolygone(i)
+                If .Inactif = False Then
+                    If .nPointsPoly > 0 Then
+                        NombrePointsTotal = NombrePointsTotal + .nPointsPoly
+                        PolygonesCalque += 1
+                    End If
+                End If
+            End With
+        Next i
+
+        ' The pattern groups digits by three with spaces: 1234567 gives "1 234 567".
+        s0 = NombrePointsTotal.ToString("### ### ###")
+        s = RechercheResource("T0443") & s0 & RechercheResource("T0325")
+
+        s1 = PolygonesCalque.ToString("### ### ###")
+        s = s & vbCrLf & RechercheResource("T0375") & " " & s1 & RechercheResource("T0374")
+
+        If PolygonesCalque > 0 Then
+            x = CDbl(CDbl(NombrePointsTotal) / CDbl(PolygonesCalque))
+        Else
+            x = CDbl(0) ' pas de calcul nécessaire
+        End If
+
+        ' Math.Round defaults to rounding half to even: 10 points over 4 polygons is 2.5 and shows
+        ' as 2.
+        x = Math.Round(x, 0)
+        x2 = x.ToString("### ###")
+
+        s = s & vbCrLf & x2 & RechercheResource("T0325") & " " & RechercheResource("T0376")
+
+        Fform1.Label29.Text = s
+        Fform1.Label29.Top = Fform1.ListBox1.Top + Fform1.ListBox1.Height + 15
+        Fform1.Label29.Left = Fform1.CheckedListBox2.Left
+        Fform1.Label29.Show()
+        Application.DoEvents()
+
+        ' Blocks the UI thread for three seconds. The DoEvents just before lets the label paint
+        ' first.
+        System.Threading.Thread.Sleep(3000)
+
+        Fform1.Label29.Hide()
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>
+    ''' Sums the points (nPointsPoly) of active polygons, not the number of polygons.
+    ''' </summary>
+    Public Function FN_CompterElementsCalques(ByVal CalqueACompter As Calque) As Long
+        ' Cette fonction calcule le nombre d'éléments actif du calque donné en argument.
+        Dim NombrePointsTotal As Long = 0
+        For i = 1 To CalqueACompter.nPolygones
+            With CalqueACompter.FondPolygone(i)
+                If Not .Inactif AndAlso .nPointsPoly > 0 Then
+                    NombrePointsTotal = NombrePointsTotal + .nPointsPoly
+                End If
+            End With
+        Next i
+
+        FN_CompterElementsCalques = NombrePointsTotal
+    End Function
+
+    Public Sub AfficherNombreElementsCalques()
+        Dim Elements As Long
+        Dim CalqueCourant As Calque
+
+        ' Affichage du nom du calque (CalquesCourant.NomCalque) et du nombre d'éléments 
+        ' dans ce calque (CalquesCourant.nPolygones).
+
+        For i = 0 To Fform1.ListBox1.Items.Count - 1
+            ' Shows one modal message per layer with the point total from
+            ' FN_CompterElementsCalques.
+            CalqueCourant = TabCalques(i)
+            Elements = FN_CompterElementsCalques(CalqueCourant)
+            MsgBox(CalqueCourant.NomCalque & "   " & Elements.ToString, MsgBoxStyle.ApplicationModal, "Lanlero")
+        Next i
+
+    End Sub
+
+
+    ''' <summary>
+    ''' Palette slots run from 1 to 31. If every slot is taken, the result stays Couleurs(31).
+    ''' </summary>
+    Public Function FN_ChoixCouleurCalque() As Color
+        ' renvoit la première couleur utilisable parmi la palette de couleur
+        ' déterminée par le tableau CouleursCalques().
+
+        Dim CouleurLibre(31) As Boolean
+        Dim Couleurs(31) As Color
+        Dim CouleurTabCalque As String
+        Dim Couleurdsk As String
+
+        For i = 1 To 31
+            Couleurs(i) = Color.FromName(CouleursCalques(i))
+        Next i
+
+        FN_ChoixCouleurCalque = Couleurs(31)
+
+        ' The last slot of TabCalquesCouleur is not read. The callers here grow the array before
+        ' calling, so that slot belongs to the layer receiving the colour.
+        For j = 0 To UBound(TabCalquesCouleur) - 1
+            CouleurTabCalque = TabCalquesCouleur(j).Name
+            For i = 1 To 31
+                Couleurdsk = CouleursCalques(i)
+                ' No Exit For: a name that appears twice in the palette marks both of its slots as
+                ' taken.
+                If Couleurdsk = CouleurTabCalque Then
+                    CouleurLibre(i) = True
+                End If
+            Next i
+        Next j
+
+        ' The lowest free slot wins, so colours are handed out in palette order.
+        For i = 1 To 31
+            If CouleurLibre(i) = False Then
+                FN_ChoixCouleurCalque = Couleurs(i)
+                Exit For
+            End If
+        Next i
+    End Function
+
+    ''' <summary>
+    ''' Teal, ForestGreen and MediumVioletRed each appear twice (9/27, 14/24, 18/23). Once one of
+    ''' them is in use, its twin slot is never chosen either. Slot 0 is never filled, and slot 31 is
+    ''' the fallback of FN_ChoixCouleurCalque.
+    ''' </summary>
+    Public Sub CouleursCalquesDefinir()
+        CouleursCalques(1) = Color.CadetBlue.Name
+        CouleursCalques(2) = Color.OrangeRed.Name
+        CouleursCalques(3) = Color.Fuchsia.Name
+        CouleursCalques(4) = Color.Green.Name
+        CouleursCalques(5) = Color.MediumPurple.Name
+        CouleursCalques(6) = Color.Chocolate.Name
+        CouleursCalques(7) = Color.DarkTurquoise.Name
+        CouleursCalques(8) = Color.Firebrick.Name
+        CouleursCalques(9) = Color.Teal.Name
+        CouleursCalques(10) = Color.MediumOrchid.Name
+        CouleursCalques(11) = Color.Blue.Name
+        CouleursCalques(12) = Color.Crimson.Name
+        CouleursCalques(13) = Color.DeepPink.Name
+        CouleursCalques(14) = Color.ForestGreen.Name
+        CouleursCalques(15) = Color.Navy.Name
+
+        CouleursCalques(16) = Color.SaddleBrown.Name
+        CouleursCalques(17) = Color.LightSeaGreen.Name
+        CouleursCalques(18) = Color.MediumVioletRed.Name
+        CouleursCalques(19) = Color.Olive.Name
+        CouleursCalques(20) = Color.DarkOrchid.Name
+        CouleursCalques(21) = Color.DarkBlue.Name
+        CouleursCalques(22) = Color.DarkGoldenrod.Name
+        CouleursCalques(23) = Color.MediumVioletRed.Name
+        CouleursCalques(24) = Color.ForestGreen.Name
+        CouleursCalques(25) = Color.DarkSlateBlue.Name
+        CouleursCalques(26) = Color.Sienna.Name
+        CouleursCalques(27) = Color.Teal.Name
+        CouleursCalques(28) = Color.Purple.Name
+        CouleursCalques(29) = Color.OliveDrab.Name
+        CouleursCalques(30) = Color.Indigo.Name
+        CouleursCalques(31) = Color.Black.Name
+
+    End Sub
+
+
+End Module

@@ -1,0 +1,97 @@
+Imports System.IO
+
+Module Importer_ExporterGEOJSON
+
+  Public Sub ConvertirGEOJSON2SHP()
+
+    Dim GeojsonSHP As String = Nothing
+    ExisteMesDocumentsLanlero = Directory.Exists(CheminMesDocumentsLanlero)
+    If ExisteMesDocumentsLanlero = True Then
+      GeojsonSHP = CheminMesDocumentsLanlero & "GEOJSON2SHP"
+      ' Any earlier work folder is removed first, so shapefiles left by a previous run are neither
+      ' counted as converted nor imported.
+      If Directory.Exists(GeojsonSHP) = True Then
+        Try
+          Dim FolderGeojsonSHP As DirectoryInfo = New DirectoryInfo(GeojsonSHP)
+          FolderGeojsonSHP.Delete(True)
+        Catch
+        End Try
+      End If
+    End If
+
+    Dim CompteRenduCA As Long = 0
+    Dim ListeCompteRendu As String = ""
+
+    Try : Directory.Delete(GeojsonSHP, True) : Catch : End Try
+    Try : Directory.CreateDirectory(GeojsonSHP) : Catch : End Try
+
+    ' Every file in the folder of the chosen file is examined, not just that file.
+    For Each fichier As String In Directory.GetFiles(Path.GetDirectoryName(FichierGEOJSON))
+      Dim FichierGEOJSON As String = fichier.ToString
+      Dim ExtensionFichier As String = Path.GetExtension(FichierGEOJSON)
+      Dim NomFichier As String = Path.GetFileNameWithoutExtension(FichierGEOJSON)
+      Dim FichierGEOJSON2SHP As String = GeojsonSHP & "\" & NomFichier & ".shp"
+      Dim ProcesDL As New Process
+
+      Try
+
+        ' The extension test ignores case, so ".GeoJSON" and ".geojson" both convert.
+        Select Case UCase(ExtensionFichier)
+
+          Case ".GEOJSON"
+
+            With ProcesDL
+              ' The output path comes before the source path, and both are quoted so that paths
+              ' with spaces stay whole.
+              Dim ParamConv As String = " -f ""ESRI Shapefile"" """ & FichierGEOJSON2SHP & """ """ & FichierGEOJSON & """"
+              .StartInfo.FileName = Application.StartupPath & "ogr2ogr\ogr2ogr.exe"
+              .StartInfo.UseShellExecute = False
+              .StartInfo.CreateNoWindow = True
+              .StartInfo.Arguments = ParamConv
+              .Start()
+              ' Waiting for exit means each conversion is finished before its output is checked.
+              .WaitForExit()
+              .Close()
+
+              ' Success is judged only by the shapefile existing; the exit code is not read.
+              If File.Exists(FichierGEOJSON2SHP) = True Then
+                CompteRenduCA = CompteRenduCA + 1
+                ListeCompteRendu = ListeCompteRendu & FichierGEOJSON2SHP & vbNewLine
+              End If
+            End With
+
+            Exit Select
+
+        End Select
+
+      Catch Erreur As Exception
+        ' An error on one file is reported and the loop moves on to the next file.
+        MsgBox(Erreur.Message & vbNewLine & vbNewLine & RechercheResource("T0467"), MsgBoxStyle.Critical, "Eclats")
+      End Try
+
+    Next
+
+    If CompteRenduCA = 0 Then
+      MsgBox(RechercheResource("T0466") & vbNewLine & vbNewLine & RechercheResource("T0461") & vbNewLine & vbNewLine & RechercheResource("T0462") & vbNewLine & vbNewLine & RechercheResource("T0463"), MsgBoxStyle.Exclamation, "Eclats")
+    Else
+      MsgBox(RechercheResource("T0464") & vbNewLine & vbNewLine & RechercheResource("T0465") & CompteRenduCA.ToString & _
+             vbNewLine & ListeCompteRendu, MsgBoxStyle.Information, "Eclats")
+    End If
+
+    ' Only the first .shp found is imported; enumeration order decides which one.
+    Dim FichiersGeojsonSHP = New DirectoryInfo(GeojsonSHP).GetFiles
+    For Each CAFichiersGeojsonSHP In FichiersGeojsonSHP
+      If UCase(Path.GetExtension(CAFichiersGeojsonSHP.name)) = ".SHP" Then
+        FichierSHP = CAFichiersGeojsonSHP.fullname
+        Exit For
+      Else
+        Continue For
+      End If
+    Next
+
+    ImporterFichierSHP()
+    Try : Directory.Delete(GeojsonSHP, True) : Catch : End Try
+
+  End Sub
+
+End Module

@@ -1,0 +1,120 @@
+Imports System.IO
+Module KML
+    Public Sub EnregisterFondKML()
+        Dim nfich As Long = 0
+        Dim ext As String
+        Dim TexteErreur As Object
+        Dim RepAi As String = System.IO.Path.GetDirectoryName(FichierAIDigit)
+        Try
+            ' Any earlier export folder is wiped with all its contents. A missing folder or a
+            ' failure is ignored.
+            Directory.Delete(RepAi & "\KML\", True) 'le deuxième paramètre autorise la suppression du dossier et de tous ses sous-dossiers
+        Catch
+        End Try
+        Try
+            Directory.CreateDirectory(RepAi & "\KML\")
+        Catch
+        End Try
+        Dialog1.TextBox3.Text = RepAi & "\KML\"
+        Try
+            Dim n As Long = 0
+            ' n counts every item, skipped ones too, so n - 1 stays the item's position in
+            ' ListBox1.
+            For Each item As Object In Fform1.ListBox1.Items
+                n = n + 1
+                Dim Ligne As String = item
+                Ligne = UCase(Ligne)
+                ' The markers are tried in the order .S, .P, .L, and the first occurrence wins.
+                ' ext keeps the letter after the dot, for example "DEPARTEMENTS.P" gives "P".
+                Dim p As Long = InStr(Ligne, ".S")
+                If p > 0 Then
+                    ext = Mid(Ligne, p + 1)
+                Else
+                    p = InStr(Ligne, ".P")
+                    If p > 0 Then
+                        ext = Mid(Ligne, p + 1)
+                    Else
+                        p = InStr(Ligne, ".L")
+                        If p > 0 Then
+                            ext = Mid(Ligne, p + 1)
+                        Else
+                            If ext = "" Then Continue For
+                        End If
+                    End If
+                End If
+                Dialog1.ListBox1.Items.Add(Ligne)
+                Ligne = Mid(Ligne, 1, p - 1)
+                Dim NomCalqueKML As String = ""
+                Dim CaractereCalque As String
+                ' Drops the characters that Windows forbids in file names.
+                For k As Long = 1 To Len(Ligne)
+                    CaractereCalque = Mid(Ligne, k, 1)
+                    Select Case CaractereCalque
+                        Case "<" : Continue For
+                        Case ">" : Continue For
+                        Case ":" : Continue For
+                        Case "/" : Continue For
+                        Case "\" : Continue For
+                        Case "|" : Continue For
+                        Case "?" : Continue For
+                        Case "*" : Continue For
+                        Case """" : Continue For
+                    End Select
+                    NomCalqueKML = NomCalqueKML & CaractereCalque
+                Next
+                ' Gives "DEPARTEMENTS_P.kml". Names are upper-cased, so two items that clean to
+                ' the same name and type write to the same file, and the later one wins.
+                Dim sw As Object = New System.IO.StreamWriter(RepAi & "\KML\" & NomCalqueKML & "_" & ext & ".kml")
+                TracerElementKML(sw, n - 1, ext)
+                sw.Close()
+                nfich = nfich + 1
+            Next
+            Dialog1.Label10.Text = nfich.ToString & " " & RechercheResource("T0426") & RepAi & "\KML\"
+            Dialog1.Label10.Show()
+            ' DoEvents lets the label repaint before Sleep blocks the UI thread.
+            Application.DoEvents()
+            System.Threading.Thread.Sleep(4000) 'on attend 4 secondes
+            Dialog1.Label10.Text = RechercheResource("T0427")
+            Dialog1.Label10.Show()
+            Application.DoEvents()
+            System.Threading.Thread.Sleep(2000) 'on attend 2 secondes
+            Dialog1.Label10.Hide()
+            Application.DoEvents()
+            Dialog1.Button1.Show()
+            Dialog1.Button2.Show()
+            Dialog1.GroupBox3.Show()
+            Fform1.CheckBox10.Show()
+            Application.DoEvents()
+
+        Catch ex As Exception
+            MsgBox(RechercheResource("T0429") + TexteErreur + vbNewLine & ex.Message, MsgBoxStyle.Critical, "Lanlero " & RechercheResource("T0394"))
+            Dialog1.Panel3.Hide()
+            Dialog1.Panel2.Hide()
+            Dialog1.Panel1.Show()
+            Application.DoEvents()
+            Exit Sub
+        End Try
+    End Sub
+    ''' <summary>
+    ''' Second-degree fit in x and y with six terms. Example: X coefficients (10, 2, 0, 0, 0, 0) and
+    ''' xData = 3 give xestim = 10 + 2*3 = 16.
+    ''' </summary>
+    Public Sub CalculerEstimGeoRef(ByVal xData As Double, ByVal yData As Double, ByRef xestim As Double, ByRef Yestim As Double)
+        Dim x2 As Double = xData * xData
+        Dim y2 As Double = yData * yData
+        Dim xy As Double = xData * yData
+        Dim un As Double = 1
+        xestim = X_CoefficientsRegressionPolynomiale(0) * un _
+            + X_CoefficientsRegressionPolynomiale(1) * xData _
+            + X_CoefficientsRegressionPolynomiale(2) * x2 _
+            + X_CoefficientsRegressionPolynomiale(3) * xy _
+            + X_CoefficientsRegressionPolynomiale(4) * yData _
+            + X_CoefficientsRegressionPolynomiale(5) * y2
+        Yestim = Y_CoefficientsRegressionPolynomiale(0) * un _
+                                   + Y_CoefficientsRegressionPolynomiale(1) * xData _
+                                  + Y_CoefficientsRegressionPolynomiale(2) * x2 _
+                                  + Y_CoefficientsRegressionPolynomiale(3) * xy _
+                                  + Y_CoefficientsRegressionPolynomiale(4) * yData _
+                                  + Y_CoefficientsRegressionPolynomiale(5) * y2
+    End Sub
+End Module

@@ -1,0 +1,162 @@
+Imports System.IO
+Module LireAI
+    Private Function NommerFichierIllustrationEntree() As String
+        Dim fich As New OpenFileDialog
+        Dim snomfich As String
+        Dim sTypefich As String
+        Dim sFileTitle As String
+        Dim sChoix As String
+        sTypefich = RechercheResource("T0115")
+        sFileTitle = RechercheResource("T0177")
+        RechercheResource("T0178")
+        RechercheResource("T0179")
+        RechercheResource("T0180")
+        RechercheResource("T0181")
+        RechercheResource("T0182")
+        sChoix = RechercheResource("T0145")
+        snomfich = RechercheResource("T0146")
+        Dim snomfich2 As String = RechercheResource("T0183")
+        RechercheResource("T0184")
+        fich.FileName = ""
+        fich.Filter = sTypefich
+        fich.Title = sFileTitle
+        ' Cancelling ends the program through End. So does choosing the backup file.
+        If fich.ShowDialog = DialogResult.OK Then
+            NomFichierIllustrationEntree = fich.FileName
+            NommerFichierIllustrationEntree = NomFichierIllustrationEntree
+            ' The backup path is the chosen file's folder plus the T0183 text. The chosen file is
+            ' refused when it matches that path exactly.
+            Sauvegarde = System.IO.Path.GetDirectoryName(NomFichierIllustrationEntree) & snomfich2
+            If NomFichierIllustrationEntree = Sauvegarde Then
+                MsgBox(NomFichierIllustrationEntree & vbNewLine _
+                    & "est un fichier de sauvegarde !" & vbNewLine & vbNewLine _
+                   & "Pour utiliser ce fichier, copiez-le " & vbNewLine _
+                   & "sous un autre nom dans le même dossier." & vbNewLine & vbNewLine _
+                   & "Fin de Lanlero.", MsgBoxStyle.Critical, "Lanlero")
+                End
+            End If
+        Else
+            MsgBox(sChoix & vbNewLine & snomfich, MsgBoxStyle.Critical, "Lanlero")
+            End
+        End If
+    End Function
+    ''' <summary>
+    ''' Each line must end with CRLF. When none follows, InStr returns 0, Mid gets a negative length
+    ''' and throws.
+    ''' </summary>
+    Private Function LireLigneAI(ByRef DebutLigne As Integer, ByRef FinLigne As Integer, ByRef ChaineFichier As String) As String
+        'Lecture de deux lignes
+        FinLigne = InStr(DebutLigne, ChaineFichier, vbNewLine)
+        Dim Ligne1 As String = Mid(ChaineFichier, DebutLigne, FinLigne - DebutLigne)
+        'voir si la ligne est un fichier flatedecode
+        If InStr(1, Ligne1, "FlateDecode") > 0 Then
+            AlerteIllustZeroCalque()
+        End If
+
+        ' Skips the two characters of vbNewLine. The second line is only peeked at, and DebutLigne
+        ' stays at its start unless the endstream branch consumes it.
+        DebutLigne = FinLigne + 2
+
+        'lecture de la ligne suivante
+        If UCase(Ligne1) = "%%EOF" Then
+            LireLigneAI = "%%EOF"
+        Else
+            FinLigne = InStr(DebutLigne, ChaineFichier, vbNewLine)
+            Dim ligne2 As String = Mid(ChaineFichier, DebutLigne, FinLigne - DebutLigne)
+            Dim DebutLigne2 As Integer = FinLigne + 2
+            ' "endstream" itself contains "stream", so the loop stops at the first line containing
+            ' either word. The line after it is then joined to Ligne1.
+            If InStr(1, ligne2, "endstream") > 0 Then
+                'lire 2 lignes de plus
+                'Illustrator CS2
+                Do
+                    FinLigne = InStr(DebutLigne2, ChaineFichier, vbNewLine)
+                    ligne2 = Mid(ChaineFichier, DebutLigne2, FinLigne - DebutLigne2)
+                    'voir si la ligne est un fichier flatedecode
+                    If InStr(1, ligne2, "FlateDecode") > 0 Then
+                        AlerteIllustZeroCalque()
+                    End If
+                    DebutLigne2 = FinLigne + 2
+                Loop Until InStr(1, ligne2, "stream") <> 0
+                FinLigne = InStr(DebutLigne2, ChaineFichier, vbNewLine)
+                ligne2 = Mid(ChaineFichier, DebutLigne2, FinLigne - DebutLigne2)
+                'voir si la ligne est un fichier flatedecode
+                If InStr(1, ligne2, "FlateDecode") > 0 Then
+                    AlerteIllustZeroCalque()
+                End If
+                DebutLigne = FinLigne + 2
+                LireLigneAI = Ligne1 & ligne2
+            Else
+                LireLigneAI = Ligne1
+            End If
+
+            ' Trimming and removing CR/LF also cleans the join of the two lines.
+            LireLigneAI = RTrim(LireLigneAI)
+            LireLigneAI = LTrim(LireLigneAI)
+            LireLigneAI = Replace(LireLigneAI, vbCr, "")
+            LireLigneAI = Replace(LireLigneAI, vbLf, "")
+        End If
+    End Function
+    Private Sub AlerteIllustZeroCalque()
+        Dim Txt As String = RechercheResource("T0157") & vbNewLine _
+        & RechercheResource("T0158")
+        MsgBox(Txt, MsgBoxStyle.Critical, "Lanlero")
+        End
+    End Sub
+    ''' <summary>
+    ''' Records the 1-based positions of the spaces from PosEspaces(1) on, and index 0 is left
+    ''' unused. Example: "a b c" gives kPos = 2, with spaces at 2 and 4. With no spaces, kPos = 0
+    ''' and the array is untouched.
+    ''' </summary>
+    Private Sub RechercheEspaces(ByVal txt As String, ByRef kPos As Long, ByRef PosEspaces() As Integer)
+        Dim ncar As Long = Len(txt)
+        Dim k As Long
+        kPos = 0
+        For k = 1 To ncar
+            If Mid(txt, k, 1) = " " Then
+                kPos = kPos + 1
+                ReDim Preserve PosEspaces(kPos)
+                PosEspaces(kPos) = k
+            End If
+        Next
+    End Sub
+    Public Sub MinMaxTousCalques(ByVal CoordX As String, ByVal CoordY As String, ByRef ValCoordX As Double, ByRef ValCoordY As Double)
+        ' Val reads only "." as the decimal separator whatever the culture. "12,5" becomes "12.5"
+        ' and gives 12.5 instead of 12.
+        CoordX = Replace(CoordX, ",", ".")
+        ValCoordX = Val(CoordX)
+        XminTousCalques = Math.Min(XminTousCalques, ValCoordX)
+        XmaxTousCalques = Math.Max(XmaxTousCalques, ValCoordX)
+        CoordY = Replace(CoordY, ",", ".")
+        ValCoordY = Val(CoordY)
+        YminTousCalques = Math.Min(YminTousCalques, ValCoordY)
+        YmaxTousCalques = Math.Max(YmaxTousCalques, ValCoordY)
+    End Sub
+    Public Sub NettoyerTousPolygones()
+        Dim k, j, ncalquesTotal As Long
+        ncalquesTotal = FN_NbCalquesTotal()
+        For kDuCalque = 1 To ncalquesTotal
+            k = kDuCalque - 1 'k est l'indice de TabCalques
+            CalqueEnCours = TabCalques(k)
+            ' Layers reported as ".P" are skipped.
+            If FN_TypeCalqueSelectionne(k) = ".P" Then Continue For
+            j = CalqueEnCours.nPolygones
+            If j <= 0 Then Continue For  'pas de polygone
+            For kDuPoly = 1 To j
+                ' Polygon numbers are passed starting from 1.
+                NettoyerPolygone(kDuPoly)
+            Next
+            ' The write-back is what stores changes made to the copy in CalqueEnCours.
+            TabCalques(k) = CalqueEnCours
+        Next
+    End Sub
+    Public Function AppPath() As String
+        Dim sPath As String = System.Reflection.Assembly.GetExecutingAssembly.Location
+        ' Keeps the path up to and including the backslash before "bin". Example:
+        ' "D:\App\bin\Debug\x.exe" gives "D:\App\". Without "\bin", kPos is 0 and the result is
+        ' empty.
+        Dim kPos As Long = InStr(1, sPath, "\bin")
+        AppPath = Mid(sPath, 1, kPos)
+    End Function
+
+End Module
