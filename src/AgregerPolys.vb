@@ -416,7 +416,7 @@ Module AgregerPolys
 
         TabCalques(nCalques - 1).NomCalque = NouvelleCouche
 
-        TabCalquesCouleur(nCalques - 1) = FN_ChoixCouleurCalque()
+        TabCalquesCouleur(nCalques - 1) = GestionCalques.FN_ChoixCouleurCalque()
 
         Fform1.CheckedListBox2.Items.Add(NouvelleCouche)
         Fform1.CheckedListBox2.SetItemChecked(nCalques - 1, True)

@@ -535,7 +535,7 @@ Partial Public Class Form1
     Private Sub Button45_MouseDown(sender As Object, e As MouseEventArgs) Handles Button45.MouseDown
         Initialiser.YaNouveauFichierRegroupement = False
         ' The test is for exact equality, so Ctrl together with Shift or Alt does not count.
-        If Control.ModifierKeys = Keys.Control Then
+        If ModifierKeys = Keys.Control Then
             Initialiser.YaNouveauFichierRegroupement = True
             Beep()
         End If

@@ -536,7 +536,7 @@ fin:
             ' stay aligned one-to-one. The check and colour arrays are grown to the same index.
             ReDim Preserve TabCalquesCheck(nCalques)
             ReDim Preserve TabCalquesCouleur(nCalques)
-            TabCalquesCouleur(nCalques) = FN_ChoixCouleurCalque()
+            TabCalquesCouleur(nCalques) = GestionCalques.FN_ChoixCouleurCalque()
 
             TabCalques(nCalques).nPolygones = .nPolygones
             ' FondPolygone is sized to the source polygon count and used from index 1. Any slot
@@ -594,7 +594,7 @@ fin:
             End Select
 
             i1 = ListePointTotal.Count - 1
-            texteMessage = RechercheResource("T0362") & " " & RechercheResource("T0347@") & " : "
+            texteMessage = RechercheResource("T0362") & " " & RechercheResource("T0347") & " : "
 
             For iPointSupprimer = 0 To i1
 
@@ -1462,7 +1462,7 @@ Suivant:
             ReDim Preserve TabCalques(nCalques)
             ReDim Preserve TabCalquesCheck(nCalques)
             ReDim Preserve TabCalquesCouleur(nCalques)
-            TabCalquesCouleur(nCalques) = FN_ChoixCouleurCalque()
+            TabCalquesCouleur(nCalques) = GestionCalques.FN_ChoixCouleurCalque()
 
             TabCalques(nCalques).nPolygones = .nPolygones
             ReDim TabCalques(nCalques).FondPolygone(.nPolygones)

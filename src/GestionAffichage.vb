@@ -127,7 +127,7 @@ Partial Module GestionAffichage
         Dim strFilter As String = FiltresTypeImages
         ' Joined without a separator, so AppPath must end with one. The same holds for
         ' PathFichierAI below.
-        Dim strInitialDir As String = AppPath() & "DataTest"
+        Dim strInitialDir As String = Divers.AppPath() & "DataTest"
         Dim strFilename As String = ""
         fd.InitialDirectory = strInitialDir
         fd.FileName = strFilename
@@ -638,14 +638,8 @@ Partial Module GestionAffichage
         Dim nFile As String
         Dim LineFic As String
         'LANCER LE FICHIER Sprache.spr , CONTENANT LES RESOURCES DE TRADUCTIONS, Attention File unicode / utf8
-        nFile = (Reflection.Assembly.GetExecutingAssembly.Location)
-        'Remove the .dll from the path and supstitute by Sprache.spr
-        Dim i As Long
-        i = InStr(1, nFile, "Lanlero.dll", vbBinaryCompare)
-        ' Cuts the path at the first case-sensitive "Lanlero.dll", e.g. C:\App\Lanlero.dll becomes
-        ' C:\App\Sprache.spr. If the name is absent, InStr gives 0 and Mid receives a length of
-        ' -1, which throws.
-        nFile = Mid(nFile, 1, i - 1) & "Sprache.spr"
+        ' Sprache.spr lies in the program's folder, beside Lanlero.exe.
+        nFile = Application.StartupPath & "\Sprache.spr"
 
         Dim oStreamReader As IO.Stream = File.OpenRead(nFile)
         ' Under .NET, Encoding.Default is UTF-8, so Sprache.spr is read as UTF-8 whatever the

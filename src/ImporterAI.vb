@@ -426,4 +426,8 @@ Module ImporterAI
 
     End Sub
 
+
+    Public Sub Projeter(count As Integer, layers() As Calque)
+        Throw New NotImplementedException("Importing shapefile, MapInfo, text, Illustrator, GeoPackage and GeoJSON files")
+    End Sub
 End Module

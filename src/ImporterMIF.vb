@@ -727,4 +727,8 @@ Module ImporterMIF
                 Return System.Text.Encoding.Default.BodyName
         End Select
     End Function
+
+    Private Sub LireMIF(LesCalques() As Calque, ByRef count As Integer, path As String)
+        Throw New NotImplementedException("Importing shapefile, MapInfo, text, Illustrator, GeoPackage and GeoJSON files")
+    End Sub
 End Module

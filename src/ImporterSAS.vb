@@ -1,4 +1,5 @@
 Module ImporterSAS
+    Private Const Vrai As Long = -1, Faux As Long = 0
 
     Public Sub ImporterFichierSAS()
 
@@ -175,7 +176,7 @@ Module ImporterSAS
                 Ptr = Ptr + 1
 
                 ' Coordonnée X
-                Champ = InStr(Ptr, LigneLue, " ")
+                Champ = InStr(CInt(Ptr), LigneLue, " ")
                 Dim ChampX As String
                 ' A missing X field is read as "0".
                 If Ptr > 0 And Champ - Ptr > 0 Then
@@ -188,7 +189,7 @@ Module ImporterSAS
 
                 ' Coordonnée Y
                 Dim ChampY As String
-                Dim Champ2 As Long = InStr(Champ, LigneLue, " ")
+                Dim Champ2 As Long = InStr(CInt(Champ), LigneLue, " ")
                 If Champ > 0 Then
                     If Champ2 > 0 Then
                         ChampY = Mid$(LigneLue, Champ, Champ2 - Champ)

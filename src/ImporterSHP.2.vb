@@ -552,4 +552,8 @@ Partial Module ImporterSHP
 
     End Sub
 
+    Private Sub LireElementSHP(reader As BinaryReader, ShapeType As Long, ByRef CalquePoints0 As Long, PreDbfRecord As String, NumCalquesAI As Integer, FondAI() As Calque)
+        Throw New NotImplementedException("Importing shapefile, MapInfo, text, Illustrator, GeoPackage and GeoJSON files")
+    End Sub
+
 End Module

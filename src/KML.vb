@@ -117,4 +117,8 @@ Module KML
                                   + Y_CoefficientsRegressionPolynomiale(4) * yData _
                                   + Y_CoefficientsRegressionPolynomiale(5) * y2
     End Sub
+
+    Private Sub TracerElementKML(writer As IO.StreamWriter, layerIndex As Long, type As String)
+        Throw New NotImplementedException("Georeferencing: reference points, equations, KML files and their viewer")
+    End Sub
 End Module

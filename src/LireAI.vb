@@ -159,4 +159,13 @@ Module LireAI
         AppPath = Mid(sPath, 1, kPos)
     End Function
 
+
+    Public Sub LireFichierAI()
+        Throw New NotImplementedException("Saving and reopening a digitisation: the project's .AI file")
+    End Sub
+
+    Private Sub NettoyerPolygone(k As Long)
+        Throw New NotImplementedException("Saving and reopening a digitisation: the project's .AI file")
+    End Sub
+
 End Module

@@ -39,6 +39,7 @@ Public Class Splash
 				End If
 			Case False
 				Directory.CreateDirectory(CheminMesDocumentsLanlero)
+				ExisteMesDocumentsLanlero = True
 				Langue = "Français"
 				EcrireLangue(Langue)
 		End Select

@@ -1,0 +1,25 @@
+Imports System.IO
+Imports System.Runtime.InteropServices
+
+''' <summary>
+''' Places the tests where the program runs: under Mono, Application.StartupPath is the folder of
+''' the first command-line argument, the test host's; it is pointed at the Lanlero.exe beside the
+''' tests, where the build copies the program's data files. HOME is a folder of the tests' own.
+''' </summary>
+Friend Module Programme
+    <DllImport("__Internal")>
+    Private Function mono_runtime_set_main_args(argc As Integer, <MarshalAs(UnmanagedType.LPArray, ArraySubType:=UnmanagedType.LPStr)> argv As String()) As Integer
+    End Function
+
+    Private Prepare As Boolean
+
+    Public Sub Preparer()
+        If Prepare Then Return
+        Prepare = True
+        Dim dossier As String = AppDomain.CurrentDomain.BaseDirectory
+        mono_runtime_set_main_args(1, {Path.Combine(dossier, "Lanlero.exe")})
+        Dim maison As String = Path.Combine(dossier, "home")
+        Directory.CreateDirectory(maison)
+        Environment.SetEnvironmentVariable("HOME", maison)
+    End Sub
+End Module
