@@ -1,5 +1,3 @@
-Imports System.IO
-
 Module Enregistrer
     Public Sub EnregistrerDigitalisation()
         Throw New NotImplementedException("Saving and reopening a digitisation: the project's .AI file")

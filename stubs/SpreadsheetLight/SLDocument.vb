@@ -1,8 +1,5 @@
 ' Replacement for the SpreadsheetLight library, which is not served here. It holds only the members
 ' that Lanlero's georeferencing calls, and reads the real .xlsx file through DocumentFormat.OpenXml.
-Imports DocumentFormat.OpenXml.Packaging
-Imports DocumentFormat.OpenXml.Spreadsheet
-
 Namespace SpreadsheetLight
 
     Public Class SLDocument

@@ -1,6 +1,3 @@
-Imports System.IO
-Imports System.Text.RegularExpressions
-
 ' The program's modules share their state, so the tests run one at a time.
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 

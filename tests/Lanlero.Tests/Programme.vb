@@ -1,6 +1,3 @@
-Imports System.IO
-Imports System.Runtime.InteropServices
-
 ''' <summary>
 ''' Places the tests where the program runs: under Mono, Application.StartupPath is the folder of
 ''' the first command-line argument, the test host's; it is pointed at the Lanlero.exe beside the
