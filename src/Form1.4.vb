@@ -198,8 +198,8 @@ Partial Public Class Form1
             For nCalque = 0 To nbCalquesTotal - 1
               CalqueEnCours = TabCalques(nCalque)
               nPoly = CalqueEnCours.nPolygones
-              ' A layer with no polygons ends the whole search, and later layers are not scanned.
-              If nPoly <= 0 Then Exit Sub
+              ' A layer with no polygons is skipped and the search goes on with the next one.
+              If nPoly <= 0 Then Continue For
               'On cherche les coordonnées de ce point
               For nPoly = 1 To CalqueEnCours.nPolygones
                 With CalqueEnCours.FondPolygone(nPoly)

@@ -412,9 +412,8 @@ Partial Module GestionAffichage
                 Fform1.PanelBoutons.Show()
                 Exit Sub
             End If
-            ' CalqueEnCours is module state assigned elsewhere (DessinerPolygone sets it), so this
-            ' tests whichever layer was last loaded into it.
-            If CalqueEnCours.nPolygones = 0 Then
+            ' The selected layer decides, not CalqueEnCours, which its callers assign only later.
+            If TabCalques(FN_NumCalqueSelectionne()).nPolygones = 0 Then
                 MasquerTousBoutons()
                 Fform1.BtnZoomIn.Show()
                 Fform1.BtnZoomOut.Show()
