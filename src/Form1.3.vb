@@ -678,6 +678,8 @@ Partial Public Class Form1
             ' which sets TabCalquesCheck for this index to True.
             CheckedListBox2.SetItemChecked(Index, True)
 
+            ' GestionBarreOutils reads the layer in CalqueEnCours.
+            CalqueEnCours = TabCalques(Index)
             GestionBarreOutils()
 
             ' Layers of type ".P" have no add-point or remove-point action.

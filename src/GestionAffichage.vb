@@ -412,8 +412,7 @@ Partial Module GestionAffichage
                 Fform1.PanelBoutons.Show()
                 Exit Sub
             End If
-            ' The selected layer decides, not CalqueEnCours, which its callers assign only later.
-            If TabCalques(FN_NumCalqueSelectionne()).nPolygones = 0 Then
+            If CalqueEnCours.nPolygones = 0 Then
                 MasquerTousBoutons()
                 Fform1.BtnZoomIn.Show()
                 Fform1.BtnZoomOut.Show()
