@@ -72,6 +72,7 @@ Partial Public Class Form1
                         ReDim Preserve VectorisationContinue(UBound(VectorisationContinue) + 100)
                     End If
                     ' on rempli les tableaux de coordonnées sans ajout de point intermédiaire avec le curseur
+                    PtEnregistre = New PointF(e.X / FacteurGrossissement, e.Y / FacteurGrossissement)
                     VectorisationContinue(nPointsContinue) = PtEnregistre
 
                     ' tout d'abord on dessine le nouveau calque avec des points
@@ -355,6 +356,153 @@ Partial Public Class Form1
     Public Sub GestionDialogueIdentification(ByVal Etat As Boolean)
         PanelBoutons.Visible = Etat
         Application.DoEvents()
+    End Sub
+
+    ''' <summary>
+    ''' A tool of PanelBoutons: the other modes stop, as on a zoom; the tool's button turns red,
+    ''' which MouseMove reads, and Label7 says what to do.
+    ''' </summary>
+    Private Sub ChoisirOutil(Bouton As Button, Consigne As String)
+        ReInitialiserVarBoutons()
+        Bouton.ForeColor = Color.Red
+        Label7.ForeColor = Color.Yellow
+        Label7.Text = Consigne
+        Label7.Show()
+        Application.DoEvents()
+    End Sub
+
+    Private Sub BtnNewDigit_Click(sender As Object, e As EventArgs) Handles BtnNewDigit.Click
+        Dim k As Long = FN_NumCalqueSelectionne()
+        ChoisirOutil(BtnNewDigit, RechercheResource("T0510"))
+        CopierVersUndo()
+        ' MouseDown ne remplit que le dernier élément du calque : on en ajoute un vide.
+        TabCalques(k).nPolygones += 1
+        ReDim Preserve TabCalques(k).FondPolygone(TabCalques(k).nPolygones)
+        CalqueEnCours = TabCalques(k)
+        ' Un point prend à son clic l'identifiant de TextBox2 : il est demandé d'abord.
+        If FN_TypeCalqueSelectionne(k) = ".P" AndAlso Not DemanderIdentifiant() Then TerminerSaisie(k, False) : Exit Sub
+        YaNouveauPolygone = True
+        ' Sans cela le premier clic rejoindrait l'élément précédent (PtAnte) ou une copie d'arc entamée.
+        PtAnte = New PointF(0, 0)
+        YaContinue = False
+        ReDim ListeCopieSegment(0)
+        GestionBarreOutils()
+    End Sub
+
+    ''' <summary>
+    ''' Ends the element being traced: a surface is closed on its first vertex; one too short (a
+    ''' surface under three vertices, a line under two) is dropped, and so is one whose identifier
+    ''' is cancelled.
+    ''' </summary>
+    Private Sub BtnStopDigit_Click(sender As Object, e As EventArgs) Handles BtnStopDigit.Click
+        Dim k As Long = FN_NumCalqueSelectionne()
+        Dim Garder As Boolean
+        YaNouveauPolygone = False
+        With TabCalques(k).FondPolygone(TabCalques(k).nPolygones)
+            If FN_TypeCalqueSelectionne(k) = ".S" Then
+                If .nPointsPoly > 0 AndAlso .Coord(.nPointsPoly) <> .Coord(1) Then
+                    .nPointsPoly += 1
+                    ReDim Preserve .Coord(.nPointsPoly)
+                    .Coord(.nPointsPoly) = .Coord(1)
+                End If
+                Garder = .nPointsPoly >= 4
+            Else
+                Garder = .nPointsPoly >= 2
+            End If
+        End With
+        TerminerSaisie(k, Garder AndAlso DemanderIdentifiant())
+    End Sub
+
+    ''' <summary>
+    ''' GroupBox3 asks the new element's identifier and waits: Button7 (or Enter) goes through
+    ''' ErreurIdenControlesCreation, which sets ControleBouton7 to 1 once the identifier is taken;
+    ''' Button6 sets it to 2.
+    ''' </summary>
+    Private Function DemanderIdentifiant() As Boolean
+        OuvrirDialogueIdentifiant(GroupBox3, TextBox2, "")
+        ControleBouton7 = 0
+        While ControleBouton7 = 0
+            Application.DoEvents()
+        End While
+        If ControleBouton7 = 2 Then FermerDialogueIdentifiant(GroupBox3)
+        Return ControleBouton7 = 1
+    End Function
+
+    Private Sub TerminerSaisie(k As Long, Garder As Boolean)
+        ' Fin de la saisie d'un élément ; s'il n'est pas gardé, il quitte le calque.
+        If Not Garder Then
+            TabCalques(k).nPolygones -= 1
+            ReDim Preserve TabCalques(k).FondPolygone(TabCalques(k).nPolygones)
+            CalqueEnCours = TabCalques(k)
+        End If
+        ReInitialiserVarBoutons()
+        DessinerFond()
+        GestionBarreOutils()
+    End Sub
+
+    Private Sub Button51_Click(sender As Object, e As EventArgs) Handles Button51.Click
+        ' Annuler dernier point : le dernier sommet de l'élément en cours de tracé s'en va.
+        Dim k As Long = FN_NumCalqueSelectionne()
+        Dim nPoly As Long = TabCalques(k).nPolygones
+        Dim n As Long
+        With TabCalques(k).FondPolygone(nPoly)
+            .nPointsPoly -= 1
+            ReDim Preserve .Coord(.nPointsPoly)
+            n = .nPointsPoly
+            DernierPointsSaisi = If(n > 0, New PointF(.Coord(n).X * FacteurGrossissement, .Coord(n).Y * FacteurGrossissement), New PointF(0, 0))
+        End With
+        ' Sans sommet, PtAnte.X = 0 : le prochain clic recommence l'élément.
+        PtAnte = DernierPointsSaisi
+        CalqueEnCours = TabCalques(k)
+        If n > 0 Then
+            TracerDigitalisationEnCours(CalqueEnCours, nPoly, n)
+        Else
+            Button51.Hide()
+            DessinerFond()
+        End If
+    End Sub
+
+    Private Sub BtnMovePt_Click(sender As Object, e As EventArgs) Handles BtnMovePt.Click
+        ChoisirOutil(BtnMovePt, RechercheResource("T0214"))
+        YaModifierPoint = 1
+    End Sub
+
+    Private Sub BtnAddPt_Click(sender As Object, e As EventArgs) Handles BtnAddPt.Click
+        ChoisirOutil(BtnAddPt, RechercheResource("T0216"))
+        YaAjouterPoints = 1
+    End Sub
+
+    Private Sub BtnRemPt_Click(sender As Object, e As EventArgs) Handles BtnRemPt.Click
+        ChoisirOutil(BtnRemPt, RechercheResource("T0511"))
+        YaSupprimerPoints = 1
+    End Sub
+
+    Private Sub BtnRemElem_Click(sender As Object, e As EventArgs) Handles BtnRemElem.Click
+        ChoisirOutil(BtnRemElem, RechercheResource("T0512"))
+        YaRetirerElement = 1
+    End Sub
+
+    Private Sub BtnIdenElem_Click(sender As Object, e As EventArgs) Handles BtnIdenElem.Click
+        ChoisirOutil(BtnIdenElem, RechercheResource("T0513"))
+        YaModifierIdentifiant = 1
+    End Sub
+
+    Private Sub BtnAlignerPoints_Click(sender As Object, e As EventArgs) Handles BtnAlignerPoints.Click
+        ChoisirOutil(BtnAlignerPoints, RechercheResource("T0372"))
+        YaAlignerPoints = True
+        PictureBox1.Cursor = CurseurLasso
+    End Sub
+
+    ''' <summary>
+    ''' GroupBox10 takes the place of the tools until Button17 closes it; Button20 searches.
+    ''' </summary>
+    Private Sub BtnSearch_Click(sender As Object, e As EventArgs) Handles BtnSearch.Click
+        ReInitialiserVarBoutons()
+        BtnSearch.ForeColor = Color.Red
+        GestionDialogueIdentification(False)
+        GroupBox6.Text = RechercheResource("T0102")
+        GroupBox10.Show()
+        TextBox4.Focus()
     End Sub
 
     ''' <summary>

@@ -209,10 +209,10 @@ Partial Module GestionAffichage
             Dim Pen As New Pen(Color.DarkSlateBlue)
             Pen.Width = 2
             Pen.DashStyle = Drawing2D.DashStyle.Dot
-            ' Drops the spare slot, which would otherwise add a line to (0, 0). DrawLines needs at
-            ' least two points.
+            ' Drops the spare slot, which would otherwise add a line to (0, 0). A point (one
+            ' vertex) has no line: DrawLines needs at least two points.
             ReDim Preserve PointsPolygones(xPoints - 1)
-            Affichage.DrawLines(Pen, PointsPolygones)
+            If xPoints > 1 Then Affichage.DrawLines(Pen, PointsPolygones)
         End If
         ''Tracer les Points
         For n = 0 To xPoints - 1

@@ -7,40 +7,6 @@ Public Class Dessin
         Preparer()
     End Sub
 
-    ''' <summary>One element of points (x1, y1, x2, y2, ...), in image pixels.</summary>
-    Private Shared Function Element(inactif As Boolean, ParamArray xy As Single()) As Polygone
-        Dim p As New Polygone With {.Iden = "E", .Inactif = inactif, .nPointsPoly = xy.Length \ 2}
-        ReDim p.Coord(p.nPointsPoly)
-        For n = 1 To p.nPointsPoly
-            p.Coord(n) = New PointF(xy(2 * n - 2), xy(2 * n - 1))
-        Next
-        Return p
-    End Function
-
-    ''' <summary>Puts the layers into TabCalques and the two lists, the first one selected.</summary>
-    Private Shared Sub Calques(ParamArray liste As Calque())
-        Fform1.ListBox1.Items.Clear()
-        Fform1.CheckedListBox2.Items.Clear()
-        nCalques = liste.Length
-        TabCalques = liste
-        ReDim TabCalquesCheck(nCalques - 1)
-        ReDim TabCalquesCouleur(nCalques - 1)
-        For k = 0 To nCalques - 1
-            TabCalquesCouleur(k) = Color.Red
-            Fform1.ListBox1.Items.Add(liste(k).NomCalque)
-            Fform1.CheckedListBox2.Items.Add(liste(k).NomCalque)
-        Next
-        Fform1.ListBox1.SelectedIndex = 0
-        Fform1.CheckBox1.Checked = False
-    End Sub
-
-    Private Shared Function Calque1(nom As String, ParamArray elements As Polygone()) As Calque
-        Dim c As New Calque With {.NomCalque = nom, .nPolygones = elements.Length}
-        ReDim c.FondPolygone(elements.Length)
-        Array.Copy(elements, 0, c.FondPolygone, 1, elements.Length)
-        Return c
-    End Function
-
     ''' <summary>Draws layer k into a new transparent 200 x 100 bitmap.</summary>
     Private Shared Function Dessiner(k As Long) As Bitmap
         Dim b As New Bitmap(200, 100)
