@@ -649,8 +649,9 @@ ErreurColler:
             Dim nomFichierKMZ As String = System.IO.Path.GetFileNameWithoutExtension(cheminFichierKML)
             nomFichierKMZ += ".kmz"
             ' The KMZ always goes to the Documents folder under the KML's base name;
-            ' ConvertKmlToKmz replaces any existing file.
-            cheminFichierKMZ = monKmlMonDossierDocuments + "\" + nomFichierKMZ
+            ' ConvertKmlToKmz replaces any existing file. The path is handed to the viewer, so it
+            ' takes the system's own separator.
+            cheminFichierKMZ = IO.Path.Combine(monKmlMonDossierDocuments, nomFichierKMZ)
 
             ' ConvertKmlToKmz reports its own errors, so the viewer is started even when the KMZ
             ' was not written.

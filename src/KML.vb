@@ -38,7 +38,7 @@ Module KML
                         If p > 0 Then
                             ext = Mid(Ligne, p + 1)
                         Else
-                            If ext = "" Then Continue For
+                            Continue For
                         End If
                     End If
                 End If
@@ -118,7 +118,42 @@ Module KML
                                   + Y_CoefficientsRegressionPolynomiale(5) * y2
     End Sub
 
+    ''' <summary>
+    ''' Writes the whole KML 2.2 document of layer layerIndex: one Placemark per active element,
+    ''' named by its identifier, a Polygon for "S" (its ring closed), a LineString for "L" and a
+    ''' Point for "P"; every vertex as longitude,latitude from the fitted equations.
+    ''' </summary>
     Private Sub TracerElementKML(writer As IO.StreamWriter, layerIndex As Long, type As String)
-        Throw New NotImplementedException("Georeferencing: reference points, equations, KML files and their viewer")
+        Dim Invariant As Globalization.CultureInfo = Globalization.CultureInfo.InvariantCulture
+        Dim Geometrie As String
+        Select Case type
+            Case "S" : Geometrie = "<Polygon><outerBoundaryIs><LinearRing><coordinates>{0}</coordinates></LinearRing></outerBoundaryIs></Polygon>"
+            Case "L" : Geometrie = "<LineString><coordinates>{0}</coordinates></LineString>"
+            Case Else : Geometrie = "<Point><coordinates>{0}</coordinates></Point>"
+        End Select
+        writer.WriteLine("<?xml version=""1.0"" encoding=""UTF-8""?>")
+        writer.WriteLine("<kml xmlns=""http://www.opengis.net/kml/2.2""><Document>")
+        With TabCalques(layerIndex)
+            writer.WriteLine("<name>" & Security.SecurityElement.Escape(.NomCalque) & "</name>")
+            For j As Long = 1 To .nPolygones
+                With .FondPolygone(j)
+                    If .Inactif Or .nPointsPoly < 1 Then Continue For
+                    Dim Sommets As New List(Of PointF)
+                    For k As Long = 1 To .nPointsPoly
+                        Sommets.Add(.Coord(k))
+                    Next
+                    ' Un anneau KML se referme sur son premier sommet.
+                    If type = "S" AndAlso Sommets(0) <> Sommets(Sommets.Count - 1) Then Sommets.Add(Sommets(0))
+                    Dim Coordonnees As New List(Of String)
+                    Dim Lon, Lat As Double
+                    For Each Sommet As PointF In Sommets
+                        CalculerEstimGeoRef(Sommet.X, Sommet.Y, Lon, Lat)
+                        Coordonnees.Add(Lon.ToString(Invariant) & "," & Lat.ToString(Invariant))
+                    Next
+                    writer.WriteLine("<Placemark><name>" & Security.SecurityElement.Escape(.Iden) & "</name>" & String.Format(Geometrie, String.Join(" ", Coordonnees)) & "</Placemark>")
+                End With
+            Next
+        End With
+        writer.WriteLine("</Document></kml>")
     End Sub
 End Module

@@ -1,0 +1,87 @@
+Imports System.Xml.Linq
+
+Public Class Georeferencer
+    Public Sub New()
+        Preparer()
+    End Sub
+
+    ''' <summary>Terms in the program's order: 1, X, X², XY, Y, Y².</summary>
+    Private Shared Function Polynome(c As Double(), x As Double, y As Double) As Double
+        Return c(0) + c(1) * x + c(2) * x * x + c(3) * x * y + c(4) * y + c(5) * y * y
+    End Function
+
+    <Fact>
+    Public Sub LaRegressionRetrouveLesCoefficientsDuSecondDegre()
+        Dim cx As Double() = {2.0, 0.01, 0.0001, -0.0002, 0.02, 0.0003}
+        Dim cy As Double() = {45.0, -0.02, 0.0002, 0.0001, 0.01, -0.0001}
+        ReDim GeoRefCoord(4, 9)
+        nGeoRefCoord = 0
+        For Each x As Double In {10, 50, 90}
+            For Each y As Double In {20, 60, 100}
+                nGeoRefCoord += 1
+                GeoRefCoord(1, nGeoRefCoord) = x
+                GeoRefCoord(2, nGeoRefCoord) = y
+                GeoRefCoord(3, nGeoRefCoord) = Polynome(cx, x, y)
+                GeoRefCoord(4, nGeoRefCoord) = Polynome(cy, x, y)
+            Next
+        Next
+
+        RegressionMultiple()
+
+        For i As Integer = 0 To 5
+            Assert.InRange(Math.Abs(X_CoefficientsRegressionPolynomiale(i) - cx(i)), 0, Math.Abs(cx(i)) / 1000)
+            Assert.InRange(Math.Abs(Y_CoefficientsRegressionPolynomiale(i) - cy(i)), 0, Math.Abs(cy(i)) / 1000)
+        Next
+    End Sub
+
+    Private Shared Function Element(iden As String, inactif As Boolean, ParamArray sommets As PointF()) As Polygone
+        Dim p As New Polygone With {.Iden = iden, .Inactif = inactif, .nPointsPoly = sommets.Length}
+        ReDim p.Coord(sommets.Length)
+        sommets.CopyTo(p.Coord, 1)
+        Return p
+    End Function
+
+    ''' <summary>
+    ''' A layer's KML: one Placemark per active element, the ring closed, "." as the decimal
+    ''' separator under a comma culture, the identifier escaped. A layer name without .S/.L/.P
+    ''' between two marked ones is skipped and the export goes on.
+    ''' </summary>
+    <Fact>
+    Public Sub LeKmlDUnCalqueAUnPlacemarkParElementActifEtSesCoordonnees()
+        Dim dossier As String = Path.Combine(Path.GetTempPath(), "lanlero-kml")
+        Directory.CreateDirectory(dossier)
+        FichierAIDigit = Path.Combine(dossier, "carte.ai")
+        ' Longitude = 2 + X / 100, latitude = 45 - Y / 100.
+        Array.Clear(X_CoefficientsRegressionPolynomiale, 0, 6)
+        Array.Clear(Y_CoefficientsRegressionPolynomiale, 0, 6)
+        X_CoefficientsRegressionPolynomiale(0) = 2 : X_CoefficientsRegressionPolynomiale(1) = 0.01
+        Y_CoefficientsRegressionPolynomiale(0) = 45 : Y_CoefficientsRegressionPolynomiale(4) = -0.01
+        nCalques = 3
+        ReDim TabCalques(2)
+        TabCalques(0) = New Calque With {.NomCalque = "Communes.S", .nPolygones = 3, .FondPolygone = {Nothing,
+            Element("A&B<1>", False, New PointF(0, 0), New PointF(50, 0), New PointF(50, 50)),
+            Element("Z", True, New PointF(0, 0), New PointF(10, 10), New PointF(0, 10)),
+            Element("C", False, New PointF(10, 10), New PointF(20, 10), New PointF(20, 20), New PointF(10, 10))}}
+        TabCalques(1) = New Calque With {.NomCalque = "Notes", .nPolygones = 0}
+        TabCalques(2) = New Calque With {.NomCalque = "Routes.L", .nPolygones = 1, .FondPolygone = {Nothing,
+            Element("R1", False, New PointF(0, 0), New PointF(100, 100))}}
+        Fform1.ListBox1.Items.Clear()
+        Fform1.ListBox1.Items.AddRange({"Communes.S", "Notes", "Routes.L"})
+
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("fr-FR")
+        Try
+            EnregisterFondKML()
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
+
+        Dim ns As XNamespace = "http://www.opengis.net/kml/2.2"
+        Dim placemarks = XDocument.Load(Path.Combine(dossier, "KML", "COMMUNES_S.kml")).Descendants(ns + "Placemark").ToList()
+        Assert.Equal({"A&B<1>", "C"}, placemarks.Select(Function(p) p.Element(ns + "name").Value))
+        Assert.Equal("2,45 2.5,45 2.5,44.5 2,45", placemarks(0).Descendants(ns + "coordinates").Single().Value)
+        Assert.Equal("2.1,44.9 2.2,44.9 2.2,44.8 2.1,44.9", placemarks(1).Descendants(ns + "coordinates").Single().Value)
+        Dim route = XDocument.Load(Path.Combine(dossier, "KML", "ROUTES_L.kml")).Descendants(ns + "LineString").Single()
+        Assert.Equal("2,45 3,44", route.Element(ns + "coordinates").Value)
+    End Sub
+End Class
