@@ -629,4 +629,14 @@ Partial Public Class Form1
 
     End Sub
 
+    ''' <summary>
+    ''' Saves the digitisation, then copies it to the backup beside it (T0183), which Button9 refuses
+    ''' to open under that name.
+    ''' </summary>
+    Private Sub Button52_Click(sender As Object, e As EventArgs) Handles Button52.Click
+        Enregistrer.EnregistrerDigitalisation()
+        Initialiser.Sauvegarde = System.IO.Path.GetDirectoryName(Initialiser.FichierAIDigit) & RechercheResource("T0183")
+        System.IO.File.Copy(Initialiser.FichierAIDigit, Initialiser.Sauvegarde, True)
+    End Sub
+
 End Class

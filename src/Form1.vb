@@ -368,6 +368,8 @@ Partial Public Class Form1
         ' The bitmap is built from NomFichierBitmap, which OuvrirFichierBitmap receives as its
         ' first argument.
         ImageBitmap = New Bitmap(NomFichierBitmap)
+        ' The digitisation is saved beside its image, under the image's name.
+        FichierAIDigit = Path.ChangeExtension(NomFichierBitmap, ".ai")
         ' The zoom factor returns to 1 for every newly opened image, before it is first displayed.
         FacteurGrossissement = 1
         AfficherBitmap(True)

@@ -160,12 +160,95 @@ Module LireAI
     End Function
 
 
+    ''' <summary>
+    ''' Reads FichierAIDigit (chosen in a dialog when not set) into the layers: the %bitmap image is
+    ''' shown as Button1 does, each "%AI5_BeginLayer" opens a layer, each "x y m" an element named
+    ''' by the last "%AI3_Note:", each "x y l" adds a vertex. A .S layer is paired with the .P
+    ''' layer of the same name, as Button4 pairs it with its centroids.
+    ''' </summary>
     Public Sub LireFichierAI()
-        Throw New NotImplementedException("Saving and reopening a digitisation: the project's .AI file")
+        Dim DebutLigne As Integer = 1, FinLigne As Integer
+        Dim Ligne As String, IdenEnCours As String = ""
+        Dim kPos As Long, PosEspaces() As Integer
+        Dim X, Y As Double
+        If FichierAIDigit = "" Then FichierAIDigit = NommerFichierIllustrationEntree()
+        Dim ChaineFichier As String = File.ReadAllText(FichierAIDigit)
+        InitialiserMinMaxTousCalques()
+        nCalques = 0
+        ReDim TabCalques(-1)
+        ReDim TabCalquesCheck(-1)
+        ReDim TabCalquesCouleur(-1)
+        Do
+            Ligne = LireLigneAI(DebutLigne, FinLigne, ChaineFichier)
+            If Ligne = "%%EOF" Then Exit Do
+            RechercheEspaces(Ligne, kPos, PosEspaces)
+            If Left(Ligne, 8) = "%bitmap:" Then
+                NomFichierBitmap = Mid(Ligne, 9)
+                ImageBitmap = New Bitmap(NomFichierBitmap)
+                YaBitmap = True
+                FacteurGrossissement = 1
+                AfficherBitmap(True)
+            ElseIf Ligne = "%AI5_BeginLayer" Then
+                nCalques = nCalques + 1
+                ReDim Preserve TabCalques(nCalques - 1)
+                ReDim Preserve TabCalquesCheck(nCalques - 1)
+                ReDim Preserve TabCalquesCouleur(nCalques - 1)
+                TabCalquesCheck(nCalques - 1) = True
+                TabCalquesCouleur(nCalques - 1) = GestionCalques.FN_ChoixCouleurCalque()
+            ElseIf Left(Ligne, 1) = "(" And Right(Ligne, 4) = ") Ln" Then
+                TabCalques(nCalques - 1).NomCalque = Mid(Ligne, 2, Len(Ligne) - 5)
+            ElseIf Left(Ligne, 10) = "%AI3_Note:" Then
+                IdenEnCours = Mid(Ligne, 11)
+            ElseIf kPos = 2 And (Right(Ligne, 2) = " m" Or Right(Ligne, 2) = " l") Then
+                MinMaxTousCalques(Left(Ligne, PosEspaces(1) - 1), Mid(Ligne, PosEspaces(1) + 1, PosEspaces(2) - PosEspaces(1) - 1), X, Y)
+                With TabCalques(nCalques - 1)
+                    If Right(Ligne, 1) = "m" Then
+                        .nPolygones = .nPolygones + 1
+                        ReDim Preserve .FondPolygone(.nPolygones)
+                        .FondPolygone(.nPolygones).Iden = IdenEnCours
+                    End If
+                    With .FondPolygone(.nPolygones)
+                        .nPointsPoly = .nPointsPoly + 1
+                        ReDim Preserve .Coord(.nPointsPoly)
+                        .Coord(.nPointsPoly) = New PointF(X, Y)
+                    End With
+                End With
+            End If
+        Loop
+        ' ListBox1 first: CheckedListBox2's ItemCheck handler reads it at the same index.
+        For k As Long = 0 To nCalques - 1
+            Fform1.ListBox1.Items.Add(TabCalques(k).NomCalque)
+            Fform1.CheckedListBox2.Items.Add(TabCalques(k).NomCalque)
+            Fform1.CheckedListBox2.SetItemChecked(k, True)
+        Next
+        For k As Long = 0 To nCalques - 1
+            Dim NomCalque As String = TabCalques(k).NomCalque
+            Dim kAssocie As Long = FN_NumCalqueAssocie(Left(NomCalque, Len(NomCalque) - 2) & ".P")
+            If FN_TypeCalqueSelectionne(k) = ".S" And kAssocie >= 0 Then
+                TabCalques(k).NomCalqueAssocie = TabCalques(kAssocie).NomCalque
+                TabCalques(kAssocie).NomCalqueAssocie = NomCalque
+            End If
+        Next
+        NettoyerTousPolygones()
     End Sub
 
+    ''' <summary>
+    ''' Drops the repeated consecutive vertices of polygon k of CalqueEnCours and, on a .S layer, the
+    ''' last vertex when it repeats the first. nPointsPoly and the bound of Coord follow.
+    ''' </summary>
     Private Sub NettoyerPolygone(k As Long)
-        Throw New NotImplementedException("Saving and reopening a digitisation: the project's .AI file")
+        Dim n As Long = 1
+        With CalqueEnCours.FondPolygone(k)
+            For i As Long = 2 To .nPointsPoly
+                If .Coord(i) <> .Coord(n) Then
+                    n = n + 1
+                    .Coord(n) = .Coord(i)
+                End If
+            Next
+            If FN_TypeCalqueParNom(CalqueEnCours.NomCalque) = ".S" And n > 1 AndAlso .Coord(n) = .Coord(1) Then n = n - 1
+            .nPointsPoly = n
+            ReDim Preserve .Coord(n)
+        End With
     End Sub
 
 End Module
