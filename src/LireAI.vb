@@ -25,9 +25,10 @@ Module LireAI
             NomFichierIllustrationEntree = fich.FileName
             NommerFichierIllustrationEntree = NomFichierIllustrationEntree
             ' The backup path is the chosen file's folder plus the T0183 text. The chosen file is
-            ' refused when it matches that path exactly.
+            ' refused when it is that path, whichever separator each uses (T0183 begins with "\",
+            ' the folder given under Mono has "/").
             Sauvegarde = System.IO.Path.GetDirectoryName(NomFichierIllustrationEntree) & snomfich2
-            If NomFichierIllustrationEntree = Sauvegarde Then
+            If Replace(NomFichierIllustrationEntree, "\", "/") = Replace(Sauvegarde, "\", "/") Then
                 MsgBox(NomFichierIllustrationEntree & vbNewLine _
                     & "est un fichier de sauvegarde !" & vbNewLine & vbNewLine _
                    & "Pour utiliser ce fichier, copiez-le " & vbNewLine _

@@ -96,6 +96,9 @@ Public Class FichierAI
 
     <Fact>
     Public Sub SauvegarderCopieEcritLaCopieDeSauvegardeAcoteDuFichier()
+        ' LireTraduction fits the array to the texts and cannot run twice on it: it is emptied
+        ' before and after, for the other tests that read the texts.
+        ReDim ResourceTraduction(10000)
         LireTraduction()
         TabCalques = {Couche("Puits.P", Element("P1", False, New PointF(2, 3)))}
         Fform1.ListBox1.Items.Add("Puits.P")
@@ -103,6 +106,8 @@ Public Class FichierAI
         GetType(Form1).GetMethod("Button52_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Fform1, {Nothing, EventArgs.Empty})
 
         Dim copie As String = Path.Combine(Dossier, Mid(RechercheResource("T0183"), 2))
+        ReDim ResourceTraduction(10000)
+        nRessource = 0
         Assert.Equal(File.ReadAllText(FichierAIDigit), File.ReadAllText(copie))
         Assert.Contains("Puits.P", File.ReadAllText(copie))
     End Sub
