@@ -365,12 +365,9 @@ ErreurColler:
         Label7.Show()
         LinkLabel1.LinkColor = Color.Purple
         Dim url As String = "http://www.google.com/maps/"
-        Dim p As New Process
-        ' .NET Core and later default UseShellExecute to False, and a URL can only be opened
-        ' through the shell.
-        p.StartInfo.UseShellExecute = True
-        p.StartInfo.FileName = url
-        p.Start()
+        ' Explorer opens the URL in the default browser, as in Splash; Mono's shell execute
+        ' cannot open a URL by itself.
+        Shell("explorer.exe """ & url & """", AppWinStyle.MaximizedFocus)
         ' Remembered so that the next Load hides the link and shows the hint instead.
         YaGoogleMaps = True
         Application.DoEvents()
