@@ -145,6 +145,38 @@ Partial Public Class Form1
         System.Windows.Forms.Application.DoEvents
     End Sub
 
+    ''' <summary>
+    ''' "Valider" of the import panel: the file of the format checked in GroupBox26 is asked, put in
+    ''' its importer's global, and imported.
+    ''' </summary>
+    Private Sub Button65_Click(sender As Object, e As EventArgs) Handles Button65.Click
+        WindowState = FormWindowState.Maximized
+        PanelBoutons.Show()
+        GroupBox7.Hide()
+        Application.DoEvents()
+        Dim Fichier As String = NommerFichierImporter()
+        If RadioButton32.Checked Then
+            FichierSHP = Fichier
+            ImporterFichierSHP()
+        ElseIf RadioButton20.Checked Then
+            FichierMIF = Fichier
+            ImporterFichierMIF()
+        ElseIf RadioButton21.Checked Then
+            FichierSAS = Fichier
+            ImporterFichierSAS()
+        ElseIf RadioButton16.Checked Then
+            ImporterFichierAI(Fichier)
+        ElseIf RadioButton13.Checked Then
+            FichierGPKG = Fichier
+            ConvertirGPKG2SHP()
+        ElseIf RadioButton14.Checked Then
+            FichierGEOJSON = Fichier
+            ConvertirGEOJSON2SHP()
+        End If
+        Panel1.Show()
+        Panel1.Refresh()
+    End Sub
+
     Private Sub Button55_Click(sender As Object, e As EventArgs) Handles Button55.Click
         ReInitialiserVarBoutons()
         ExporterSHP2GEOJSON()

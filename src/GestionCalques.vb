@@ -860,7 +860,8 @@ CreerCalqueCentroidesFin:
 
     ''' <summary>
     ''' Returns the full path of the chosen file. The checked radio button sets the title and
-    ''' filter. OKFichierSHP is set only for SHP and GPKG and keeps its previous value otherwise.
+    ''' filter. OKFichierSHP, OKFichierGPKG and OKFichierGEOJSON are set only for their own format
+    ''' and keep their previous value otherwise.
     ''' </summary>
     Public Function NommerFichierImporter() As String
         ' choix du format de fichier à importer et l'IHM associée
@@ -892,10 +893,15 @@ CreerCalqueCentroidesFin:
             Dialog1.Title = RechercheResource("T0257") & " (.SHP)"
             Dialog1.Filter = "SHP (*.shp)|*.shp"
         ElseIf Fform1.RadioButton13.Checked = True Then
-            OKFichierSHP = "GPKG"
+            OKFichierGPKG = "GPKG"
             Dialog1.FileName = ""
             Dialog1.Title = RechercheResource("T0439") & " (.GPKG)"
             Dialog1.Filter = "GPKG (*.gpkg)|*.gpkg"
+        ElseIf Fform1.RadioButton14.Checked = True Then
+            OKFichierGEOJSON = "GEOJSON"
+            Dialog1.FileName = ""
+            Dialog1.Title = RechercheResource("T0550") & " (.GEOJSON)"
+            Dialog1.Filter = "GeoJSON (*.geojson)|*.geojson"
         End If
 
         ' Cancelling shows a message, and End stops the whole application, so the function never

@@ -175,8 +175,7 @@ Module ImporterAI
         'variable d'enregistrement
         Dim z As String
         Dim Xp4c As Double, Yp4c As Double, cX As Double, cY As Double
-        Dim X0 As Double, Y0 As Double, CentreX As Double, CentreY As Double
-        Dim KchoixProj As Long
+        Dim X0 As Double, Y0 As Double
         Dim LigneAI As String
         Dim Resultat As String
 
@@ -264,6 +263,91 @@ Module ImporterAI
         CentreXAI = XminAI + LongueurAI / 2
         CentreYAI = YminAI + HauteurAI / 2
 
+        z = ChoisirProjection(CentreXAI, CentreYAI, X0, Y0)
+
+        ' The second pass rebuilds the whole file text from scratch. Blank lines are not carried
+        ' into the result.
+        NumLigneAIEnCours = 1 : NumLigneAIFin = 0 : Resultat = ""
+        LongueurLigne = Len(FondCarteAI)
+
+        'calcul et remplacement des vraies coordonnées AI
+        Do While NumLigneAIFin <= LongueurLigne
+            LigneAI = LireLigneAI(NumLigneAIEnCours, NumLigneAIFin, FondCarteAI)
+
+            If LigneAI = "" Then
+                'on passe à la ligne suivante (négligeable) si l'élément de la ligne est un blanc provient d'un lecture du fichier trop en avance
+                Continue Do
+            End If
+            If LigneAI = "%%EOF" Then
+                'on arrete la scrutation du fichier si EOF est atteint
+                Exit Do
+            End If
+
+            Try
+                'recherche du nombre de points par la recherche d'espaces repères (entre coordonnées et :m: ou :l:,...)
+
+                CoordonneesgeometriquesAI = LigneAI.Split(" ")
+                LongueurVAI = UBound(CoordonneesgeometriquesAI) + 1    'nombre d'éléments du tableau décomposé
+
+                'if gestion: seul les séparations de type " :m: x y " ou " :l: : x y" sont concernés par le travail qui suit
+                If LongueurVAI = 3 Then
+
+                    'criblage des virgules eventuelles--------------------
+                    CoordonneesgeometriquesAI(0) = Replace(CoordonneesgeometriquesAI(0), ",", ".") 'l'ancien séparateur des décimales pouvait être la virgule
+                    CoordonneesgeometriquesAI(1) = Replace(CoordonneesgeometriquesAI(1), ",", ".") 'l'ancien séparateur des décimales pouvait être la virgule
+
+                    Select Case CoordonneesgeometriquesAI(2)
+                        Case "m", "M", "l", "L"
+
+                            'Réportage xp4 , yp4
+                            Xp4c = Val(CoordonneesgeometriquesAI(0))
+                            Yp4c = Val(CoordonneesgeometriquesAI(1))
+
+                            cX = Xp4c : cY = Yp4c
+                            ProjeterPoint(z, X0, Y0, cX, cY, Xg, Yg)
+
+
+                            'sauvegarde des données--------------------------------------------------
+                            Resultat = Resultat & Xg.ToString & " " & Yg.ToString & " " & CoordonneesgeometriquesAI(2) & vbCrLf
+                        Case Else
+                            ' Three-token lines whose last token is not a move or line operator
+                            ' are copied unchanged.
+                            Resultat = Resultat & LigneAI & vbCrLf
+                    End Select
+
+
+                Else
+                    'on passe à la séparation suivante
+                    Resultat = Resultat & LigneAI & vbCrLf
+                End If
+
+
+            Catch ex As Exception
+
+            End Try
+
+
+        Loop
+
+
+        ' The read loop stops on the end marker without copying it, so it is appended here.
+        Resultat = Resultat & "%%EOF" & vbCrLf
+        'sauvegarde effective
+        FondCarteAI = Resultat
+
+    End Sub
+
+
+    ''' <summary>
+    ''' Shows GroupBox16 with the centre (CentreXAI, CentreYAI) until Button29 sets ControleBouton7,
+    ''' and returns the projection chosen in ComboBox2 (Sans, Gnomonique, Mercator) with
+    ''' its centre X0, Y0 in radians.
+    ''' </summary>
+    Private Function ChoisirProjection(CentreXAI As Double, CentreYAI As Double, ByRef X0 As Double, ByRef Y0 As Double) As String
+        Dim z As String
+        Dim KchoixProj As Long
+        Dim CentreX As Double, CentreY As Double
+
         X0 = CentreXAI : CentreX = X0
         Y0 = CentreYAI : CentreY = Y0
 
@@ -339,95 +423,116 @@ Module ImporterAI
         ' gnomonic case reads X0 and Y0.
         X0 /= 57.295779
         Y0 /= 57.295779
+        Return z
+    End Function
 
-        ' The second pass rebuilds the whole file text from scratch. Blank lines are not carried
-        ' into the result.
-        NumLigneAIEnCours = 1 : NumLigneAIFin = 0 : Resultat = ""
-        LongueurLigne = Len(FondCarteAI)
-
-        'calcul et remplacement des vraies coordonnées AI
-        Do While NumLigneAIFin <= LongueurLigne
-            LigneAI = LireLigneAI(NumLigneAIEnCours, NumLigneAIFin, FondCarteAI)
-
-            If LigneAI = "" Then
-                'on passe à la ligne suivante (négligeable) si l'élément de la ligne est un blanc provient d'un lecture du fichier trop en avance
-                Continue Do
-            End If
-            If LigneAI = "%%EOF" Then
-                'on arrete la scrutation du fichier si EOF est atteint
-                Exit Do
-            End If
-
-            Try
-                'recherche du nombre de points par la recherche d'espaces repères (entre coordonnées et :m: ou :l:,...)
-
-                CoordonneesgeometriquesAI = LigneAI.Split(" ")
-                LongueurVAI = UBound(CoordonneesgeometriquesAI) + 1    'nombre d'éléments du tableau décomposé
-
-                'if gestion: seul les séparations de type " :m: x y " ou " :l: : x y" sont concernés par le travail qui suit
-                If LongueurVAI = 3 Then
-
-                    'criblage des virgules eventuelles--------------------
-                    CoordonneesgeometriquesAI(0) = Replace(CoordonneesgeometriquesAI(0), ",", ".") 'l'ancien séparateur des décimales pouvait être la virgule
-                    CoordonneesgeometriquesAI(1) = Replace(CoordonneesgeometriquesAI(1), ",", ".") 'l'ancien séparateur des décimales pouvait être la virgule
-
-                    Select Case CoordonneesgeometriquesAI(2)
-                        Case "m", "M", "l", "L"
-
-                            'Réportage xp4 , yp4
-                            Xp4c = Val(CoordonneesgeometriquesAI(0))
-                            Yp4c = Val(CoordonneesgeometriquesAI(1))
-
-                            cX = Xp4c : cY = Yp4c
-                            If z = "Gnomonique" Then
-                                ' Only the gnomonic case converts points to radians. Mercator
-                                ' receives the raw values.
-                                cX /= 57.295779 : cY /= 57.295779
-                            End If
-                            Select Case z
-                                Case "Sans"
-                                    Xg = cX : Yg = cY
-                                Case "Gnomonique"
-                                    ' Y is passed before X, both for the point and for the centre.
-                                    ProjectionGnomonique(cY, cX, Y0, X0, Yg, Xg)
-                                Case "Mercator"
-                                    Xg = MERCATOR_merc_x(cX)
-                                    Yg = MERCATOR_merc_y(cY)
-                            End Select
-
-
-                            'sauvegarde des données--------------------------------------------------
-                            Resultat = Resultat & Xg.ToString & " " & Yg.ToString & " " & CoordonneesgeometriquesAI(2) & vbCrLf
-                        Case Else
-                            ' Three-token lines whose last token is not a move or line operator
-                            ' are copied unchanged.
-                            Resultat = Resultat & LigneAI & vbCrLf
-                    End Select
-
-
-                Else
-                    'on passe à la séparation suivante
-                    Resultat = Resultat & LigneAI & vbCrLf
-                End If
-
-
-            Catch ex As Exception
-
-            End Try
-
-
-        Loop
-
-
-        ' The read loop stops on the end marker without copying it, so it is appended here.
-        Resultat = Resultat & "%%EOF" & vbCrLf
-        'sauvegarde effective
-        FondCarteAI = Resultat
-
+    ''' <summary>
+    ''' Projects the point (cX, cY) to (Xg, Yg) by the projection z of ChoisirProjection, which takes
+    ''' degrees for the gnomonic and Mercator ones.
+    ''' </summary>
+    Private Sub ProjeterPoint(z As String, X0 As Double, Y0 As Double, cX As Double, cY As Double, ByRef Xg As Double, ByRef Yg As Double)
+        If z = "Gnomonique" Then
+            ' Only the gnomonic case converts points to radians. Mercator
+            ' receives the raw values.
+            cX /= 57.295779 : cY /= 57.295779
+        End If
+        Select Case z
+            Case "Sans"
+                Xg = cX : Yg = cY
+            Case "Gnomonique"
+                ' Y is passed before X, both for the point and for the centre.
+                ProjectionGnomonique(cY, cX, Y0, X0, Yg, Xg)
+            Case "Mercator"
+                Xg = MERCATOR_merc_x(cX)
+                Yg = MERCATOR_merc_y(cY)
+        End Select
     End Sub
 
-
+    ''' <summary>
+    ''' What ProjeterAI does, on layers 1 to count in memory: the centre of XminTousCalques …
+    ''' YmaxTousCalques is offered in GroupBox16, every vertex is projected, and the bounds are taken
+    ''' again on the projected vertices.
+    ''' </summary>
     Public Sub Projeter(count As Integer, layers() As Calque)
-        Throw New NotImplementedException("Importing shapefile, MapInfo, text, Illustrator, GeoPackage and GeoJSON files")
+        Dim X0 As Double, Y0 As Double, Xg As Double, Yg As Double
+        Dim z As String = ChoisirProjection((XminTousCalques + XmaxTousCalques) / 2, (YminTousCalques + YmaxTousCalques) / 2, X0, Y0)
+
+        InitialiserMinMaxTousCalques()
+        For k As Long = 1 To count
+            For p As Long = 1 To layers(k).nPolygones
+                With layers(k).FondPolygone(p)
+                    For i As Long = 1 To .nPointsPoly
+                        ProjeterPoint(z, X0, Y0, .Coord(i).X, .Coord(i).Y, Xg, Yg)
+                        .Coord(i) = New PointF(Xg, Yg)
+                        ElargirMinMaxTousCalques(.Coord(i))
+                    Next
+                End With
+            Next
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Imports the Illustrator file Fichier: a version that AInumeroVersion rejects ends Lanlero
+    ''' with the messages of AlerteIllustZeroCalque; the drawing is projected by ProjeterAI, then
+    ''' each "%AI5_BeginLayer" opens a layer named by its "(name) Ln" line, each "x y m" an element
+    ''' named by the last "%AI3_Note:", each "x y l" adds a vertex. A layer whose name does not end
+    ''' in .P, .L or .S gets the type chosen in GroupBox11; CreerFichierLanleroApresImportation then
+    ''' asks the scale in GroupBox9 and brings the layers in.
+    ''' </summary>
+    Public Sub ImporterFichierAI(Fichier As String)
+        Dim FondCarteAI As String = File.ReadAllText(Fichier, System.Text.Encoding.Default)
+        ' LireLigneAI needs CRLF after every line, whatever the system that wrote the file.
+        FondCarteAI = Replace(Replace(Replace(FondCarteAI, vbCrLf, vbLf), vbCr, vbLf), vbLf, vbCrLf)
+        If Not AInumeroVersion(FondCarteAI) Then AlerteIllustZeroCalque()
+        ProjeterAI(FondCarteAI)
+
+        InitialiserMinMaxTousCalques()
+        Dim Calques() As Calque
+        Dim NumCalquesAI As Integer = 0
+        Dim Iden As String = ""
+        Dim Ligne As String, kPos As Long, PosEspaces() As Integer
+        Dim X, Y As Double
+        Dim NumLigneAIEnCours As Integer = 1, NumLigneAIFin As Integer
+        Do
+            Ligne = LireLigneAI(NumLigneAIEnCours, NumLigneAIFin, FondCarteAI)
+            If Ligne = "%%EOF" Then Exit Do
+            RechercheEspaces(Ligne, kPos, PosEspaces)
+            If Ligne = "%AI5_BeginLayer" Then
+                NumCalquesAI = NumCalquesAI + 1
+                ReDim Preserve Calques(NumCalquesAI)
+            ElseIf Left(Ligne, 1) = "(" And Right(Ligne, 4) = ") Ln" And NumCalquesAI > 0 Then
+                Calques(NumCalquesAI).NomCalque = Mid(Ligne, 2, Len(Ligne) - 5)
+            ElseIf Left(Ligne, 10) = "%AI3_Note:" Then
+                Iden = Mid(Ligne, 11)
+            ElseIf kPos = 2 And NumCalquesAI > 0 And InStr(" m M l L", Right(Ligne, 2)) > 0 Then
+                MinMaxTousCalques(Left(Ligne, PosEspaces(1) - 1), Mid(Ligne, PosEspaces(1) + 1, PosEspaces(2) - PosEspaces(1) - 1), X, Y)
+                With Calques(NumCalquesAI)
+                    If UCase(Right(Ligne, 1)) = "M" Then
+                        .nPolygones = .nPolygones + 1
+                        ReDim Preserve .FondPolygone(.nPolygones)
+                        .FondPolygone(.nPolygones).Iden = Iden
+                    End If
+                    With .FondPolygone(.nPolygones)
+                        .nPointsPoly = .nPointsPoly + 1
+                        ReDim Preserve .Coord(.nPointsPoly)
+                        .Coord(.nPointsPoly) = New PointF(X, Y)
+                    End With
+                End With
+            End If
+        Loop
+
+        For k As Integer = 1 To NumCalquesAI
+            Select Case FN_TypeCalqueParNom(Calques(k).NomCalque)
+                Case ".P", ".L", ".S"
+                Case Else
+                    Fform1.Label13.Text = RechercheResource("T0147")
+                    Fform1.Label14.Text = Calques(k).NomCalque
+                    Fform1.Label15.Text = RechercheResource("T0551")
+                    AttendrePanneau(Fform1.GroupBox11)
+                    Calques(k).NomCalque = Calques(k).NomCalque & If(Fform1.RadioButton7.Checked, ".P", If(Fform1.RadioButton8.Checked, ".L", ".S"))
+            End Select
+        Next
+
+        CreerFichierLanleroApresImportation(NumCalquesAI, Calques, Path.GetDirectoryName(Fichier))
     End Sub
 End Module

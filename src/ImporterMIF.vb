@@ -78,12 +78,11 @@ Module ImporterMIF
         For Each Seek_Driver In TabFichiers
             Seek_ExpressionFichierRecherche = UCase(Path.GetExtension(Seek_Driver.name))
             If Seek_ExpressionFichierRecherche = ".MIF" Then
-                FichierMID = UCase(DossierDuFichierMif & "\" & Seek_Driver.name)
-                FichierMID = UCase(Replace(FichierMID, ".MIF", ".MID"))
+                ' The .mid beside it, named as it is read below: a missing one goes on to the
+                ' message of the missing file.
+                FichierMID = DossierDuFichierMif & "\" & Path.GetFileNameWithoutExtension(Seek_Driver.name) & ".mid"
 
-                If File.Exists(FichierMID) = True Then
-                    Dim objInfo As New System.IO.FileInfo(FichierMID)
-                    If objInfo.Length = 0 Then
+                    If File.Exists(FichierMID) = True AndAlso New FileInfo(FichierMID).Length = 0 Then
                         ' The progress box is hidden and the form repainted before the modal
                         ' message. An empty MID is skipped and not counted.
                         Fform1.GroupBox17.Hide()
@@ -146,7 +145,6 @@ Module ImporterMIF
                             End If
                         End If
                     End If
-                End If
             End If
         Next
         Fform1.GroupBox17.Hide()
@@ -403,19 +401,19 @@ Module ImporterMIF
             TabDbf(NombreDeVariablesDbf, i) = Zero & ColonneEnCours
         Next
 
-        Prefixe = Path.GetFileName(FichierMid)
+        ' FichierMid already ends in ".txt" here, so the name without it still ends in ".mid",
+        ' which is cut: roads.mid.txt gives the prefix ROADS, as the SHP reader gives.
+        Prefixe = Path.GetFileNameWithoutExtension(FichierMid)
         Dim Extension As String
-        Extension = Path.GetExtension(FichierMid)
+        Extension = Path.GetExtension(Prefixe)
         Position = InStr(1, Prefixe, Extension)
-        ' FichierMid already ends in ".txt" here, so only that extension is cut: roads.mid.txt
-        ' gives the prefix ROADS.MID.
         Prefixe = UCase(Mid(Prefixe, 1, Position - 1))
 
         NombreDeVariablesDbf = NombreDeVariablesDbf + 1
         TabDbf(NombreDeVariablesDbf, 0) = "PREFIXE/SEQUENCE"
         For i = 1 To NombreEnregistrementsDBF
             ' The prefixed value joins the prefix and the padded sequence, for example
-            ' ROADS.MID0007.
+            ' ROADS0007.
             TabDbf(NombreDeVariablesDbf, i) = Prefixe & TabDbf(NombreDeVariablesDbf - 1, i)
         Next
 
@@ -728,7 +726,80 @@ Module ImporterMIF
         End Select
     End Function
 
-    Private Sub LireMIF(LesCalques() As Calque, ByRef count As Integer, path As String)
-        Throw New NotImplementedException("Importing shapefile, MapInfo, text, Illustrator, GeoPackage and GeoJSON files")
+    ''' <summary>
+    ''' Reads the objects after the "Data" line of the MIF copy at path into a new layer count + 1:
+    ''' Point, Line, Pline (Multiple) and Region, one element per section or ring; object i is MID
+    ''' row i and takes the identifier IdenDBF(i), and None is an object without element. The words
+    ''' of the other clauses (Pen, Brush, Symbol, Smooth, Center) are passed over. The layer takes
+    ''' the type (.P, .L, .S) of its objects, of the last one when they differ.
+    ''' </summary>
+    Private Sub LireMIF(ByRef LesCalques() As Calque, ByRef count As Integer, path As String)
+
+        Dim Lecteur As New StreamReader(path, System.Text.Encoding.Default)
+        Dim Ligne As String
+        Do
+            Ligne = Lecteur.ReadLine()
+        Loop Until Ligne Is Nothing OrElse UCase(Trim(Ligne)) = "DATA"
+        Dim Mots() As String = Lecteur.ReadToEnd().Split(New Char() {" "c, vbTab, vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries)
+        Lecteur.Close()
+
+        count = count + 1
+        ReDim Preserve LesCalques(count)
+        Dim TypeCalque As String = ".P"
+        Dim NumObjet As Long = 0
+        Dim NbSections As Long
+        Dim i As Long = 0
+        Do While i < Mots.Length
+            Select Case UCase(Mots(i))
+                Case "NONE"
+                    NumObjet = NumObjet + 1
+                Case "POINT"
+                    NumObjet = NumObjet + 1
+                    TypeCalque = ".P"
+                    AjouterElementMIF(LesCalques(count), IdenDBF(NumObjet), Mots, i, 1)
+                Case "LINE"
+                    NumObjet = NumObjet + 1
+                    TypeCalque = ".L"
+                    AjouterElementMIF(LesCalques(count), IdenDBF(NumObjet), Mots, i, 2)
+                Case "PLINE", "REGION"
+                    ' "Pline n", "Pline Multiple k" then n before each section, "Region k" then n
+                    ' before each ring.
+                    NumObjet = NumObjet + 1
+                    NbSections = 1
+                    If UCase(Mots(i)) = "REGION" Then TypeCalque = ".S" : i = i + 1 : NbSections = Val(Mots(i)) Else TypeCalque = ".L"
+                    If UCase(Mots(i + 1)) = "MULTIPLE" Then i = i + 2 : NbSections = Val(Mots(i))
+                    For Section As Long = 1 To NbSections
+                        i = i + 1
+                        AjouterElementMIF(LesCalques(count), IdenDBF(NumObjet), Mots, i, Val(Mots(i)))
+                    Next
+            End Select
+            i = i + 1
+        Loop
+
+        ' The copy is "name.mif.txt": the layer is "name" and its type.
+        LesCalques(count).NomCalque = System.IO.Path.GetFileNameWithoutExtension(System.IO.Path.GetFileNameWithoutExtension(path)) & TypeCalque
+
+    End Sub
+
+    ''' <summary>
+    ''' Adds to the layer an element of n vertices, read from the n pairs of words after Mots(i);
+    ''' i is left on the last of them. The vertices widen XminTousCalques … YmaxTousCalques.
+    ''' </summary>
+    Private Sub AjouterElementMIF(ByRef LeCalque As Calque, Iden As String, Mots() As String, ByRef i As Long, n As Long)
+        Dim X, Y As Double
+        With LeCalque
+            .nPolygones = .nPolygones + 1
+            ReDim Preserve .FondPolygone(.nPolygones)
+            With .FondPolygone(.nPolygones)
+                .Iden = Iden
+                .nPointsPoly = n
+                ReDim .Coord(n)
+                For k As Long = 1 To n
+                    MinMaxTousCalques(Mots(i + 1), Mots(i + 2), X, Y)
+                    .Coord(k) = New PointF(X, Y)
+                    i = i + 2
+                Next
+            End With
+        End With
     End Sub
 End Module

@@ -179,20 +179,45 @@ Partial Module ImporterSHP
 
     End Sub
 
+    ''' <summary>
+    ''' Shows the panel until one of its buttons sets ControleBouton7, then hides it.
+    ''' </summary>
+    Public Sub AttendrePanneau(Panneau As Control)
+        Panneau.Show()
+        ControleBouton7 = 0
+        Do While ControleBouton7 = 0
+            Application.DoEvents()
+        Loop
+        Panneau.Hide()
+    End Sub
+
+    ''' <summary>
+    ''' Widens XminTousCalques … YmaxTousCalques to take in the vertex P.
+    ''' </summary>
+    Public Sub ElargirMinMaxTousCalques(P As PointF)
+        XminTousCalques = Math.Min(XminTousCalques, P.X)
+        XmaxTousCalques = Math.Max(XmaxTousCalques, P.X)
+        YminTousCalques = Math.Min(YminTousCalques, P.Y)
+        YmaxTousCalques = Math.Max(YmaxTousCalques, P.Y)
+    End Sub
+
     Public Sub CreerFichierLanleroApresImportation(NumCalquesAI As Integer, FondAI() As Calque, Repertoire As String)
 
-        ' Keeps the text after the last backslash. For example, "C:\data\roads" gives "roads".
-        ' With no backslash the whole string is kept.
+        ' Keeps the text after the last separator. For example, "C:\data\roads" gives "roads", and
+        ' so does "/data/roads" on this system. With no separator the whole string is kept.
         Dim L_path As Long = Len(Repertoire)
         Dim FichierSeul As String = ""
         For i As Long = L_path To 1 Step -1
             Dim Carac As String = Mid(Repertoire, i, 1)
-            If Carac = "\" Then Exit For
+            If Carac = "\" Or Carac = "/" Then Exit For
             FichierSeul = Carac + FichierSeul
         Next i
 
         Dim FichierBoutDePapier As String
 
+        ' The shapefiles converted from a GeoPackage or GeoJSON lie in a scratch folder, which is
+        ' deleted after the import: the digitisation goes beside the converted file.
+        If OKFichierGEOJSON = "GEOJSON" Then Repertoire = Path.GetDirectoryName(FichierGEOJSON)
         If OKFichierGPKG = "GPKG" Then
             Repertoire = Path.GetDirectoryName(FichierGPKG)
             FichierAIDigit = Repertoire + "\" + FichierSeul + "[import].AI"
@@ -201,6 +226,9 @@ Partial Module ImporterSHP
             FichierAIDigit = Repertoire + "\" + FichierSeul + "[import].AI"
             FichierBoutDePapier = Repertoire + "\" + FichierSeul + "[pseudo_scan].jpg"
         End If
+        ' The image is written and read by the drawing library, which takes the path as this
+        ' system writes it (a no-op on Windows).
+        FichierBoutDePapier = Path.GetFullPath(FichierBoutDePapier)
 
         Dim Larg As Double = XmaxTousCalques - XminTousCalques
         Dim Heuteur As Double = YmaxTousCalques - YminTousCalques
@@ -229,6 +257,14 @@ Partial Module ImporterSHP
         Else
             SqueezeMax = HauteurEcran / Heuteur
             Fform1.RadioButton5.Text = ML_Tot2 + Str(HauteurEcran) + ML0_fin + vbNewLine + ML_Exag + Str(Math.Round(SqueezeMax * 100, 0)) + " %)"
+        End If
+
+        ' An Illustrator drawing is already on a page: GroupBox9 (these labels) asks whether to keep
+        ' its size, adapt it to the screen, or multiply it by NumericUpDown1 %.
+        If Fform1.RadioButton16.Checked Then
+            AttendrePanneau(Fform1.GroupBox9)
+            If Fform1.RadioButton4.Checked Then SqueezeMax = 1
+            If Fform1.RadioButton6.Checked Then SqueezeMax = Fform1.NumericUpDown1.Value / 100
         End If
 
         ' The extra 30 pixels is a 15-pixel margin on each side, matching the +15 added to every
@@ -552,8 +588,49 @@ Partial Module ImporterSHP
 
     End Sub
 
+    ''' <summary>
+    ''' Reads the content of one record at the reader's position into layer NumCalquesAI: nothing for
+    ''' a null shape, one element for a point, one element per part for a polyline or a polygon (their
+    ''' Z and M values follow the points and are not read). Every element takes the identifier
+    ''' PreDbfRecord, and its vertices widen XminTousCalques … YmaxTousCalques.
+    ''' </summary>
     Private Sub LireElementSHP(reader As BinaryReader, ShapeType As Long, ByRef CalquePoints0 As Long, PreDbfRecord As String, NumCalquesAI As Integer, FondAI() As Calque)
-        Throw New NotImplementedException("Importing shapefile, MapInfo, text, Illustrator, GeoPackage and GeoJSON files")
+
+        ' A record of any layer may be a null shape (type 0), which holds nothing more.
+        If reader.ReadInt32() = 0 Then Exit Sub
+
+        Dim NbParties As Integer = 1
+        Dim NbPoints As Integer = 1
+        Dim Parties() As Integer = {0}
+        If ShapeType <> 1 Then
+            ' The bounding box (4 doubles), the part and point counts, then where each part starts.
+            reader.ReadBytes(32)
+            NbParties = reader.ReadInt32()
+            NbPoints = reader.ReadInt32()
+            ReDim Parties(NbParties - 1)
+            For i As Integer = 0 To NbParties - 1
+                Parties(i) = reader.ReadInt32()
+            Next
+        End If
+
+        For Partie As Integer = 0 To NbParties - 1
+            Dim Fin As Integer = If(Partie < NbParties - 1, Parties(Partie + 1), NbPoints)
+            CalquePoints0 = CalquePoints0 + 1
+            With FondAI(NumCalquesAI)
+                ' The table starts with nUnitesEnCoursMax elements and grows by as many again.
+                If CalquePoints0 > UBound(.FondPolygone) Then ReDim Preserve .FondPolygone(CalquePoints0 + nUnitesEnCoursMax)
+                With .FondPolygone(CalquePoints0)
+                    .Iden = PreDbfRecord
+                    .nPointsPoly = Fin - Parties(Partie)
+                    ReDim .Coord(.nPointsPoly)
+                    For i As Long = 1 To .nPointsPoly
+                        .Coord(i) = New PointF(reader.ReadDouble(), reader.ReadDouble())
+                        ElargirMinMaxTousCalques(.Coord(i))
+                    Next
+                End With
+            End With
+        Next
+
     End Sub
 
 End Module

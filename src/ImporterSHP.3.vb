@@ -99,7 +99,7 @@ Partial Module ImporterSHP
         Dim sinphi As Double = Math.Sin(phi)
         Dim con As Double = eccent * sinphi
         Dim com As Double = 0.5 * eccent
-        con = (1.0 - con / 1.0 + con) ^ com
+        con = ((1.0 - con) / (1.0 + con)) ^ com
 
         ' Returns as a negative to keep with system
         Return (-((r_major * Math.Log(Math.Tan(0.5 * (Math.PI / 2 - phi)) / con))))

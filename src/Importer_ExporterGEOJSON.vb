@@ -44,7 +44,7 @@ Module Importer_ExporterGEOJSON
               ' The output path comes before the source path, and both are quoted so that paths
               ' with spaces stay whole.
               Dim ParamConv As String = " -f ""ESRI Shapefile"" """ & FichierGEOJSON2SHP & """ """ & FichierGEOJSON & """"
-              .StartInfo.FileName = Application.StartupPath & "ogr2ogr\ogr2ogr.exe"
+              .StartInfo.FileName = Application.StartupPath & "\ogr2ogr\ogr2ogr.exe"
               .StartInfo.UseShellExecute = False
               .StartInfo.CreateNoWindow = True
               .StartInfo.Arguments = ParamConv
@@ -66,16 +66,16 @@ Module Importer_ExporterGEOJSON
 
       Catch Erreur As Exception
         ' An error on one file is reported and the loop moves on to the next file.
-        MsgBox(Erreur.Message & vbNewLine & vbNewLine & RechercheResource("T0467"), MsgBoxStyle.Critical, "Eclats")
+        MsgBox(Erreur.Message & vbNewLine & vbNewLine & RechercheResource("T0467"), MsgBoxStyle.Critical, "Lanlero")
       End Try
 
     Next
 
     If CompteRenduCA = 0 Then
-      MsgBox(RechercheResource("T0466") & vbNewLine & vbNewLine & RechercheResource("T0461") & vbNewLine & vbNewLine & RechercheResource("T0462") & vbNewLine & vbNewLine & RechercheResource("T0463"), MsgBoxStyle.Exclamation, "Eclats")
+      MsgBox(RechercheResource("T0466") & vbNewLine & vbNewLine & RechercheResource("T0461") & vbNewLine & vbNewLine & RechercheResource("T0462") & vbNewLine & vbNewLine & RechercheResource("T0463"), MsgBoxStyle.Exclamation, "Lanlero")
     Else
       MsgBox(RechercheResource("T0464") & vbNewLine & vbNewLine & RechercheResource("T0465") & CompteRenduCA.ToString & _
-             vbNewLine & ListeCompteRendu, MsgBoxStyle.Information, "Eclats")
+             vbNewLine & ListeCompteRendu, MsgBoxStyle.Information, "Lanlero")
     End If
 
     ' Only the first .shp found is imported; enumeration order decides which one.

@@ -38,7 +38,7 @@ Module Importer_ExporterGPKG
                 ' ogr2ogr takes the destination before the source. Each path is quoted so that
                 ' spaces survive, e.g. -f "ESRI Shapefile" "...\GPKG2SHP" "...\map.gpkg".
                 chaineparam = " -f " & Chr(34) & "ESRI Shapefile" & Chr(34) & " " & Chr(34) & Dossiersortie & Chr(34) & " " & Chr(34) & FichierGPKG & Chr(34)
-                .StartInfo.FileName = Application.StartupPath() & "ogr2ogr\ogr2ogr.exe"
+                .StartInfo.FileName = Application.StartupPath() & "\ogr2ogr\ogr2ogr.exe"
                 .StartInfo.UseShellExecute = False
                 .StartInfo.CreateNoWindow = True
                 .StartInfo.Arguments = chaineparam
@@ -146,7 +146,7 @@ Module Importer_ExporterGPKG
                 ' With a folder as the source, one run writes every shapefile in it as a layer of
                 ' the single GeoPackage.
                 ValeurCommand = " -f " & Chr(34) & "GPKG" & Chr(34) & " " & Chr(34) & FichierGPKG & Chr(34) & " " & Chr(34) & Dossierentree & Chr(34)
-                .StartInfo.FileName = Application.StartupPath() & "ogr2ogr\ogr2ogr.exe"
+                .StartInfo.FileName = Application.StartupPath() & "\ogr2ogr\ogr2ogr.exe"
                 .StartInfo.UseShellExecute = False
                 .StartInfo.CreateNoWindow = True
                 .StartInfo.Arguments = ValeurCommand
@@ -264,7 +264,7 @@ Module Importer_ExporterGPKG
                     Try
                         With monprocess2
                             ValeurCommand = " -f " & Chr(34) & "GEOJSON" & Chr(34) & " " & Chr(34) & ValeurDossierSortie & Chr(34) & " " & Chr(34) & ValeurFichier_dest & Chr(34)
-                            .StartInfo.FileName = Application.StartupPath() & "ogr2ogr\ogr2ogr.exe"
+                            .StartInfo.FileName = Application.StartupPath() & "\ogr2ogr\ogr2ogr.exe"
                             .StartInfo.UseShellExecute = False
                             .StartInfo.CreateNoWindow = True
                             .StartInfo.Arguments = ValeurCommand
