@@ -491,7 +491,6 @@ Module ImporterAI
         Dim NumCalquesAI As Integer = 0
         Dim Iden As String = ""
         Dim Ligne As String, kPos As Long, PosEspaces() As Integer
-        Dim X, Y As Double
         Dim NumLigneAIEnCours As Integer = 1, NumLigneAIFin As Integer
         Do
             Ligne = LireLigneAI(NumLigneAIEnCours, NumLigneAIFin, FondCarteAI)
@@ -505,19 +504,7 @@ Module ImporterAI
             ElseIf Left(Ligne, 10) = "%AI3_Note:" Then
                 Iden = Mid(Ligne, 11)
             ElseIf kPos = 2 And NumCalquesAI > 0 And InStr(" m M l L", Right(Ligne, 2)) > 0 Then
-                MinMaxTousCalques(Left(Ligne, PosEspaces(1) - 1), Mid(Ligne, PosEspaces(1) + 1, PosEspaces(2) - PosEspaces(1) - 1), X, Y)
-                With Calques(NumCalquesAI)
-                    If UCase(Right(Ligne, 1)) = "M" Then
-                        .nPolygones = .nPolygones + 1
-                        ReDim Preserve .FondPolygone(.nPolygones)
-                        .FondPolygone(.nPolygones).Iden = Iden
-                    End If
-                    With .FondPolygone(.nPolygones)
-                        .nPointsPoly = .nPointsPoly + 1
-                        ReDim Preserve .Coord(.nPointsPoly)
-                        .Coord(.nPointsPoly) = New PointF(X, Y)
-                    End With
-                End With
+                LireSommetAI(Calques(NumCalquesAI), Ligne, PosEspaces, Iden)
             End If
         Loop
 

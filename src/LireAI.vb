@@ -171,7 +171,6 @@ Module LireAI
         Dim DebutLigne As Integer = 1, FinLigne As Integer
         Dim Ligne As String, IdenEnCours As String = ""
         Dim kPos As Long, PosEspaces() As Integer
-        Dim X, Y As Double
         If FichierAIDigit = "" Then FichierAIDigit = NommerFichierIllustrationEntree()
         Dim ChaineFichier As String = File.ReadAllText(FichierAIDigit)
         InitialiserMinMaxTousCalques()
@@ -201,19 +200,7 @@ Module LireAI
             ElseIf Left(Ligne, 10) = "%AI3_Note:" Then
                 IdenEnCours = Mid(Ligne, 11)
             ElseIf kPos = 2 And (Right(Ligne, 2) = " m" Or Right(Ligne, 2) = " l") Then
-                MinMaxTousCalques(Left(Ligne, PosEspaces(1) - 1), Mid(Ligne, PosEspaces(1) + 1, PosEspaces(2) - PosEspaces(1) - 1), X, Y)
-                With TabCalques(nCalques - 1)
-                    If Right(Ligne, 1) = "m" Then
-                        .nPolygones = .nPolygones + 1
-                        ReDim Preserve .FondPolygone(.nPolygones)
-                        .FondPolygone(.nPolygones).Iden = IdenEnCours
-                    End If
-                    With .FondPolygone(.nPolygones)
-                        .nPointsPoly = .nPointsPoly + 1
-                        ReDim Preserve .Coord(.nPointsPoly)
-                        .Coord(.nPointsPoly) = New PointF(X, Y)
-                    End With
-                End With
+                LireSommetAI(TabCalques(nCalques - 1), Ligne, PosEspaces, IdenEnCours)
             End If
         Loop
         ' ListBox1 first: CheckedListBox2's ItemCheck handler reads it at the same index.
@@ -231,6 +218,28 @@ Module LireAI
             End If
         Next
         NettoyerTousPolygones()
+    End Sub
+
+    ''' <summary>
+    ''' Adds the vertex of the line "x y m" or "x y l" (PosEspaces: its two spaces) to the layer, and
+    ''' widens XminTousCalques … YmaxTousCalques: "m" opens a new element named Iden, "l" goes on
+    ''' with the last one.
+    ''' </summary>
+    Public Sub LireSommetAI(ByRef LeCalque As Calque, Ligne As String, PosEspaces() As Integer, Iden As String)
+        Dim X, Y As Double
+        MinMaxTousCalques(Left(Ligne, PosEspaces(1) - 1), Mid(Ligne, PosEspaces(1) + 1, PosEspaces(2) - PosEspaces(1) - 1), X, Y)
+        With LeCalque
+            If UCase(Right(Ligne, 1)) = "M" Then
+                .nPolygones = .nPolygones + 1
+                ReDim Preserve .FondPolygone(.nPolygones)
+                .FondPolygone(.nPolygones).Iden = Iden
+            End If
+            With .FondPolygone(.nPolygones)
+                .nPointsPoly = .nPointsPoly + 1
+                ReDim Preserve .Coord(.nPointsPoly)
+                .Coord(.nPointsPoly) = New PointF(X, Y)
+            End With
+        End With
     End Sub
 
     ''' <summary>
