@@ -80,7 +80,7 @@ Public Class Importer
     End Sub
 
     <Fact>
-    Public Sub UnGeoPackageArriveBesideLuiParOgr2ogr()
+    Public Sub UnGeoPackageArriveACoteDeLuiParOgr2ogr()
         Dim gpkg As String = Path.Combine(Dossier, "gpkg", "carte.gpkg")
         Directory.CreateDirectory(Path.GetDirectoryName(gpkg))
         Ogr2ogr("-f GPKG """ & gpkg & """ """ & Fichier("zones.geojson", Zones) & """ -nln zones")
