@@ -1,6 +1,5 @@
-' Stand-in for the desktop's opener, a host program: Windows' explorer.exe, and the xdg-open that
-' Mono's shell execute calls (stubs/bin/xdg-open runs this program). It opens nothing: it prints
-' what it was asked to open.
+' Stand-in for the desktop's opener, a host program: Windows' explorer.exe, through which Lanlero
+' opens its links. It opens nothing: it prints what it was asked to open.
 Module Explorer
     Sub Main(args As String())
         Console.WriteLine("explorer: " & String.Join(" ", args))
