@@ -527,7 +527,9 @@ Module AgregerPolys
             Dim NumVarFinale1 As Long
 
             AfficherListeVariablesIdentification(RechercheResource("T0110"), NumVarInitiale1, 1) 'choisissez la variable
-            AfficherListeVariablesIdentification(RechercheResource("T0111"), NumVarFinale1, 2) 'choisissez la variable
+            If NumVarInitiale1 > 0 Then AfficherListeVariablesIdentification(RechercheResource("T0111"), NumVarFinale1, 2) 'choisissez la variable
+            ' Annulé (Button60) : pas de regroupement.
+            If NumVarFinale1 = 0 Then StreamReaderStades.Close() : Exit Sub
             NumLignesFichierRegroupement = 0
             Do
                 text = StreamReaderStades.ReadLine()
@@ -696,6 +698,8 @@ Module AgregerPolys
         While (ControleBouton7 = 0) 'attente info
             Application.DoEvents()
         End While
+        ' Button60 (Annuler) : aucune colonne choisie.
+        If ControleBouton7 = 2 Then NumVarSelect = 0 : Exit Sub
 
 8:      NumVarSelect = Fform1.ListBox4.SelectedIndex
         NomVariableRegroupement = Fform1.ListBox4.SelectedItem

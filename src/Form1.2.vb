@@ -629,4 +629,60 @@ Partial Public Class Form1
 
     End Sub
 
+    Private Sub Button49_Click(sender As Object, e As EventArgs) Handles Button49.Click
+        ColorDialog2.ShowDialog()
+        Initialiser.PinceauNeutre = New SolidBrush(ColorDialog2.Color)
+        Initialiser.PlumeNeutre = New Pen(ColorDialog2.Color)
+        GestionAffichage.DessinerFond()
+    End Sub
+
+    ''' <summary>
+    ''' Button57 sits above the layer names: one message per layer with its number of points.
+    ''' </summary>
+    Private Sub Button57_Click(sender As Object, e As EventArgs) Handles Button57.Click
+        GestionCalques.AfficherNombreElementsCalques()
+    End Sub
+
+    ''' <summary>
+    ''' Button59 sits above the check boxes: it checks them all, for instance after a
+    ''' generalisation has unchecked every layer but the new one.
+    ''' </summary>
+    Private Sub Button59_Click(sender As Object, e As EventArgs) Handles Button59.Click
+        For i As Integer = 0 To CheckedListBox2.Items.Count - 1
+            CheckedListBox2.SetItemChecked(i, True)
+        Next
+        GestionAffichage.DessinerFond()
+    End Sub
+
+    ''' <summary>
+    ''' ControleBouton7 = 2 ends the wait of AfficherListeVariablesIdentification with no column
+    ''' chosen.
+    ''' </summary>
+    Private Sub Button60_Click(sender As Object, e As EventArgs) Handles Button60.Click
+        Initialiser.ControleBouton7 = 2
+        GroupBox4.Show()
+        GroupBox5.Show()
+        GroupBox6.Show()
+        GroupBox18.Hide()
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>
+    ''' The grouping read before this panel opened is dropped with it, so the next envelope is a
+    ''' plain one.
+    ''' </summary>
+    Private Sub Button61_Click(sender As Object, e As EventArgs) Handles Button61.Click
+        Initialiser.YaRegroupement = False
+        GroupBox4.Show()
+        GroupBox5.Show()
+        GroupBox6.Show()
+        GroupBox14.Hide()
+        Application.DoEvents()
+    End Sub
+
+    Private Sub Button62_Click(sender As Object, e As EventArgs) Handles Button62.Click
+        GroupBox22.Hide()
+        Application.DoEvents()
+    End Sub
+
 End Class

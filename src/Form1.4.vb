@@ -619,4 +619,21 @@ suite:
     If YaNouveauPolygone Then DessinerFond()
   End Sub
 
+  Private Sub Button50_Click(sender As Object, e As EventArgs) Handles Button50.Click
+    Dim Document As New PrintDocument
+    AddHandler Document.PrintPage, AddressOf ImprimerDessin
+    PrintPreviewDialog1.Document = Document
+    PrintPreviewDialog1.ShowDialog()
+  End Sub
+
+  ''' <summary>
+  ''' The drawing (scan and layers, as DessinerFond left it in PictureBox1) is fitted inside the
+  ''' page margins, keeping its proportions.
+  ''' </summary>
+  Private Sub ImprimerDessin(sender As Object, e As PrintPageEventArgs)
+    Dim Dessin As Image = PictureBox1.Image
+    Dim Echelle As Double = Math.Min(e.MarginBounds.Width / Dessin.Width, e.MarginBounds.Height / Dessin.Height)
+    e.Graphics.DrawImage(Dessin, e.MarginBounds.Left, e.MarginBounds.Top, CSng(Dessin.Width * Echelle), CSng(Dessin.Height * Echelle))
+  End Sub
+
 End Class

@@ -30,6 +30,8 @@ Module Generalisation
             ' This is cleared once per run. Every polygon adds its dropped points to it, so by the
             ' time the filters below run it covers the whole layer.
             PointsSupprimesDP.Clear()
+            ' Only the first points of this run's layer are protected.
+            PointsPremiersPolygones.Clear()
 
             Dim NomCalqueInitial As String = NomCalqueAGeneraliser
             Dim NumCalqueInitial As Long = NumCalqueAGeneraliser
@@ -701,7 +703,9 @@ fin:
                             ListeDePointsPolygoneFinal.Add(TabCalques(NumCalqueInitial).FondPolygone(Pk).Coord(1))
 
 
-                            For i = 0 To ListeDePointsPolygone.Count - 1 Step 1
+                            ' Only the points between the first and the last, which are added
+                            ' whatever happens.
+                            For i = 1 To ListeDePointsPolygone.Count - 2 Step 1
                                 spoint = ListeDePointsPolygone(i)
                                 Pj = PointsSupprimesDP.IndexOf(spoint)
                                 If Pj = -1 Then ListeDePointsPolygoneFinal.Add(ListeDePointsPolygone(i))
@@ -1386,9 +1390,10 @@ fin:
 
 
                                     'enlever les points de la généralisation
-                                    For i = 1 To ListePointsPoly.Count - 1 Step 1
-                                        ' The list is 0-based and index 0 is the first point,
-                                        ' already added above, so the scan starts at 1. Only
+                                    For i = 1 To ListePointsPoly.Count - 2 Step 1
+                                        ' The list is 0-based: index 0 is the first point, added
+                                        ' above, and the last is added below, so the scan runs
+                                        ' over the points between them. Only
                                         ' coordinates in PointsSupprimesDP are dropped, so a
                                         ' related layer loses only vertices at exactly the same
                                         ' positions.

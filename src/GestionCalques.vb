@@ -504,6 +504,63 @@ CreerCalqueCentroidesFin:
         CalqueEnCours.FondPolygone(nCentroides).Iden = IdenCentroide
     End Sub
 
+    Public Function FN_PolygonArea(ByVal p As Polygone) As Double
+        ' aire du polygone (formule du lacet), en valeur absolue
+        Dim Aire As Double = 0
+        For k As Long = 1 To p.nPointsPoly
+            Aire += FN_ProduitCroise(p, k)
+        Next
+        FN_PolygonArea = Math.Abs(Aire / 2)
+    End Function
+
+    Private Function FN_ProduitCroise(ByVal p As Polygone, ByVal k As Long) As Double
+        ' produit croisé du sommet k et du suivant (le dernier sommet est suivi du premier)
+        Dim Suivant As PointF = p.Coord(k Mod p.nPointsPoly + 1)
+        FN_ProduitCroise = CDbl(p.Coord(k).X) * Suivant.Y - CDbl(Suivant.X) * p.Coord(k).Y
+    End Function
+
+    ''' <summary>
+    ''' Centre de gravité de la surface i, en coordonnées de l'image. PointHorsPolygone devient True
+    ''' quand ce centre tombe hors de la surface (surface en croissant ou en lacet).
+    ''' </summary>
+    Public Function CalculerCentroide(ByVal c As Calque, ByVal i As Long) As PointF
+        Dim Aire, Cx, Cy, f As Double
+        With c.FondPolygone(i)
+            For k As Long = 1 To .nPointsPoly
+                f = FN_ProduitCroise(c.FondPolygone(i), k)
+                Aire += f
+                Cx += (CDbl(.Coord(k).X) + .Coord(k Mod .nPointsPoly + 1).X) * f
+                Cy += (CDbl(.Coord(k).Y) + .Coord(k Mod .nPointsPoly + 1).Y) * f
+            Next
+            If Aire = 0 Then
+                ' surface nulle (un point, des sommets alignés) : moyenne des sommets
+                Cx = 0 : Cy = 0
+                For k As Long = 1 To .nPointsPoly
+                    Cx += .Coord(k).X / .nPointsPoly
+                    Cy += .Coord(k).Y / .nPointsPoly
+                Next
+                CalculerCentroide = New PointF(Cx, Cy)
+            Else
+                CalculerCentroide = New PointF(Cx / (3 * Aire), Cy / (3 * Aire))
+            End If
+        End With
+        PointHorsPolygone = Not FN_PointDansPolygone(CalculerCentroide, c.FondPolygone(i))
+    End Function
+
+    Public Function FN_PointDansPolygone(ByVal pt As PointF, ByVal p As Polygone) As Boolean
+        ' règle pair-impair : une demi-droite partant de pt vers la droite coupe le contour un
+        ' nombre impair de fois quand pt est dedans
+        Dim a, b As PointF
+        FN_PointDansPolygone = False
+        For k As Long = 1 To p.nPointsPoly
+            a = p.Coord(k)
+            b = p.Coord(k Mod p.nPointsPoly + 1)
+            If (a.Y > pt.Y) <> (b.Y > pt.Y) AndAlso pt.X < a.X + (b.X - a.X) * (pt.Y - a.Y) / (b.Y - a.Y) Then
+                FN_PointDansPolygone = Not FN_PointDansPolygone
+            End If
+        Next
+    End Function
+
     Private Function FN_NomCalqueCentroides(ByVal NomCalque As String) As String
         ' définir un nom de calque de centroïdes à partir du nom du calque 
         ' de l'utilisateur

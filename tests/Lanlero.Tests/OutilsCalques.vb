@@ -1,0 +1,118 @@
+''' <summary>
+''' Layer tools of the layer box: area and centroid of a surface, points in surfaces, the
+''' cancel of the grouping's column choice, and the generalisation's vertex counts.
+''' </summary>
+Public Class OutilsCalques
+    Private ReadOnly Dossier As String = Path.Combine(Path.GetTempPath(), "lanlero-outils-" & Guid.NewGuid().ToString("N"))
+
+    Public Sub New()
+        Preparer()
+        Directory.CreateDirectory(Dossier)
+        ImageBitmap = Nothing ' DessinerFond ne dessine rien
+    End Sub
+
+    ''' <summary>A polygon from x, y pairs.</summary>
+    Private Shared Function Element(iden As String, ParamArray xy() As Single) As Polygone
+        Dim p As New Polygone With {.Iden = iden, .nPointsPoly = xy.Length \ 2}
+        ReDim p.Coord(p.nPointsPoly)
+        For k = 1 To p.nPointsPoly
+            p.Coord(k) = New PointF(xy(2 * k - 2), xy(2 * k - 1))
+        Next
+        Return p
+    End Function
+
+    Private Shared Function Couche(nom As String, ParamArray elements() As Polygone) As Calque
+        Dim c As New Calque With {.NomCalque = nom, .nPolygones = elements.Length}
+        ReDim c.FondPolygone(elements.Length)
+        elements.CopyTo(c.FondPolygone, 1)
+        Return c
+    End Function
+
+    ''' <summary>The layers as the program holds them: arrays and both list boxes.</summary>
+    Private Shared Sub Calques(ParamArray couches() As Calque)
+        nCalques = couches.Length
+        TabCalques = couches
+        TabCalquesCheck = Enumerable.Repeat(True, couches.Length).ToArray()
+        TabCalquesCouleur = Enumerable.Repeat(Color.Black, couches.Length).ToArray()
+        Fform1.ListBox1.Items.Clear()
+        Fform1.CheckedListBox2.Items.Clear()
+        For Each c In couches
+            Fform1.ListBox1.Items.Add(c.NomCalque)
+            Fform1.CheckedListBox2.Items.Add(c.NomCalque, True)
+        Next
+    End Sub
+
+    Private Shared Sub Clic(bouton As String)
+        GetType(Form1).GetMethod(bouton & "_Click", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Fform1, {Fform1, EventArgs.Empty})
+    End Sub
+
+    <Fact>
+    Public Sub AireEtCentreDUneSurfaceQuiContientSonCentre()
+        ' anneau fermé, parcouru dans l'autre sens que le U ci-dessous
+        Dim carre As Calque = Couche("Zone.S", Element("A", 0, 0, 0, 10, 10, 10, 10, 0, 0, 0))
+        Assert.Equal(100.0, FN_PolygonArea(carre.FondPolygone(1)), 6)
+        Assert.Equal(New PointF(5, 5), CalculerCentroide(carre, 1))
+        Assert.False(PointHorsPolygone)
+    End Sub
+
+    <Fact>
+    Public Sub LeCentreDUneSurfaceEnUTombeHorsDeLaSurface()
+        Dim u As Calque = Couche("Zone.S", Element("U", 0, 0, 30, 0, 30, 30, 20, 30, 20, 10, 10, 10, 10, 30, 0, 30))
+        Assert.Equal(700.0, FN_PolygonArea(u.FondPolygone(1)), 6)
+        Dim centre As PointF = CalculerCentroide(u, 1)
+        Assert.Equal(15.0, centre.X, 4)
+        Assert.Equal(95.0 / 7.0, centre.Y, 4) ' (900 x 15 - 200 x 20) / 700, dans l'encoche
+        Assert.True(PointHorsPolygone)
+    End Sub
+
+    <Fact>
+    Public Sub PointsDansSurfacesEcritLaSurfaceDeChaquePointActif()
+        Dim inactif As Polygone = Element("v4-1", 5, 5)
+        inactif.Inactif = True
+        Calques(Couche("Communes.S", Element("A-1", 0, 0, 10, 0, 10, 10, 0, 10, 0, 0), Element("B-2", 10, 0, 20, 0, 20, 10, 10, 10)),
+                Couche("Villes.P", Element("v1-1", 5, 5), Element("v2-1", 15, 2), Element("v3-1", 25, 5), inactif),
+                Couche("Routes.L", Element("r-1", 0, 0, 20, 10)))
+        FichierAIDigit = Path.Combine(Dossier, "projet.AI")
+        Fform1.CheckBox6.Checked = True
+
+        NomCalquePolys = "" : NomcalquePoints = ""
+        Operations.ListerCalques_S_PtInPoly()
+        Assert.Equal({"Communes.S"}, Fform1.ListBox6.Items.Cast(Of String)())
+        Fform1.ListBox6.SelectedIndex = 0
+        NomCalquePolys = Fform1.ListBox6.SelectedItem
+        Operations.ListerCalques_P_PtInPoly()
+        Assert.Equal({"Villes.P"}, Fform1.ListBox6.Items.Cast(Of String)())
+        Assert.Null(Fform1.ListBox6.SelectedItem)
+        Fform1.ListBox6.SelectedIndex = 0
+        NomcalquePoints = Fform1.ListBox6.SelectedItem
+        Operations.EnregistrerPtInPoly()
+
+        Dim table As String = File.ReadAllText(Path.Combine(Dossier, RechercheResource("T0248") & ".txt"))
+        Assert.Equal("Villes.P" & vbTab & "Communes.S" & vbCrLf & "v1" & vbTab & "A" & vbCrLf & "v2" & vbTab & "B" & vbCrLf & "v3" & vbTab & vbCrLf, table)
+    End Sub
+
+    ''' <summary>
+    ''' Cancel (Button60) while the grouping waits for its first column. Were the wait not released,
+    ''' the next ticks choose a column so that the test ends, and fails.
+    ''' </summary>
+    <Fact>
+    Public Sub AnnulerLeChoixDesColonnesNeLanceAucunRegroupement()
+        FichierRegroupement = Path.Combine(Dossier, "regroupement.txt")
+        File.WriteAllText(FichierRegroupement, "Code" & vbTab & "Groupe" & vbCrLf & "A" & vbTab & "1" & vbCrLf)
+        YaRegroupement = False
+        Fform1.RadioButton19.Checked = True
+        Dim annule As Boolean = False
+        Dim minuterie As New Timer With {.Interval = 100}
+        AddHandler minuterie.Tick, Sub()
+                                       If annule Then Fform1.ListBox4.SetSelected(0, True) : ControleBouton7 = 1 : Exit Sub
+                                       annule = True
+                                       Clic("Button60")
+                                   End Sub
+        minuterie.Start()
+        AgregerPolys.LireDonneesAgregation()
+        minuterie.Stop()
+
+        Assert.True(annule)
+        Assert.False(YaRegroupement)
+    End Sub
+End Class
