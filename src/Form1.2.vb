@@ -631,8 +631,8 @@ Partial Public Class Form1
 
     Private Sub Button49_Click(sender As Object, e As EventArgs) Handles Button49.Click
         ColorDialog2.ShowDialog()
-        Initialiser.PinceauNeutre = New SolidBrush(ColorDialog2.Color)
-        Initialiser.PlumeNeutre = New Pen(ColorDialog2.Color)
+        Initialiser.PinceauNeutre.Color = ColorDialog2.Color
+        Initialiser.PlumeNeutre.Color = ColorDialog2.Color
         GestionAffichage.DessinerFond()
     End Sub
 
