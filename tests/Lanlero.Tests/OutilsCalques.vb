@@ -115,4 +115,41 @@ Public Class OutilsCalques
         Assert.True(annule)
         Assert.False(YaRegroupement)
     End Sub
+
+    ''' <summary>
+    ''' Generalising a closed ring: the point DP drops goes, even if an earlier run on another layer
+    ''' had it as a first vertex, and the first and last vertices stay once, in the new layer
+    ''' and in the one made for the other surface layer (CheckBox11).
+    ''' </summary>
+    <Fact>
+    Public Sub LaGeneralisationGardeUneFoisLePremierEtLeDernierSommet()
+        Dim anneau() As Single = {0, 0, 5, 0.01, 10, 0, 10, 10, 0, 10, 0, 0}
+        Calques(Couche("Zone.S", Element("A-1", anneau)), Couche("Parcelles.S", Element("P-1", anneau)))
+        FichierAIDigit = Path.Combine(Dossier, "projet.AI")
+        CouleursCalquesDefinir() ' comme au chargement de Form1
+        Fform1.ListBox1.SelectedIndex = 0
+        Fform1.RadioButton29.Checked = True
+        Fform1.RadioButton34.Checked = True
+        Fform1.NumericUpDown3.Value = 1
+        Fform1.CheckBox9.Checked = False
+        Fform1.CheckBox11.Checked = True
+        YaIterationGeneralisation = False
+        PointsPremiersPolygones.Add(New PointF(5, 0.01)) ' premier sommet d'un calque généralisé avant
+        Dim minuterie As New Timer With {.Interval = 200}
+        AddHandler minuterie.Tick, Sub()
+                                       For Each rapport In Application.OpenForms.OfType(Of Form2)().ToList()
+                                           rapport.Hide()
+                                       Next
+                                   End Sub
+        minuterie.Start()
+        Clic("Button47")
+        minuterie.Stop()
+
+        Dim attendu = {New PointF(0, 0), New PointF(10, 0), New PointF(10, 10), New PointF(0, 10), New PointF(0, 0)}
+        Assert.Equal({"Zone.S", "Parcelles.S", "Zone Gen[F=1].S", "Parcelles Gen[F=1]_R.S"}, Fform1.ListBox1.Items.Cast(Of String)())
+        For Each generalise In {TabCalques(2), TabCalques(3)}
+            Assert.Equal(5L, generalise.FondPolygone(1).nPointsPoly)
+            Assert.Equal(attendu, generalise.FondPolygone(1).Coord.Skip(1))
+        Next
+    End Sub
 End Class
