@@ -365,12 +365,9 @@ ErreurColler:
         Label7.Show()
         LinkLabel1.LinkColor = Color.Purple
         Dim url As String = "http://www.google.com/maps/"
-        Dim p As New Process
-        ' .NET Core and later default UseShellExecute to False, and a URL can only be opened
-        ' through the shell.
-        p.StartInfo.UseShellExecute = True
-        p.StartInfo.FileName = url
-        p.Start()
+        ' Explorer opens the URL in the default browser, as in Splash; Mono's shell execute
+        ' cannot open a URL by itself.
+        Shell("explorer.exe """ & url & """", AppWinStyle.MaximizedFocus)
         ' Remembered so that the next Load hides the link and shows the hint instead.
         YaGoogleMaps = True
         Application.DoEvents()
@@ -649,8 +646,9 @@ ErreurColler:
             Dim nomFichierKMZ As String = System.IO.Path.GetFileNameWithoutExtension(cheminFichierKML)
             nomFichierKMZ += ".kmz"
             ' The KMZ always goes to the Documents folder under the KML's base name;
-            ' ConvertKmlToKmz replaces any existing file.
-            cheminFichierKMZ = monKmlMonDossierDocuments + "\" + nomFichierKMZ
+            ' ConvertKmlToKmz replaces any existing file. The path is handed to the viewer, so it
+            ' takes the system's own separator.
+            cheminFichierKMZ = IO.Path.Combine(monKmlMonDossierDocuments, nomFichierKMZ)
 
             ' ConvertKmlToKmz reports its own errors, so the viewer is started even when the KMZ
             ' was not written.
