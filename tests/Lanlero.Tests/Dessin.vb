@@ -8,7 +8,7 @@ Public Class Dessin
     End Sub
 
     ''' <summary>One element of points (x1, y1, x2, y2, ...), in image pixels.</summary>
-    Private Shared Function Element(inactif As Boolean, ParamArray xy As Single()) As Polygone
+    Friend Shared Function Element(inactif As Boolean, ParamArray xy As Single()) As Polygone
         Dim p As New Polygone With {.Iden = "E", .Inactif = inactif, .nPointsPoly = xy.Length \ 2}
         ReDim p.Coord(p.nPointsPoly)
         For n = 1 To p.nPointsPoly
@@ -18,7 +18,7 @@ Public Class Dessin
     End Function
 
     ''' <summary>Puts the layers into TabCalques and the two lists, the first one selected.</summary>
-    Private Shared Sub Calques(ParamArray liste As Calque())
+    Friend Shared Sub Calques(ParamArray liste As Calque())
         Fform1.ListBox1.Items.Clear()
         Fform1.CheckedListBox2.Items.Clear()
         nCalques = liste.Length
@@ -34,7 +34,7 @@ Public Class Dessin
         Fform1.CheckBox1.Checked = False
     End Sub
 
-    Private Shared Function Calque1(nom As String, ParamArray elements As Polygone()) As Calque
+    Friend Shared Function Calque1(nom As String, ParamArray elements As Polygone()) As Calque
         Dim c As New Calque With {.NomCalque = nom, .nPolygones = elements.Length}
         ReDim c.FondPolygone(elements.Length)
         Array.Copy(elements, 0, c.FondPolygone, 1, elements.Length)

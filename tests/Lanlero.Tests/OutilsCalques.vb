@@ -11,36 +11,11 @@ Public Class OutilsCalques
         ImageBitmap = Nothing ' DessinerFond ne dessine rien
     End Sub
 
-    ''' <summary>A polygon from x, y pairs.</summary>
+    ''' <summary>An element with its identifier, from x, y pairs.</summary>
     Private Shared Function Element(iden As String, ParamArray xy() As Single) As Polygone
-        Dim p As New Polygone With {.Iden = iden, .nPointsPoly = xy.Length \ 2}
-        ReDim p.Coord(p.nPointsPoly)
-        For k = 1 To p.nPointsPoly
-            p.Coord(k) = New PointF(xy(2 * k - 2), xy(2 * k - 1))
-        Next
-        Return p
+        Element = Dessin.Element(False, xy)
+        Element.Iden = iden
     End Function
-
-    Private Shared Function Couche(nom As String, ParamArray elements() As Polygone) As Calque
-        Dim c As New Calque With {.NomCalque = nom, .nPolygones = elements.Length}
-        ReDim c.FondPolygone(elements.Length)
-        elements.CopyTo(c.FondPolygone, 1)
-        Return c
-    End Function
-
-    ''' <summary>The layers as the program holds them: arrays and both list boxes.</summary>
-    Private Shared Sub Calques(ParamArray couches() As Calque)
-        nCalques = couches.Length
-        TabCalques = couches
-        TabCalquesCheck = Enumerable.Repeat(True, couches.Length).ToArray()
-        TabCalquesCouleur = Enumerable.Repeat(Color.Black, couches.Length).ToArray()
-        Fform1.ListBox1.Items.Clear()
-        Fform1.CheckedListBox2.Items.Clear()
-        For Each c In couches
-            Fform1.ListBox1.Items.Add(c.NomCalque)
-            Fform1.CheckedListBox2.Items.Add(c.NomCalque, True)
-        Next
-    End Sub
 
     Private Shared Sub Clic(bouton As String)
         GetType(Form1).GetMethod(bouton & "_Click", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Fform1, {Fform1, EventArgs.Empty})
@@ -49,7 +24,7 @@ Public Class OutilsCalques
     <Fact>
     Public Sub AireEtCentreDUneSurfaceQuiContientSonCentre()
         ' anneau fermé, parcouru dans l'autre sens que le U ci-dessous
-        Dim carre As Calque = Couche("Zone.S", Element("A", 0, 0, 0, 10, 10, 10, 10, 0, 0, 0))
+        Dim carre As Calque = Dessin.Calque1("Zone.S", Element("A", 0, 0, 0, 10, 10, 10, 10, 0, 0, 0))
         Assert.Equal(100.0, FN_PolygonArea(carre.FondPolygone(1)), 6)
         Assert.Equal(New PointF(5, 5), CalculerCentroide(carre, 1))
         Assert.False(PointHorsPolygone)
@@ -57,7 +32,7 @@ Public Class OutilsCalques
 
     <Fact>
     Public Sub LeCentreDUneSurfaceEnUTombeHorsDeLaSurface()
-        Dim u As Calque = Couche("Zone.S", Element("U", 0, 0, 30, 0, 30, 30, 20, 30, 20, 10, 10, 10, 10, 30, 0, 30))
+        Dim u As Calque = Dessin.Calque1("Zone.S", Element("U", 0, 0, 30, 0, 30, 30, 20, 30, 20, 10, 10, 10, 10, 30, 0, 30))
         Assert.Equal(700.0, FN_PolygonArea(u.FondPolygone(1)), 6)
         Dim centre As PointF = CalculerCentroide(u, 1)
         Assert.Equal(15.0, centre.X, 4)
@@ -69,9 +44,9 @@ Public Class OutilsCalques
     Public Sub PointsDansSurfacesEcritLaSurfaceDeChaquePointActif()
         Dim inactif As Polygone = Element("v4-1", 5, 5)
         inactif.Inactif = True
-        Calques(Couche("Communes.S", Element("A-1", 0, 0, 10, 0, 10, 10, 0, 10, 0, 0), Element("B-2", 10, 0, 20, 0, 20, 10, 10, 10)),
-                Couche("Villes.P", Element("v1-1", 5, 5), Element("v2-1", 15, 2), Element("v3-1", 25, 5), inactif),
-                Couche("Routes.L", Element("r-1", 0, 0, 20, 10)))
+        Dessin.Calques(Dessin.Calque1("Communes.S", Element("A-1", 0, 0, 10, 0, 10, 10, 0, 10, 0, 0), Element("B-2", 10, 0, 20, 0, 20, 10, 10, 10)),
+                Dessin.Calque1("Villes.P", Element("v1-1", 5, 5), Element("v2-1", 15, 2), Element("v3-1", 25, 5), inactif),
+                Dessin.Calque1("Routes.L", Element("r-1", 0, 0, 20, 10)))
         FichierAIDigit = Path.Combine(Dossier, "projet.AI")
         Fform1.CheckBox6.Checked = True
 
@@ -124,10 +99,9 @@ Public Class OutilsCalques
     <Fact>
     Public Sub LaGeneralisationGardeUneFoisLePremierEtLeDernierSommet()
         Dim anneau() As Single = {0, 0, 5, 0.01, 10, 0, 10, 10, 0, 10, 0, 0}
-        Calques(Couche("Zone.S", Element("A-1", anneau)), Couche("Parcelles.S", Element("P-1", anneau)))
+        Dessin.Calques(Dessin.Calque1("Zone.S", Element("A-1", anneau)), Dessin.Calque1("Parcelles.S", Element("P-1", anneau)))
         FichierAIDigit = Path.Combine(Dossier, "projet.AI")
         CouleursCalquesDefinir() ' comme au chargement de Form1
-        Fform1.ListBox1.SelectedIndex = 0
         Fform1.RadioButton29.Checked = True
         Fform1.RadioButton34.Checked = True
         Fform1.NumericUpDown3.Value = 1
