@@ -1,0 +1,129 @@
+''' <summary>
+''' Layer tools of the layer box: area and centroid of a surface, points in surfaces, the
+''' cancel of the grouping's column choice, and the generalisation's vertex counts.
+''' </summary>
+Public Class OutilsCalques
+    Private ReadOnly Dossier As String = Path.Combine(Path.GetTempPath(), "lanlero-outils-" & Guid.NewGuid().ToString("N"))
+
+    Public Sub New()
+        Preparer()
+        Directory.CreateDirectory(Dossier)
+        ImageBitmap = Nothing ' DessinerFond ne dessine rien
+    End Sub
+
+    ''' <summary>An element with its identifier, from x, y pairs.</summary>
+    Private Shared Function Element(iden As String, ParamArray xy() As Single) As Polygone
+        Element = Dessin.Element(False, xy)
+        Element.Iden = iden
+    End Function
+
+    Private Shared Sub Clic(bouton As String)
+        GetType(Form1).GetMethod(bouton & "_Click", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Fform1, {Fform1, EventArgs.Empty})
+    End Sub
+
+    <Fact>
+    Public Sub AireEtCentreDUneSurfaceQuiContientSonCentre()
+        ' anneau fermé, parcouru dans l'autre sens que le U ci-dessous
+        Dim carre As Calque = Dessin.Calque1("Zone.S", Element("A", 0, 0, 0, 10, 10, 10, 10, 0, 0, 0))
+        Assert.Equal(100.0, FN_PolygonArea(carre.FondPolygone(1)), 6)
+        Assert.Equal(New PointF(5, 5), CalculerCentroide(carre, 1))
+        Assert.False(PointHorsPolygone)
+    End Sub
+
+    <Fact>
+    Public Sub LeCentreDUneSurfaceEnUTombeHorsDeLaSurface()
+        Dim u As Calque = Dessin.Calque1("Zone.S", Element("U", 0, 0, 30, 0, 30, 30, 20, 30, 20, 10, 10, 10, 10, 30, 0, 30))
+        Assert.Equal(700.0, FN_PolygonArea(u.FondPolygone(1)), 6)
+        Dim centre As PointF = CalculerCentroide(u, 1)
+        Assert.Equal(15.0, centre.X, 4)
+        Assert.Equal(95.0 / 7.0, centre.Y, 4) ' (900 x 15 - 200 x 20) / 700, dans l'encoche
+        Assert.True(PointHorsPolygone)
+    End Sub
+
+    <Fact>
+    Public Sub PointsDansSurfacesEcritLaSurfaceDeChaquePointActif()
+        Dim inactif As Polygone = Element("v4-1", 5, 5)
+        inactif.Inactif = True
+        Dessin.Calques(Dessin.Calque1("Communes.S", Element("A-1", 0, 0, 10, 0, 10, 10, 0, 10, 0, 0), Element("B-2", 10, 0, 20, 0, 20, 10, 10, 10)),
+                Dessin.Calque1("Villes.P", Element("v1-1", 5, 5), Element("v2-1", 15, 2), Element("v3-1", 25, 5), inactif),
+                Dessin.Calque1("Routes.L", Element("r-1", 0, 0, 20, 10)))
+        FichierAIDigit = Path.Combine(Dossier, "projet.AI")
+        Fform1.CheckBox6.Checked = True
+
+        NomCalquePolys = "" : NomcalquePoints = ""
+        Operations.ListerCalques_S_PtInPoly()
+        Assert.Equal({"Communes.S"}, Fform1.ListBox6.Items.Cast(Of String)())
+        Fform1.ListBox6.SelectedIndex = 0
+        NomCalquePolys = Fform1.ListBox6.SelectedItem
+        Operations.ListerCalques_P_PtInPoly()
+        Assert.Equal({"Villes.P"}, Fform1.ListBox6.Items.Cast(Of String)())
+        Assert.Null(Fform1.ListBox6.SelectedItem)
+        Fform1.ListBox6.SelectedIndex = 0
+        NomcalquePoints = Fform1.ListBox6.SelectedItem
+        Operations.EnregistrerPtInPoly()
+
+        Dim table As String = File.ReadAllText(Path.Combine(Dossier, RechercheResource("T0248") & ".txt"))
+        Assert.Equal("Villes.P" & vbTab & "Communes.S" & vbCrLf & "v1" & vbTab & "A" & vbCrLf & "v2" & vbTab & "B" & vbCrLf & "v3" & vbTab & vbCrLf, table)
+    End Sub
+
+    ''' <summary>
+    ''' Cancel (Button60) while the grouping waits for its first column. Were the wait not released,
+    ''' the next ticks choose a column so that the test ends, and fails.
+    ''' </summary>
+    <Fact>
+    Public Sub AnnulerLeChoixDesColonnesNeLanceAucunRegroupement()
+        FichierRegroupement = Path.Combine(Dossier, "regroupement.txt")
+        File.WriteAllText(FichierRegroupement, "Code" & vbTab & "Groupe" & vbCrLf & "A" & vbTab & "1" & vbCrLf)
+        YaRegroupement = False
+        Fform1.RadioButton19.Checked = True
+        Dim annule As Boolean = False
+        Dim minuterie As New Timer With {.Interval = 100}
+        AddHandler minuterie.Tick, Sub()
+                                       If annule Then Fform1.ListBox4.SetSelected(0, True) : ControleBouton7 = 1 : Exit Sub
+                                       annule = True
+                                       Clic("Button60")
+                                   End Sub
+        minuterie.Start()
+        AgregerPolys.LireDonneesAgregation()
+        minuterie.Stop()
+
+        Assert.True(annule)
+        Assert.False(YaRegroupement)
+    End Sub
+
+    ''' <summary>
+    ''' Generalising a closed ring: the point DP drops goes, even if an earlier run on another layer
+    ''' had it as a first vertex, and the first and last vertices stay once, in the new layer
+    ''' and in the one made for the other surface layer (CheckBox11).
+    ''' </summary>
+    <Fact>
+    Public Sub LaGeneralisationGardeUneFoisLePremierEtLeDernierSommet()
+        Dim anneau() As Single = {0, 0, 5, 0.01, 10, 0, 10, 10, 0, 10, 0, 0}
+        Dessin.Calques(Dessin.Calque1("Zone.S", Element("A-1", anneau)), Dessin.Calque1("Parcelles.S", Element("P-1", anneau)))
+        FichierAIDigit = Path.Combine(Dossier, "projet.AI")
+        CouleursCalquesDefinir() ' comme au chargement de Form1
+        Fform1.RadioButton29.Checked = True
+        Fform1.RadioButton34.Checked = True
+        Fform1.NumericUpDown3.Value = 1
+        Fform1.CheckBox9.Checked = False
+        Fform1.CheckBox11.Checked = True
+        YaIterationGeneralisation = False
+        PointsPremiersPolygones.Add(New PointF(5, 0.01)) ' premier sommet d'un calque généralisé avant
+        Dim minuterie As New Timer With {.Interval = 200}
+        AddHandler minuterie.Tick, Sub()
+                                       For Each rapport In Application.OpenForms.OfType(Of Form2)().ToList()
+                                           rapport.Hide()
+                                       Next
+                                   End Sub
+        minuterie.Start()
+        Clic("Button47")
+        minuterie.Stop()
+
+        Dim attendu = {New PointF(0, 0), New PointF(10, 0), New PointF(10, 10), New PointF(0, 10), New PointF(0, 0)}
+        Assert.Equal({"Zone.S", "Parcelles.S", "Zone Gen[F=1].S", "Parcelles Gen[F=1]_R.S"}, Fform1.ListBox1.Items.Cast(Of String)())
+        For Each generalise In {TabCalques(2), TabCalques(3)}
+            Assert.Equal(5L, generalise.FondPolygone(1).nPointsPoly)
+            Assert.Equal(attendu, generalise.FondPolygone(1).Coord.Skip(1))
+        Next
+    End Sub
+End Class
