@@ -33,8 +33,9 @@ Public Class Form2
     End Sub
 
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
-        ' The form is hidden, not closed, so the same instance can be shown again.
-        Me.Hide()
+        ' Setting DialogResult ends ShowDialog and hides the form without disposing it, so the
+        ' same instance can be shown again. Under Mono a plain Hide left the main form disabled.
+        Me.DialogResult = DialogResult.OK
         Application.DoEvents
         Me.RichTextBox1.Clear()
         Application.DoEvents
