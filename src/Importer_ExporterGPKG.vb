@@ -255,7 +255,7 @@ Module Importer_ExporterGPKG
         Try
             ' One converter run per shapefile, since each GeoJSON file holds a single layer.
             For Each objetshp In page
-                ValeurFichier_dest = objetshp.ToString
+                ValeurFichier_dest = objetshp.FullName
                 If UCase(System.IO.Path.GetExtension(ValeurFichier_dest)) = ".SHP" Then
                     ValeurNomCsv = System.IO.Path.GetFileNameWithoutExtension(ValeurFichier_dest)
                     ' For example, roads.shp becomes ...\Export_GeoJson\roads.geojson.

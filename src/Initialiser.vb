@@ -133,6 +133,8 @@ Module Initialiser
     'DossierExport
     Public DossierSHP2GPKG As String
     Public OKSHP2GPKG As String
+    ' The folder of the exports, chosen at the first one (Enregistrer.Exporter).
+    Public DossierExport As String
 
     'Regroupement
     Public TabloStatRegroupements(0, 0) As String

@@ -34,13 +34,6 @@ Public Class Dessin
         Fform1.CheckBox1.Checked = False
     End Sub
 
-    Private Shared Function Calque1(nom As String, ParamArray elements As Polygone()) As Calque
-        Dim c As New Calque With {.NomCalque = nom, .nPolygones = elements.Length}
-        ReDim c.FondPolygone(elements.Length)
-        Array.Copy(elements, 0, c.FondPolygone, 1, elements.Length)
-        Return c
-    End Function
-
     ''' <summary>Draws layer k into a new transparent 200 x 100 bitmap.</summary>
     Private Shared Function Dessiner(k As Long) As Bitmap
         Dim b As New Bitmap(200, 100)
@@ -52,7 +45,7 @@ Public Class Dessin
 
     <Fact>
     Public Sub UneSurfaceSeRemplitAuZoomSansLElementRetire()
-        Calques(Calque1("Lacs.S", Element(False, 10, 10, 30, 10, 30, 30, 10, 30), Element(True, 50, 10, 70, 10, 70, 30, 50, 30)))
+        Calques(Couche("Lacs.S", Element(False, 10, 10, 30, 10, 30, 30, 10, 30), Element(True, 50, 10, 70, 10, 70, 30, 50, 30)))
         FacteurGrossissement = 2
         Fform1.ColorDialog1.Color = Color.LightSlateGray
         Dim b As Bitmap = Dessiner(0)
@@ -63,7 +56,7 @@ Public Class Dessin
 
     <Fact>
     Public Sub UnCalqueNonSelectionneSeTraceEnCouleurNeutreSansRemplissage()
-        Calques(Calque1("Routes.L"), Calque1("Lacs.S", Element(False, 10, 10, 30, 10, 30, 30, 10, 30)))
+        Calques(Couche("Routes.L"), Couche("Lacs.S", Element(False, 10, 10, 30, 10, 30, 30, 10, 30)))
         FacteurGrossissement = 2
         Fform1.CheckBox7.Checked = True
         Fform1.ColorDialog2.Color = Color.Blue
@@ -74,7 +67,7 @@ Public Class Dessin
 
     <Fact>
     Public Sub UneLigneNeSeFermePas()
-        Calques(Calque1("Routes.L", Element(False, 10, 10, 30, 10, 30, 30)))
+        Calques(Couche("Routes.L", Element(False, 10, 10, 30, 10, 30, 30)))
         FacteurGrossissement = 1
         Dim b As Bitmap = Dessiner(0)
         Assert.Equal(Color.Red.ToArgb(), b.GetPixel(20, 10).ToArgb())
@@ -84,7 +77,7 @@ Public Class Dessin
 
     <Fact>
     Public Sub ChaqueIdentifiantSeTraceASonElement()
-        Calques(Calque1("Villes.P", Element(False, 10, 80), Element(False, 100, 50)))
+        Calques(Couche("Villes.P", Element(False, 10, 80), Element(False, 100, 50)))
         FacteurGrossissement = 1
         Fform1.CheckBox1.Checked = True
         Dim b As Bitmap = Dessiner(0)
@@ -96,7 +89,7 @@ Public Class Dessin
     <Fact>
     Public Sub UnClicPrendLeSommetActifDansLaToleranceEtPasAuDela()
         ' The removed element has a vertex right under the click; the active one is 2 px away.
-        Calques(Calque1("Lacs.S", Element(True, 12.25, 20.5), Element(False, 10.25, 20.5, 40, 40)))
+        Calques(Couche("Lacs.S", Element(True, 12.25, 20.5), Element(False, 10.25, 20.5, 40, 40)))
         FacteurGrossissement = 2
         Fform1.NumericUpDown2.Value = 3
         PtEnregistre = New PointF(0, 0)

@@ -17,20 +17,6 @@ Public Class FichierAI
         Fform1.CheckedListBox2.Items.Clear()
     End Sub
 
-    Private Shared Function Element(iden As String, inactif As Boolean, ParamArray pts As PointF()) As Polygone
-        Dim p As New Polygone With {.Iden = iden, .Inactif = inactif, .nPointsPoly = pts.Length}
-        ReDim p.Coord(pts.Length)
-        Array.Copy(pts, 0, p.Coord, 1, pts.Length)
-        Return p
-    End Function
-
-    Private Shared Function Couche(nom As String, ParamArray elements As Polygone()) As Calque
-        Dim c As New Calque With {.NomCalque = nom, .nPolygones = elements.Length}
-        ReDim c.FondPolygone(elements.Length)
-        Array.Copy(elements, 0, c.FondPolygone, 1, elements.Length)
-        Return c
-    End Function
-
     <Fact>
     Public Sub EnregistrerPuisRouvrirGardeCalquesElementsIdentifiantsEtSommets()
         Dim image As String = Path.Combine(Dossier, "carte.png")

@@ -19,4 +19,19 @@ Friend Module Programme
         Directory.CreateDirectory(maison)
         Environment.SetEnvironmentVariable("HOME", maison)
     End Sub
+
+    ''' <summary>An element of the points pts, in image pixels.</summary>
+    Friend Function Element(iden As String, inactif As Boolean, ParamArray pts As PointF()) As Polygone
+        Dim p As New Polygone With {.Iden = iden, .Inactif = inactif, .nPointsPoly = pts.Length}
+        ReDim p.Coord(pts.Length)
+        Array.Copy(pts, 0, p.Coord, 1, pts.Length)
+        Return p
+    End Function
+
+    Friend Function Couche(nom As String, ParamArray elements As Polygone()) As Calque
+        Dim c As New Calque With {.NomCalque = nom, .nPolygones = elements.Length}
+        ReDim c.FondPolygone(elements.Length)
+        Array.Copy(elements, 0, c.FondPolygone, 1, elements.Length)
+        Return c
+    End Function
 End Module
