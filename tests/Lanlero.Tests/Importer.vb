@@ -21,22 +21,6 @@ Public Class Importer
         ControleBouton7 = 1
     End Sub
 
-    ''' <summary>
-    ''' A timer that answers each panel waiting on ControleBouton7: the field champ taken into
-    ''' ListBox3 when the field choice offers it, the projection at index projection of ComboBox2.
-    ''' </summary>
-    Private Shared Function Repondre(champ As String, Optional projection As Integer = 0) As Timer
-        Dim minuterie As New Timer With {.Interval = 50}
-        AddHandler minuterie.Tick, Sub()
-                                       If ControleBouton7 <> 0 Then Exit Sub
-                                       If Fform1.ListBox2.Items.Contains(champ) And Fform1.ListBox3.Items.Count = 0 Then Fform1.ListBox3.Items.Add(champ)
-                                       If Fform1.ComboBox2.Items.Count = 3 Then Fform1.ComboBox2.SelectedIndex = projection
-                                       ControleBouton7 = 1
-                                   End Sub
-        minuterie.Start()
-        Return minuterie
-    End Function
-
     Private Function Fichier(nom As String, texte As String) As String
         Dim chemin As String = Path.Combine(Dossier, nom)
         Directory.CreateDirectory(Path.GetDirectoryName(chemin))

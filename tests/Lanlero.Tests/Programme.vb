@@ -34,4 +34,20 @@ Friend Module Programme
         Array.Copy(elements, 0, c.FondPolygone, 1, elements.Length)
         Return c
     End Function
+
+    ''' <summary>
+    ''' A timer that answers each panel waiting on ControleBouton7: the field champ taken into
+    ''' ListBox3 when the field choice offers it, the projection at index projection of ComboBox2.
+    ''' </summary>
+    Friend Function Repondre(champ As String, Optional projection As Integer = 0) As Timer
+        Dim minuterie As New Timer With {.Interval = 50}
+        AddHandler minuterie.Tick, Sub()
+                                       If ControleBouton7 <> 0 Then Exit Sub
+                                       If Fform1.ListBox2.Items.Contains(champ) And Fform1.ListBox3.Items.Count = 0 Then Fform1.ListBox3.Items.Add(champ)
+                                       If Fform1.ComboBox2.Items.Count = 3 Then Fform1.ComboBox2.SelectedIndex = projection
+                                       ControleBouton7 = 1
+                                   End Sub
+        minuterie.Start()
+        Return minuterie
+    End Function
 End Module
