@@ -34,13 +34,6 @@ Public Class Georeferencer
         Next
     End Sub
 
-    Private Shared Function Element(iden As String, inactif As Boolean, ParamArray sommets As PointF()) As Polygone
-        Dim p As New Polygone With {.Iden = iden, .Inactif = inactif, .nPointsPoly = sommets.Length}
-        ReDim p.Coord(sommets.Length)
-        sommets.CopyTo(p.Coord, 1)
-        Return p
-    End Function
-
     ''' <summary>
     ''' A layer's KML: one Placemark per active element, the ring closed, "." as the decimal
     ''' separator under a comma culture, the identifier escaped. A layer name without .S/.L/.P
