@@ -24,7 +24,7 @@ Public Class OutilsCalques
     <Fact>
     Public Sub AireEtCentreDUneSurfaceQuiContientSonCentre()
         ' anneau fermé, parcouru dans l'autre sens que le U ci-dessous
-        Dim carre As Calque = Dessin.Calque1("Zone.S", Element("A", 0, 0, 0, 10, 10, 10, 10, 0, 0, 0))
+        Dim carre As Calque = Couche("Zone.S", Element("A", 0, 0, 0, 10, 10, 10, 10, 0, 0, 0))
         Assert.Equal(100.0, FN_PolygonArea(carre.FondPolygone(1)), 6)
         Assert.Equal(New PointF(5, 5), CalculerCentroide(carre, 1))
         Assert.False(PointHorsPolygone)
@@ -32,7 +32,7 @@ Public Class OutilsCalques
 
     <Fact>
     Public Sub LeCentreDUneSurfaceEnUTombeHorsDeLaSurface()
-        Dim u As Calque = Dessin.Calque1("Zone.S", Element("U", 0, 0, 30, 0, 30, 30, 20, 30, 20, 10, 10, 10, 10, 30, 0, 30))
+        Dim u As Calque = Couche("Zone.S", Element("U", 0, 0, 30, 0, 30, 30, 20, 30, 20, 10, 10, 10, 10, 30, 0, 30))
         Assert.Equal(700.0, FN_PolygonArea(u.FondPolygone(1)), 6)
         Dim centre As PointF = CalculerCentroide(u, 1)
         Assert.Equal(15.0, centre.X, 4)
@@ -44,9 +44,9 @@ Public Class OutilsCalques
     Public Sub PointsDansSurfacesEcritLaSurfaceDeChaquePointActif()
         Dim inactif As Polygone = Element("v4-1", 5, 5)
         inactif.Inactif = True
-        Dessin.Calques(Dessin.Calque1("Communes.S", Element("A-1", 0, 0, 10, 0, 10, 10, 0, 10, 0, 0), Element("B-2", 10, 0, 20, 0, 20, 10, 10, 10)),
-                Dessin.Calque1("Villes.P", Element("v1-1", 5, 5), Element("v2-1", 15, 2), Element("v3-1", 25, 5), inactif),
-                Dessin.Calque1("Routes.L", Element("r-1", 0, 0, 20, 10)))
+        Dessin.Calques(Couche("Communes.S", Element("A-1", 0, 0, 10, 0, 10, 10, 0, 10, 0, 0), Element("B-2", 10, 0, 20, 0, 20, 10, 10, 10)),
+                Couche("Villes.P", Element("v1-1", 5, 5), Element("v2-1", 15, 2), Element("v3-1", 25, 5), inactif),
+                Couche("Routes.L", Element("r-1", 0, 0, 20, 10)))
         FichierAIDigit = Path.Combine(Dossier, "projet.AI")
         Fform1.CheckBox6.Checked = True
 
@@ -99,7 +99,7 @@ Public Class OutilsCalques
     <Fact>
     Public Sub LaGeneralisationGardeUneFoisLePremierEtLeDernierSommet()
         Dim anneau() As Single = {0, 0, 5, 0.01, 10, 0, 10, 10, 0, 10, 0, 0}
-        Dessin.Calques(Dessin.Calque1("Zone.S", Element("A-1", anneau)), Dessin.Calque1("Parcelles.S", Element("P-1", anneau)))
+        Dessin.Calques(Couche("Zone.S", Element("A-1", anneau)), Couche("Parcelles.S", Element("P-1", anneau)))
         FichierAIDigit = Path.Combine(Dossier, "projet.AI")
         CouleursCalquesDefinir() ' comme au chargement de Form1
         Fform1.RadioButton29.Checked = True

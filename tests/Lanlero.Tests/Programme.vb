@@ -19,4 +19,35 @@ Friend Module Programme
         Directory.CreateDirectory(maison)
         Environment.SetEnvironmentVariable("HOME", maison)
     End Sub
+
+    ''' <summary>An element of the points pts, in image pixels.</summary>
+    Friend Function Element(iden As String, inactif As Boolean, ParamArray pts As PointF()) As Polygone
+        Dim p As New Polygone With {.Iden = iden, .Inactif = inactif, .nPointsPoly = pts.Length}
+        ReDim p.Coord(pts.Length)
+        Array.Copy(pts, 0, p.Coord, 1, pts.Length)
+        Return p
+    End Function
+
+    Friend Function Couche(nom As String, ParamArray elements As Polygone()) As Calque
+        Dim c As New Calque With {.NomCalque = nom, .nPolygones = elements.Length}
+        ReDim c.FondPolygone(elements.Length)
+        Array.Copy(elements, 0, c.FondPolygone, 1, elements.Length)
+        Return c
+    End Function
+
+    ''' <summary>
+    ''' A timer that answers each panel waiting on ControleBouton7: the field champ taken into
+    ''' ListBox3 when the field choice offers it, the projection at index projection of ComboBox2.
+    ''' </summary>
+    Friend Function Repondre(champ As String, Optional projection As Integer = 0) As Timer
+        Dim minuterie As New Timer With {.Interval = 50}
+        AddHandler minuterie.Tick, Sub()
+                                       If ControleBouton7 <> 0 Then Exit Sub
+                                       If Fform1.ListBox2.Items.Contains(champ) And Fform1.ListBox3.Items.Count = 0 Then Fform1.ListBox3.Items.Add(champ)
+                                       If Fform1.ComboBox2.Items.Count = 3 Then Fform1.ComboBox2.SelectedIndex = projection
+                                       ControleBouton7 = 1
+                                   End Sub
+        minuterie.Start()
+        Return minuterie
+    End Function
 End Module
