@@ -1,7 +1,8 @@
 ''' <summary>
 ''' The exports of Enregistrer, each read back by the program's own importer of its format (the
 ''' field IDEN as the identifier, no projection, the drawing's own size). The writers are called
-''' with a folder of the test's own, so no dialog opens, and none of these paths shows a message.
+''' with a folder of the test's own, so no dialog opens; the GeoPackage and GeoJSON conversions'
+''' closing messages are closed as the user would.
 ''' </summary>
 Public Class Exports
     Private ReadOnly Dossier As String
@@ -85,6 +86,36 @@ Public Class Exports
 
         FichierSHP = conversion & "\Routes.shp"
         Reimporter("IDEN", AddressOf ImporterFichierSHP)
+
+        VerifierRetour(attendu, {"Zones_S.S", Nothing, "Routes.L", "Zones_P.P"}, AddressOf Numero)
+    End Sub
+
+    <Fact>
+    Public Sub LeGeoPackageSeRelitParLImportGPKG()
+        Dim attendu As Calque() = TabCalques
+        FichierAIDigit = Path.Combine(Dossier, "carte.ai")
+        Using boites = FermerMessages(New List(Of String))
+            ExporterSHP2GPKG()
+        End Using
+
+        OKFichierGPKG = "GPKG"
+        Reimporter("IDEN", AddressOf ConvertirGPKG2SHP)
+        OKFichierGPKG = ""
+
+        VerifierRetour(attendu, {"Zones_S.S", Nothing, "Routes.L", "Zones_P.P"}, AddressOf Numero)
+    End Sub
+
+    <Fact>
+    Public Sub LeGeoJsonSeRelitParLImportGeoJson()
+        Dim attendu As Calque() = TabCalques
+        FichierAIDigit = Path.Combine(Dossier, "carte.ai")
+        Using boites = FermerMessages(New List(Of String))
+            ExporterSHP2GEOJSON()
+            FichierGEOJSON = Path.Combine(Dossier, "Export_GeoJson", "Routes.geojson")
+            OKFichierGEOJSON = "GEOJSON"
+            Reimporter("IDEN", AddressOf ConvertirGEOJSON2SHP)
+            OKFichierGEOJSON = ""
+        End Using
 
         VerifierRetour(attendu, {"Zones_S.S", Nothing, "Routes.L", "Zones_P.P"}, AddressOf Numero)
     End Sub

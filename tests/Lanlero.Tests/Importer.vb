@@ -80,6 +80,21 @@ Public Class Importer
     End Sub
 
     <Fact>
+    Public Sub UnGeoJsonArriveACoteDeLuiParOgr2ogr()
+        Fichier("geojson/zones.geojson", Zones)
+        FichierGEOJSON = Fichier("geojson/villes.geojson", Villes)
+        OKFichierGEOJSON = "GEOJSON"
+        Dim messages As New List(Of String)
+        Using reponses = Repondre("NOM"), boites = FermerMessages(messages)
+            ConvertirGEOJSON2SHP()
+        End Using
+
+        Assert.Equal({"Lanlero"}, messages)
+        Assert.Equal({"villes.P: PARIS-1 IVRY-1", "zones.S: ZONE1-1 ZONE1-2 ZONE3-1"}, Lus())
+        Assert.True(File.Exists(Path.Combine(Dossier, "geojson", "GEOJSON2SHP[import].AI")))
+    End Sub
+
+    <Fact>
     Public Sub UnePaireMifMidArriveObjetParObjet()
         Dim mif As String = Fichier("mif/routes.mif", "Version 300" & vbCrLf & "Charset ""WindowsLatin1""" & vbCrLf & "Delimiter "",""" & vbCrLf &
             "Columns 2" & vbCrLf & "  NOM Char(10)" & vbCrLf & "  NUM Integer" & vbCrLf & "Data" & vbCrLf & vbCrLf &

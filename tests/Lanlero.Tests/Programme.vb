@@ -50,4 +50,20 @@ Friend Module Programme
         minuterie.Start()
         Return minuterie
     End Function
+
+    ''' <summary>
+    ''' A timer that closes the message boxes which end some conversions, keeping their texts in
+    ''' messages, as the user reads and closes them.
+    ''' </summary>
+    Friend Function FermerMessages(messages As List(Of String)) As Timer
+        Dim minuterie As New Timer With {.Interval = 50}
+        AddHandler minuterie.Tick, Sub()
+                                       For Each boite As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.GetType().Name = "MessageBoxForm").ToList()
+                                           messages.Add(boite.Text)
+                                           boite.Close()
+                                       Next
+                                   End Sub
+        minuterie.Start()
+        Return minuterie
+    End Function
 End Module
