@@ -71,13 +71,7 @@ Module Operations
             With TabCalques(numCalque).FondPolygone(i)
                 If .Inactif Or .nPointsPoly < 1 Then Continue For
                 If Surface Then
-                    If .nPointsPoly < 3 Then Continue For
-                    Dim Points(.nPointsPoly - 1) As PointF
-                    Array.Copy(.Coord, 1, Points, 0, .nPointsPoly)
-                    Using Contour As New Drawing2D.GraphicsPath
-                        Contour.AddPolygon(Points)
-                        If Contour.IsVisible(p) Then Return i
-                    End Using
+                    If FN_PointDansPolygone(p, TabCalques(numCalque).FondPolygone(i)) Then Return i
                 Else
                     For n As Long = 1 To .nPointsPoly
                         If FN_DistanceSegment(p, .Coord(Math.Max(n - 1, 1)), .Coord(n)) <= Fform1.NumericUpDown2.Value Then Return i
@@ -102,17 +96,15 @@ Module Operations
         ''projection perpendiculaire : un sommet commun à deux éléments le reste.
         Dim k As Long = FN_NumCalqueSelectionne()
         Dim Dedans As New List(Of PointF)
-        Using Lasso As New Drawing2D.GraphicsPath
-            Lasso.AddPolygon(ZoneAlignerPointsListe.ToArray())
-            For i As Long = 1 To TabCalques(k).nPolygones
-                With TabCalques(k).FondPolygone(i)
-                    If .Inactif Then Continue For
-                    For n As Long = 1 To .nPointsPoly
-                        If Lasso.IsVisible(CSng(.Coord(n).X * FacteurGrossissement), CSng(.Coord(n).Y * FacteurGrossissement)) Then Dedans.Add(.Coord(n))
-                    Next
-                End With
-            Next
-        End Using
+        Dim Lasso As New Polygone With {.nPointsPoly = ZoneAlignerPointsListe.Count, .Coord = ZoneAlignerPointsListe.Prepend(Nothing).ToArray()}
+        For i As Long = 1 To TabCalques(k).nPolygones
+            With TabCalques(k).FondPolygone(i)
+                If .Inactif Then Continue For
+                For n As Long = 1 To .nPointsPoly
+                    If FN_PointDansPolygone(New PointF(.Coord(n).X * FacteurGrossissement, .Coord(n).Y * FacteurGrossissement), Lasso) Then Dedans.Add(.Coord(n))
+                Next
+            End With
+        Next
         If Dedans.Count < 2 Then Beep() : Exit Sub
         Dim mx As Double = Dedans.Average(Function(q) q.X), my As Double = Dedans.Average(Function(q) q.Y)
         Dim sxx As Double = Dedans.Sum(Function(q) (q.X - mx) ^ 2)
@@ -284,22 +276,76 @@ Module Operations
     Public Declare Auto Function LoadCursorFromFile Lib "user32.dll" (ByVal path As String) As IntPtr
 
     Public Sub ListerCalques_S_PtInPoly()
-        Throw New NotImplementedException("Layer tools: centroids, points in surfaces, colours, printing, and the panels' cancel buttons")
+        ' Points dans surfaces, étape 1 : choisir le calque de surfaces dans ListBox6.
+        ' GroupBox21 est placé dans la largeur de GroupBox1 comme les autres panneaux ; Button44 le referme.
+        ListerCalquesPtInPoly(".S", "T0071")
+        Fform1.GroupBox4.Hide()
+        Fform1.GroupBox5.Hide()
+        Fform1.GroupBox6.Hide()
+        Fform1.GroupBox21.Top = Fform1.GroupBox2.Top
+        Fform1.GroupBox21.Left = Fform1.GroupBox2.Left
+        Fform1.GroupBox21.Show()
+        Application.DoEvents()
     End Sub
 
     Public Sub ListerCalques_P_PtInPoly()
-        Throw New NotImplementedException("Layer tools: centroids, points in surfaces, colours, printing, and the panels' cancel buttons")
+        ' étape 2 : choisir le calque de points. La liste vidée n'a plus de sélection, car
+        ' Button43 relit ListBox6 dans le même clic.
+        ListerCalquesPtInPoly(".P", "T0073")
+    End Sub
+
+    Private Sub ListerCalquesPtInPoly(ByVal TypeCalque As String, ByVal Titre As String)
+        Fform1.GroupBox21.Text = RechercheResource(Titre)
+        Fform1.ListBox6.Items.Clear()
+        For i As Long = 0 To FN_NbCalquesTotal() - 1
+            If FN_TypeCalqueSelectionne(i) = TypeCalque Then Fform1.ListBox6.Items.Add(TabCalques(i).NomCalque)
+        Next
+        Application.DoEvents()
     End Sub
 
     Public Sub EnregistrerPtInPoly()
-        Throw New NotImplementedException("Layer tools: centroids, points in surfaces, colours, printing, and the panels' cancel buttons")
+        ' étape 3 : pour chaque point actif de NomcalquePoints, la première surface active de
+        ' NomCalquePolys qui le contient (vide si aucune), en table texte à tabulations à côté du projet.
+        Dim CalquePoints As Calque = TabCalques(FN_NumCalqueAssocie(NomcalquePoints))
+        Dim CalquePolys As Calque = TabCalques(FN_NumCalqueAssocie(NomCalquePolys))
+        Dim Fichier As String = System.IO.Path.GetDirectoryName(FichierAIDigit) & "\" & RechercheResource("T0248") & ".txt"
+        Dim IdenSurface As String
+
+        Fform1.ProgressBar1.Maximum = CalquePoints.nPolygones
+        Fform1.ProgressBar1.Value = 0
+        Fform1.ProgressBar1.Show()
+        Using writerPtInPoly As New IO.StreamWriter(Fichier)
+            writerPtInPoly.Write(NomcalquePoints & vbTab & NomCalquePolys & vbCrLf)
+            For i As Long = 1 To CalquePoints.nPolygones
+                With CalquePoints.FondPolygone(i)
+                    If Not .Inactif AndAlso .nPointsPoly > 0 Then
+                        IdenSurface = ""
+                        For j As Long = 1 To CalquePolys.nPolygones
+                            If Not CalquePolys.FondPolygone(j).Inactif AndAlso FN_PointDansPolygone(.Coord(1), CalquePolys.FondPolygone(j)) Then
+                                IdenSurface = FN_IdenPtInPoly(CalquePolys.FondPolygone(j).Iden)
+                                Exit For
+                            End If
+                        Next
+                        writerPtInPoly.Write(FN_IdenPtInPoly(.Iden) & vbTab & IdenSurface & vbCrLf)
+                    End If
+                End With
+                Fform1.ProgressBar1.Value = i
+                Application.DoEvents()
+            Next
+        End Using
+
+        Fform1.ProgressBar1.Hide()
+        Fform1.GroupBox21.Hide()
+        Fform1.GroupBox4.Show()
+        Fform1.GroupBox5.Show()
+        Fform1.GroupBox6.Show()
+        Application.DoEvents()
     End Sub
 
-    Public Function FN_PolygonArea(p As Polygone) As Double
-        Throw New NotImplementedException("Layer tools: centroids, points in surfaces, colours, printing, and the panels' cancel buttons")
-    End Function
-
-    Public Function CalculerCentroide(c As Calque, i As Long) As PointF
-        Throw New NotImplementedException("Layer tools: centroids, points in surfaces, colours, printing, and the panels' cancel buttons")
+    Private Function FN_IdenPtInPoly(ByVal Iden As String) As String
+        ' CheckBox6 : "12-3" s'écrit "12", sans le numéro d'élément.
+        Dim IndexTiret As Long = InStr(1, Iden, "-")
+        If Fform1.CheckBox6.Checked And IndexTiret > 1 Then Return Mid(Iden, 1, IndexTiret - 1)
+        Return Iden
     End Function
 End Module

@@ -7,6 +7,33 @@ Public Class Dessin
         Preparer()
     End Sub
 
+    ''' <summary>One element of points (x1, y1, x2, y2, ...), in image pixels.</summary>
+    Friend Shared Function Element(inactif As Boolean, ParamArray xy As Single()) As Polygone
+        Dim p As New Polygone With {.Iden = "E", .Inactif = inactif, .nPointsPoly = xy.Length \ 2}
+        ReDim p.Coord(p.nPointsPoly)
+        For n = 1 To p.nPointsPoly
+            p.Coord(n) = New PointF(xy(2 * n - 2), xy(2 * n - 1))
+        Next
+        Return p
+    End Function
+
+    ''' <summary>Puts the layers into TabCalques and the two lists, the first one selected.</summary>
+    Friend Shared Sub Calques(ParamArray liste As Calque())
+        Fform1.ListBox1.Items.Clear()
+        Fform1.CheckedListBox2.Items.Clear()
+        nCalques = liste.Length
+        TabCalques = liste
+        ReDim TabCalquesCheck(nCalques - 1)
+        ReDim TabCalquesCouleur(nCalques - 1)
+        For k = 0 To nCalques - 1
+            TabCalquesCouleur(k) = Color.Red
+            Fform1.ListBox1.Items.Add(liste(k).NomCalque)
+            Fform1.CheckedListBox2.Items.Add(liste(k).NomCalque)
+        Next
+        Fform1.ListBox1.SelectedIndex = 0
+        Fform1.CheckBox1.Checked = False
+    End Sub
+
     ''' <summary>Draws layer k into a new transparent 200 x 100 bitmap.</summary>
     Private Shared Function Dessiner(k As Long) As Bitmap
         Dim b As New Bitmap(200, 100)
@@ -18,7 +45,7 @@ Public Class Dessin
 
     <Fact>
     Public Sub UneSurfaceSeRemplitAuZoomSansLElementRetire()
-        Calques(Calque1("Lacs.S", Element(False, 10, 10, 30, 10, 30, 30, 10, 30), Element(True, 50, 10, 70, 10, 70, 30, 50, 30)))
+        Calques(Couche("Lacs.S", Element(False, 10, 10, 30, 10, 30, 30, 10, 30), Element(True, 50, 10, 70, 10, 70, 30, 50, 30)))
         FacteurGrossissement = 2
         Fform1.ColorDialog1.Color = Color.LightSlateGray
         Dim b As Bitmap = Dessiner(0)
@@ -29,7 +56,7 @@ Public Class Dessin
 
     <Fact>
     Public Sub UnCalqueNonSelectionneSeTraceEnCouleurNeutreSansRemplissage()
-        Calques(Calque1("Routes.L"), Calque1("Lacs.S", Element(False, 10, 10, 30, 10, 30, 30, 10, 30)))
+        Calques(Couche("Routes.L"), Couche("Lacs.S", Element(False, 10, 10, 30, 10, 30, 30, 10, 30)))
         FacteurGrossissement = 2
         Fform1.CheckBox7.Checked = True
         Fform1.ColorDialog2.Color = Color.Blue
@@ -40,7 +67,7 @@ Public Class Dessin
 
     <Fact>
     Public Sub UneLigneNeSeFermePas()
-        Calques(Calque1("Routes.L", Element(False, 10, 10, 30, 10, 30, 30)))
+        Calques(Couche("Routes.L", Element(False, 10, 10, 30, 10, 30, 30)))
         FacteurGrossissement = 1
         Dim b As Bitmap = Dessiner(0)
         Assert.Equal(Color.Red.ToArgb(), b.GetPixel(20, 10).ToArgb())
@@ -50,7 +77,7 @@ Public Class Dessin
 
     <Fact>
     Public Sub ChaqueIdentifiantSeTraceASonElement()
-        Calques(Calque1("Villes.P", Element(False, 10, 80), Element(False, 100, 50)))
+        Calques(Couche("Villes.P", Element(False, 10, 80), Element(False, 100, 50)))
         FacteurGrossissement = 1
         Fform1.CheckBox1.Checked = True
         Dim b As Bitmap = Dessiner(0)
@@ -62,7 +89,7 @@ Public Class Dessin
     <Fact>
     Public Sub UnClicPrendLeSommetActifDansLaToleranceEtPasAuDela()
         ' The removed element has a vertex right under the click; the active one is 2 px away.
-        Calques(Calque1("Lacs.S", Element(True, 12.25, 20.5), Element(False, 10.25, 20.5, 40, 40)))
+        Calques(Couche("Lacs.S", Element(True, 12.25, 20.5), Element(False, 10.25, 20.5, 40, 40)))
         FacteurGrossissement = 2
         Fform1.NumericUpDown2.Value = 3
         PtEnregistre = New PointF(0, 0)

@@ -27,7 +27,7 @@ Public Class Outils
 
     <Fact>
     Public Sub UnNouvelElementVideSAjouteAuCalqueEtLeTraceRepartDeZero()
-        Calques(Calque1("Lacs.S", Element(False, 10, 10, 30, 10, 30, 30, 10, 10)))
+        Dessin.Calques(Couche("Lacs.S", Dessin.Element(False, 10, 10, 30, 10, 30, 30, 10, 10)))
         PtAnte = New PointF(20, 20)
         ReDim ListeCopieSegment(2)
         Clic("BtnNewDigit")
@@ -40,7 +40,7 @@ Public Class Outils
 
     <Fact>
     Public Sub TerminerUnTraceTropCourtLeRetire()
-        Calques(Calque1("Routes.L", Element(False, 10, 10, 30, 30), Element(False, 50, 50)))
+        Dessin.Calques(Couche("Routes.L", Dessin.Element(False, 10, 10, 30, 30), Dessin.Element(False, 50, 50)))
         YaNouveauPolygone = True
         Clic("BtnStopDigit")
         Assert.Equal(1, TabCalques(0).nPolygones)
@@ -49,7 +49,7 @@ Public Class Outils
 
     <Fact>
     Public Sub TerminerUneSurfaceLaFermeEtLuiDonneLIdentifiantSaisi()
-        Calques(Calque1("Lacs.S", Element(False, 10, 10, 30, 10, 30, 30)))
+        Dessin.Calques(Couche("Lacs.S", Dessin.Element(False, 10, 10, 30, 10, 30, 30)))
         YaNouveauPolygone = True
         ' GroupBox3 attend la saisie : Valider arrive pendant l'attente.
         Dim Valider As New Timer With {.Interval = 1}
@@ -66,7 +66,7 @@ Public Class Outils
 
     <Fact>
     Public Sub ChaqueOutilPrendSonModeEtArreteLesAutres()
-        Calques(Calque1("Lacs.S", Element(False, 10, 10, 30, 10, 30, 30, 10, 10)))
+        Dessin.Calques(Couche("Lacs.S", Dessin.Element(False, 10, 10, 30, 10, 30, 30, 10, 10)))
         Clic("BtnMovePt")
         Assert.Equal(1, YaModifierPoint)
         Assert.Equal(Color.Red, Fform1.BtnMovePt.ForeColor)
@@ -79,8 +79,8 @@ Public Class Outils
 
     ''' <summary>Two squares side by side; their common side runs from (30, 10) to (30, 30).</summary>
     Private Shared Sub DeuxCarres()
-        Calques(Calque1("Zones.S", Element(False, 10, 10, 30, 10, 30, 30, 10, 30, 10, 10),
-                                   Element(False, 30, 30, 30, 10, 50, 10, 50, 30, 30, 30)))
+        Dessin.Calques(Couche("Zones.S", Dessin.Element(False, 10, 10, 30, 10, 30, 30, 10, 30, 10, 10),
+                                   Dessin.Element(False, 30, 30, 30, 10, 50, 10, 50, 30, 30, 30)))
     End Sub
 
     <Fact>
@@ -126,7 +126,7 @@ Public Class Outils
 
     <Fact>
     Public Sub ChangerLIdentifiantDeLaLigneSousLeClic()
-        Calques(Calque1("Routes.L", Element(False, 10, 10, 50, 10), Element(False, 10, 40, 50, 40)))
+        Dessin.Calques(Couche("Routes.L", Dessin.Element(False, 10, 10, 50, 10), Dessin.Element(False, 10, 40, 50, 40)))
         TabCalques(0).FondPolygone(2).Iden = "RN6"
         AfficherIdentifiantAModifier(0, New PointF(30, 42))
         Assert.Equal(2, NumElementChangeIden)
@@ -140,7 +140,7 @@ Public Class Outils
 
     <Fact>
     Public Sub CopierUnArcPrendLesSommetsDansLeSensDuDeuxiemeClic()
-        Calques(Calque1("Zones.S", Element(False, 10, 10, 30, 10, 30, 30, 10, 30, 10, 10), Element(False, 5, 10, 10, 10)))
+        Dessin.Calques(Couche("Zones.S", Dessin.Element(False, 10, 10, 30, 10, 30, 30, 10, 30, 10, 10), Dessin.Element(False, 5, 10, 10, 10)))
         FacteurGrossissement = 2
         ' début (10, 10), sens (10, 30), fin (30, 30), cliqués à un pixel près
         ListeCopieSegment = {New PointF(0, 0), New PointF(21, 19), New PointF(19, 61), New PointF(61, 61)}
@@ -152,7 +152,7 @@ Public Class Outils
 
     <Fact>
     Public Sub AlignerMetLesSommetsDuLassoSurUneDroite()
-        Calques(Calque1("Routes.L", Element(False, 10, 10, 20, 12, 30, 12, 40, 10, 60, 30)))
+        Dessin.Calques(Couche("Routes.L", Dessin.Element(False, 10, 10, 20, 12, 30, 12, 40, 10, 60, 30)))
         ZoneAlignerPointsListe.Clear()
         ZoneAlignerPointsListe.AddRange(Pts(5, 5, 45, 5, 45, 15, 5, 15, 5, 5))
         AlignerPoints()
@@ -167,9 +167,9 @@ Public Class Outils
 
     <Fact>
     Public Sub RechercherCompteSelonChacunDesQuatreModes()
-        Dim Retire As Polygone = Element(True, 5, 5)
+        Dim Retire As Polygone = Dessin.Element(True, 5, 5)
         Retire.Iden = "PARIS"
-        Calques(Calque1("Villes.P", Element(False, 10, 10), Element(False, 20, 10), Element(False, 30, 10), Element(False, 40, 10), Retire))
+        Dessin.Calques(Couche("Villes.P", Dessin.Element(False, 10, 10), Dessin.Element(False, 20, 10), Dessin.Element(False, 30, 10), Dessin.Element(False, 40, 10), Retire))
         Dim Idens As String() = {"PARIS", "PARIS2", "VPARIS", "LYON"}
         For n = 0 To 3
             TabCalques(0).FondPolygone(n + 1).Iden = Idens(n)
@@ -186,7 +186,7 @@ Public Class Outils
 
     <Fact>
     Public Sub AnnulerLeDernierPointRevientAuSommetPrecedent()
-        Calques(Calque1("Routes.L", Element(False, 10, 10, 20, 10, 30, 20)))
+        Dessin.Calques(Couche("Routes.L", Dessin.Element(False, 10, 10, 20, 10, 30, 20)))
         FacteurGrossissement = 2
         Clic("Button51")
         Assert.Equal(Pts(10, 10, 20, 10), Sommets(0, 1))
@@ -195,7 +195,7 @@ Public Class Outils
 
     <Fact>
     Public Sub LeTraceContinuGardeLaPositionCouranteDeLaSouris()
-        Calques(Calque1("Zones.S", Element(False, 10, 10)))
+        Dessin.Calques(Couche("Zones.S", Dessin.Element(False, 10, 10)))
         YaNouveauPolygone = True
         YaContinue = True
         ReDim VectorisationContinue(10)

@@ -20,37 +20,50 @@ Friend Module Programme
         Environment.SetEnvironmentVariable("HOME", maison)
     End Sub
 
-    ''' <summary>One element of points (x1, y1, x2, y2, ...), in image pixels.</summary>
-    Friend Function Element(inactif As Boolean, ParamArray xy As Single()) As Polygone
-        Dim p As New Polygone With {.Iden = "E", .Inactif = inactif, .nPointsPoly = xy.Length \ 2}
-        ReDim p.Coord(p.nPointsPoly)
-        For n = 1 To p.nPointsPoly
-            p.Coord(n) = New PointF(xy(2 * n - 2), xy(2 * n - 1))
-        Next
+    ''' <summary>An element of the points pts, in image pixels.</summary>
+    Friend Function Element(iden As String, inactif As Boolean, ParamArray pts As PointF()) As Polygone
+        Dim p As New Polygone With {.Iden = iden, .Inactif = inactif, .nPointsPoly = pts.Length}
+        ReDim p.Coord(pts.Length)
+        Array.Copy(pts, 0, p.Coord, 1, pts.Length)
         Return p
     End Function
 
-    ''' <summary>Puts the layers into TabCalques and the two lists, the first one selected.</summary>
-    Friend Sub Calques(ParamArray liste As Calque())
-        Fform1.ListBox1.Items.Clear()
-        Fform1.CheckedListBox2.Items.Clear()
-        nCalques = liste.Length
-        TabCalques = liste
-        ReDim TabCalquesCheck(nCalques - 1)
-        ReDim TabCalquesCouleur(nCalques - 1)
-        For k = 0 To nCalques - 1
-            TabCalquesCouleur(k) = Color.Red
-            Fform1.ListBox1.Items.Add(liste(k).NomCalque)
-            Fform1.CheckedListBox2.Items.Add(liste(k).NomCalque)
-        Next
-        Fform1.ListBox1.SelectedIndex = 0
-        Fform1.CheckBox1.Checked = False
-    End Sub
-
-    Friend Function Calque1(nom As String, ParamArray elements As Polygone()) As Calque
+    Friend Function Couche(nom As String, ParamArray elements As Polygone()) As Calque
         Dim c As New Calque With {.NomCalque = nom, .nPolygones = elements.Length}
         ReDim c.FondPolygone(elements.Length)
         Array.Copy(elements, 0, c.FondPolygone, 1, elements.Length)
         Return c
+    End Function
+
+    ''' <summary>
+    ''' A timer that answers each panel waiting on ControleBouton7: the field champ taken into
+    ''' ListBox3 when the field choice offers it, the projection at index projection of ComboBox2.
+    ''' </summary>
+    Friend Function Repondre(champ As String, Optional projection As Integer = 0) As Timer
+        Dim minuterie As New Timer With {.Interval = 50}
+        AddHandler minuterie.Tick, Sub()
+                                       If ControleBouton7 <> 0 Then Exit Sub
+                                       If Fform1.ListBox2.Items.Contains(champ) And Fform1.ListBox3.Items.Count = 0 Then Fform1.ListBox3.Items.Add(champ)
+                                       If Fform1.ComboBox2.Items.Count = 3 Then Fform1.ComboBox2.SelectedIndex = projection
+                                       ControleBouton7 = 1
+                                   End Sub
+        minuterie.Start()
+        Return minuterie
+    End Function
+
+    ''' <summary>
+    ''' A timer that closes the message boxes which end some conversions, keeping their texts in
+    ''' messages, as the user reads and closes them.
+    ''' </summary>
+    Friend Function FermerMessages(messages As List(Of String)) As Timer
+        Dim minuterie As New Timer With {.Interval = 50}
+        AddHandler minuterie.Tick, Sub()
+                                       For Each boite As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.GetType().Name = "MessageBoxForm").ToList()
+                                           messages.Add(boite.Text)
+                                           boite.Close()
+                                       Next
+                                   End Sub
+        minuterie.Start()
+        Return minuterie
     End Function
 End Module
