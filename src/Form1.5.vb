@@ -72,8 +72,7 @@ Partial Public Class Form1
                         ReDim Preserve VectorisationContinue(UBound(VectorisationContinue) + 100)
                     End If
                     ' on rempli les tableaux de coordonnées sans ajout de point intermédiaire avec le curseur
-                    PtEnregistre = New PointF(e.X / FacteurGrossissement, e.Y / FacteurGrossissement)
-                    VectorisationContinue(nPointsContinue) = PtEnregistre
+                    VectorisationContinue(nPointsContinue) = New PointF(e.X / FacteurGrossissement, e.Y / FacteurGrossissement)
 
                     ' tout d'abord on dessine le nouveau calque avec des points
                     MonCrayon3 = New Pen(Color.Red, 1)
@@ -126,7 +125,7 @@ Partial Public Class Form1
                             ' Coord is 1-based and grows by exactly one slot per kept point, so
                             ' nPointsPoly always equals its upper bound after this step.
                             ReDim Preserve CalqueEnCours.FondPolygone(nPoly).Coord(nPointsPoly)
-                            CalqueEnCours.FondPolygone(nPoly).Coord(nPointsPoly) = PtEnregistre
+                            CalqueEnCours.FondPolygone(nPoly).Coord(nPointsPoly) = VectorisationContinue(nPointsContinue)
                             CalqueEnCours.FondPolygone(nPoly).nPointsPoly = nPointsPoly
                         End If
                     End If
@@ -181,9 +180,9 @@ Partial Public Class Form1
             Exit Sub
         End If
 
+        ' PtEnregistre is left alone: a move that the DoEvents of MouseDown lets through must not
+        ' replace the vertex that the click has just captured before MouseDown stores it.
         PtEnCours = e.Location
-        PtEnregistre.X = PtEnCours.X / FacteurGrossissement
-        PtEnregistre.Y = PtEnCours.Y / FacteurGrossissement
         YaTruc = RepererPointDansFond() ' sert à repérer éventuellement le n° de point qui survole
         If YaTruc Then
             If YaTruc = True Then

@@ -259,6 +259,8 @@ Module Operations
         Dim k As Long = FN_NumCalqueSelectionne()
         Dim Texte As String = UCase(Fform1.TextBox4.Text)
         Dim Compte As Long = 0
+        ' Le fond que Button20 vient de redessiner s'affiche d'abord, sinon il recouvrirait le surlignage.
+        Fform1.PictureBox1.Refresh()
         For i As Long = 1 To TabCalques(k).nPolygones
             If TabCalques(k).FondPolygone(i).Inactif Or TabCalques(k).FondPolygone(i).nPointsPoly < 1 Then Continue For
             Dim Iden As String = UCase(TabCalques(k).FondPolygone(i).Iden)

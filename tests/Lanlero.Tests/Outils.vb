@@ -193,8 +193,12 @@ Public Class Outils
         Assert.Equal(New PointF(40, 20), PtAnte)
     End Sub
 
+    ''' <summary>
+    ''' A move stores its own position in the continuous trace, and leaves PtEnregistre, the vertex
+    ''' that a click (MouseDown, whose DoEvents lets moves through) has captured, as it is.
+    ''' </summary>
     <Fact>
-    Public Sub LeTraceContinuGardeLaPositionCouranteDeLaSouris()
+    Public Sub LeTraceContinuGardeLaPositionCouranteSansToucherAuSommetCapture()
         Dessin.Calques(Couche("Zones.S", Dessin.Element(False, 10, 10)))
         YaNouveauPolygone = True
         YaContinue = True
@@ -202,8 +206,9 @@ Public Class Outils
         nPointsContinue = 0
         Fform1.NumericUpDown7.Value = 1
         FacteurGrossissement = 2
-        PtEnregistre = New PointF(0, 0)
+        PtEnregistre = New PointF(10, 10)
         GetType(Form1).GetMethod("PictureBox1_MouseMove", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Fform1, {Fform1, New MouseEventArgs(MouseButtons.Left, 0, 40, 20, 0)})
         Assert.Equal(Pts(10, 10, 20, 10), Sommets(0, 1))
+        Assert.Equal(New PointF(10, 10), PtEnregistre)
     End Sub
 End Class
