@@ -6,6 +6,7 @@ Module Enregistrer
     ''' </summary>
     Public Sub EnregistrerDigitalisation()
         EcrireCalquesAI(FichierAIDigit, NomFichierBitmap, False)
+        JouerSon("Enregistre")
     End Sub
 
     ''' <summary>

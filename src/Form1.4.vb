@@ -558,6 +558,7 @@ suite:
                 ReDim Preserve CalqueEnCours.FondPolygone(nPoly).Coord(nbPtsPoly)
                 CalqueEnCours.FondPolygone(nPoly).Coord(nbPtsPoly) = PtEnregistre
                 CalqueEnCours.FondPolygone(nPoly).nPointsPoly = nbPtsPoly
+                JouerSon("PointNouveau")
                 Select Case YaNouveauPolygone
                   Case True
                     DernierPointsSaisi = PtEnCours

@@ -130,7 +130,8 @@ Partial Module GestionAffichage
     '**************************************************************************
     Public Function CapturerPointDansFond(pt As PointF) As Boolean
         ''Sommet du calque sélectionné sous le clic : PtEnregistre prend ses coordonnées exactes
-        Return ChercherSommet(FN_NumCalqueSelectionne(), pt, PtEnregistre)
+        CapturerPointDansFond = ChercherSommet(FN_NumCalqueSelectionne(), pt, PtEnregistre)
+        If CapturerPointDansFond Then JouerSon("PointTrouve")
     End Function
     '**************************************************************************
     Public Function RepererPointDansFond() As Boolean

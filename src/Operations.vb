@@ -246,6 +246,7 @@ Module Operations
         Dim k As Long = FN_NumCalqueSelectionne()
         TabCalques(k).FondPolygone(NumElementChangeIden).Iden = Fform1.TextBox3.Text
         CalqueEnCours = TabCalques(k)
+        JouerSon("IdenModifie")
         EnregistrerDigitalisation()
         ModifIdenEncours = 0
         FermerDialogueIdentifiant(Fform1.GroupBox8)
@@ -270,6 +271,7 @@ Module Operations
                 Compte += 1
             End If
         Next
+        If Compte > 0 Then JouerSon("TrouveIden")
         Fform1.Label16.Text = RechercheResource("T0103") & " " & Compte
         Fform1.Label16.Show()
     End Sub
