@@ -30,8 +30,6 @@ Partial Module GestionAffichage
         ''Couleur neutre, sans remplissage, pour les calques non sélectionnés
         Dim Neutre As Boolean = Fform1.CheckBox7.Checked And numCalque <> FN_NumCalqueSelectionne()
         If Neutre Then
-            PinceauNeutre.Color = Fform1.ColorDialog2.Color
-            PlumeNeutre.Color = Fform1.ColorDialog2.Color
             Plume = PlumeNeutre
             Pinceau = PinceauNeutre
             Marques = Fform1.CheckBox8.Checked

@@ -59,8 +59,12 @@ Public Class Dessin
         Calques(Couche("Routes.L"), Couche("Lacs.S", Element(False, 10, 10, 30, 10, 30, 30, 10, 30)))
         FacteurGrossissement = 2
         Fform1.CheckBox7.Checked = True
-        Fform1.ColorDialog2.Color = Color.Blue
+        ' The neutral brush and pen, as Button49 sets them from ColorDialog2.
+        PinceauNeutre.Color = Color.Blue
+        PlumeNeutre.Color = Color.Blue
         Dim b As Bitmap = Dessiner(1)
+        PinceauNeutre.Color = Color.Silver
+        PlumeNeutre.Color = Color.Silver
         Assert.Equal(Color.Blue.ToArgb(), b.GetPixel(40, 20).ToArgb())
         Assert.Equal(0, b.GetPixel(40, 40).A)
     End Sub
