@@ -147,6 +147,7 @@ Public Class Dialog1
         Application.DoEvents()
         Valider_Button.Hide()
         Annuler_Button.Hide()
+        CollerGeo_Button.Hide()
         Application.DoEvents()
 
     End Sub
@@ -542,6 +543,8 @@ ErreurColler:
                 IO.File.Delete(FichierTempGeoRef)
                 FichierTempGeoRef = CheminMesDocumentsLanlero & "GeoReferencement.GeoRef"
                 TexteGeoReferencement = ""
+                ' New points are asked their own file when first saved.
+                FichierPermGeoRef = ""
                 ' Five rows (0 to 4) and a single column 0.
                 ReDim GeoRefCoord(4, 0)
                 nGeoRefCoord = 0

@@ -602,6 +602,7 @@ suite:
                   EnregistrerDigitalisation()
                   BtnAddPt.Hide()
                   BtnRemPt.Hide()
+                  Button51.Hide()
                   GroupBox4.Show()
                   GroupBox5.Show()
                   Application.DoEvents()

@@ -389,9 +389,9 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Ends the element being traced: a surface is closed on its first vertex; one too short (a
-    ''' surface under three vertices, a line under two) is dropped, and so is one whose identifier
-    ''' is cancelled.
+    ''' Ends the element being traced: a surface's ring stays open, without the click that closed
+    ''' it on its first vertex (the writers close it); one too short (a surface under three
+    ''' vertices, a line under two) is dropped, and so is one whose identifier is cancelled.
     ''' </summary>
     Private Sub BtnStopDigit_Click(sender As Object, e As EventArgs) Handles BtnStopDigit.Click
         Dim k As Long = FN_NumCalqueSelectionne()
@@ -399,12 +399,11 @@ Partial Public Class Form1
         YaNouveauPolygone = False
         With TabCalques(k).FondPolygone(TabCalques(k).nPolygones)
             If FN_TypeCalqueSelectionne(k) = ".S" Then
-                If .nPointsPoly > 0 AndAlso .Coord(.nPointsPoly) <> .Coord(1) Then
-                    .nPointsPoly += 1
+                If .nPointsPoly > 1 AndAlso .Coord(.nPointsPoly) = .Coord(1) Then
+                    .nPointsPoly -= 1
                     ReDim Preserve .Coord(.nPointsPoly)
-                    .Coord(.nPointsPoly) = .Coord(1)
                 End If
-                Garder = .nPointsPoly >= 4
+                Garder = .nPointsPoly >= 3
             Else
                 Garder = .nPointsPoly >= 2
             End If

@@ -302,17 +302,7 @@ SupprimerCalqueSortie:
         Dim CalqueCentroides As Calque
 
         Dim NombrePolygonesCalquePolygone As Long
-        Dim IdenCourant As String
-        Dim IdenCentroide As String
-        Dim TailleCourante As Double
-        Dim NombreIdensUniques As Long
-        Dim ListeIdens() As String
-        Dim ListeIndex() As Long
-        Dim ListeTailles() As Double
-        Dim ListeIndexIdens As Long
-        Dim TailleRef As Double
         Dim Compteur As Long
-        Dim IndexPolygonePlusGrand As Long
         Dim Retour As String
 
         IndexCalque = FN_NumCalqueSelectionne()
@@ -351,6 +341,9 @@ SupprimerCalqueSortie:
         ReDim Preserve TabCalquesCheck(nCalques - 1)
         ReDim Preserve TabCalquesCouleur(nCalques - 1)
         TabCalques(nCalques - 1).NomCalque = NomCalqueGenere
+        ' Paired as Button4 pairs them, the two layers name each other in NomCalqueAssocie.
+        TabCalques(nCalques - 1).NomCalqueAssocie = NomCalque
+        TabCalques(IndexCalque).NomCalqueAssocie = NomCalqueGenere
         TabCalquesCouleur(nCalques - 1) = FN_ChoixCouleurCalque()
         Fform1.ListBox1.Items.Add(NomCalqueGenere)
         Fform1.ListBox1.Refresh()
@@ -367,6 +360,54 @@ SupprimerCalqueSortie:
 
         ' définir CalquePolygone comme le calque en cours
         CalqueEnCours = TabCalques(FN_NumCalqueSelectionne())
+
+        NombrePolygonesCalquePolygone = CalqueCentroides.nPolygones
+        Compteur = FN_CentroidesParCle(CalqueCentroides, CalqueEnCours)
+
+        ' Compteur equals the number of distinct keys. Example: 10 source polygons under 7 keys
+        ' give Compteur 7, and the first message then starts with 3.
+        CalqueEnCours.nPolygones = Compteur
+        TabCalques(FN_NumCalqueSelectionne()) = CalqueEnCours
+        DessinerFond()
+        EnregistrerDigitalisation()
+        GestionBarreOutils()
+
+        Retour = ""
+        Dim s1 As String = RechercheResource("T0143")
+        Dim s3 As String = RechercheResource("T0144")
+        Dim s5 As String = RechercheResource("T0258")
+        Dim s7 As String = RechercheResource("T0270")
+        Dim s8 As String = RechercheResource("T0271")
+        If Compteur <> NombrePolygonesCalquePolygone Then
+            Retour = CStr(NombrePolygonesCalquePolygone - Compteur) & s1 & vbCrLf
+            Retour = Retour & s3 & vbCrLf & vbCrLf & vbCrLf & s5
+        Else
+            Retour = s7 & NombrePolygonesCalquePolygone.ToString & s8
+        End If
+
+        MsgBox(Retour, MsgBoxStyle.Information, "Lanlero")
+
+CreerCalqueCentroidesFin:
+    End Sub
+
+    ''' <summary>
+    ''' Button22's rule: into CalqueEnCours, from its slot 1, one centroid per identifier key of
+    ''' CalqueCentroides (the surface layer), that of the key's largest polygon. Returns their number.
+    ''' </summary>
+    Private Function FN_CentroidesParCle(ByVal CalqueCentroides As Calque, ByRef CalqueEnCours As Calque) As Long
+        Dim NombrePolygonesCalquePolygone As Long
+        Dim Compteur As Long
+        Dim IndexPointVirgule As Long
+        Dim IdenCourant As String
+        Dim IdenCentroide As String
+        Dim TailleCourante As Double
+        Dim NombreIdensUniques As Long
+        Dim ListeIdens() As String
+        Dim ListeIndex() As Long
+        Dim ListeTailles() As Double
+        Dim ListeIndexIdens As Long
+        Dim TailleRef As Double
+        Dim IndexPolygonePlusGrand As Long
 
         ' déterminer le nombre de polygone par identifiant
         ' ajouter au calque de polygones le polygone de + grande taille par identifiant
@@ -439,31 +480,36 @@ SupprimerCalqueSortie:
                 End If
             End If
         Next i
+        FN_CentroidesParCle = Compteur
+    End Function
 
-        ' Compteur equals the number of distinct keys. Example: 10 source polygons under 7 keys
-        ' give Compteur 7, and the first message then starts with 3.
-        CalqueEnCours.nPolygones = Compteur
-        TabCalques(FN_NumCalqueSelectionne()) = CalqueEnCours
-        DessinerFond()
-        EnregistrerDigitalisation()
-        GestionBarreOutils()
+    ''' <summary>
+    ''' Element i of surface layer k has received its identifier: when k has a companion point
+    ''' layer, the centroid of the element's key joins it, unless the companion holds that key's.
+    ''' </summary>
+    Public Sub AjouterCentroideAssocie(k As Long, i As Long)
+        Dim kc As Long = FN_NumCalqueAssocie(TabCalques(k).NomCalqueAssocie)
+        If FN_TypeCalqueSelectionne(k) <> ".S" Or kc < 0 Then Exit Sub
+        Dim Centroides As Calque = TabCalques(kc)
+        Dim n As Long = Centroides.nPolygones
+        AjouterCentroides(n, TabCalques(k), Centroides, i)
+        For j As Long = 1 To n - 1
+            If Not Centroides.FondPolygone(j).Inactif And Centroides.FondPolygone(j).Iden = Centroides.FondPolygone(n).Iden Then Exit Sub
+        Next
+        Centroides.nPolygones = n
+        TabCalques(kc) = Centroides
+    End Sub
 
-        Retour = ""
-        Dim s1 As String = RechercheResource("T0143")
-        Dim s3 As String = RechercheResource("T0144")
-        Dim s5 As String = RechercheResource("T0258")
-        Dim s7 As String = RechercheResource("T0270")
-        Dim s8 As String = RechercheResource("T0271")
-        If Compteur <> NombrePolygonesCalquePolygone Then
-            Retour = CStr(NombrePolygonesCalquePolygone - Compteur) & s1 & vbCrLf
-            Retour = Retour & s3 & vbCrLf & vbCrLf & vbCrLf & s5
-        Else
-            Retour = s7 & NombrePolygonesCalquePolygone.ToString & s8
-        End If
-
-        MsgBox(Retour, MsgBoxStyle.Information, "Lanlero")
-
-CreerCalqueCentroidesFin:
+    ''' <summary>
+    ''' With CheckBox5 ticked, after an edit of surface layer k, the centroids of its companion are
+    ''' computed again from it by Button22's rule.
+    ''' </summary>
+    Public Sub RecalculerCentroides(k As Long)
+        Dim kc As Long = FN_NumCalqueAssocie(TabCalques(k).NomCalqueAssocie)
+        If Not Fform1.CheckBox5.Checked Or FN_TypeCalqueSelectionne(k) <> ".S" Or kc < 0 Then Exit Sub
+        Dim Centroides As Calque = TabCalques(kc)
+        Centroides.nPolygones = FN_CentroidesParCle(TabCalques(k), Centroides)
+        TabCalques(kc) = Centroides
     End Sub
 
     ''' <summary>

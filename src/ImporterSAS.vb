@@ -108,9 +108,10 @@ Module ImporterSAS
         ' Création d'un fichier temporaire pour permettre une homologation
         Dim Reader As System.IO.TextReader = New System.IO.StreamReader(FichierSAS, System.Text.Encoding.Default)
         Dim Extrait As String = Reader.ReadToEnd
-        ' Both CRLF and lone CR end up as CRLF, so every line read back from the temporary file
-        ' ends in two characters, which the "+ 2" count below relies on.
+        ' CRLF, lone CR and lone LF all end up as CRLF, so every line read back from the temporary
+        ' file ends in two characters, which the "+ 2" count below relies on.
         Extrait = Replace(Extrait, vbCrLf, vbCr)
+        Extrait = Replace(Extrait, vbLf, vbCr)
         Extrait = Replace(Extrait, vbCr, vbCrLf)
         Dim FichierTempo As New System.IO.StreamWriter(CheminMesDocumentsLanlero & "Temp.txt")
         FichierTempo.Write(Extrait)

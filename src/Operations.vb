@@ -10,17 +10,21 @@ Module Operations
                 Next
             End With
         Next
+        RecalculerCentroides(k)
         CalqueEnCours = TabCalques(k)
     End Sub
 
     Public Sub AjouterPointDansFond()
         ''PtEnregistre s'insère entre Pt_Pour_Ajouter1 et Pt_Pour_Ajouter2 partout où ces deux
-        ''sommets se suivent, dans un sens ou dans l'autre, dans le calque sélectionné
+        ''sommets se suivent, dans un sens ou dans l'autre, dans le calque sélectionné ; l'anneau
+        ''ouvert d'une surface a aussi son côté du dernier sommet au premier
         Dim k As Long = FN_NumCalqueSelectionne()
+        Dim Surface As Boolean = FN_TypeCalqueSelectionne(k) = ".S"
         For i As Long = 1 To TabCalques(k).nPolygones
             With TabCalques(k).FondPolygone(i)
-                For n As Long = .nPointsPoly - 1 To 1 Step -1
-                    If (.Coord(n) = Pt_Pour_Ajouter1 And .Coord(n + 1) = Pt_Pour_Ajouter2) Or (.Coord(n) = Pt_Pour_Ajouter2 And .Coord(n + 1) = Pt_Pour_Ajouter1) Then
+                For n As Long = .nPointsPoly - If(Surface, 0, 1) To 1 Step -1
+                    Dim Suivant As Long = If(n = .nPointsPoly, 1, n + 1)
+                    If (.Coord(n) = Pt_Pour_Ajouter1 And .Coord(Suivant) = Pt_Pour_Ajouter2) Or (.Coord(n) = Pt_Pour_Ajouter2 And .Coord(Suivant) = Pt_Pour_Ajouter1) Then
                         .nPointsPoly += 1
                         ReDim Preserve .Coord(.nPointsPoly)
                         Array.Copy(.Coord, n + 1, .Coord, n + 2, .nPointsPoly - n - 1)
@@ -29,12 +33,14 @@ Module Operations
                 Next
             End With
         Next
+        RecalculerCentroides(k)
         CalqueEnCours = TabCalques(k)
     End Sub
 
     Public Sub SupprimerPointDansFond()
-        ''Le sommet Pt_a_Supprimer quitte tous les éléments du calque sélectionné. Un anneau fermé
-        ''qui perd son premier sommet (donc aussi le dernier) se referme sur le nouveau premier.
+        ''Le sommet Pt_a_Supprimer quitte tous les éléments du calque sélectionné. Une ligne fermée
+        ''qui perd son premier sommet (donc aussi le dernier) se referme sur le nouveau premier ;
+        ''l'anneau d'une surface, ouvert, n'a rien à refermer.
         Dim k As Long = FN_NumCalqueSelectionne()
         For i As Long = 1 To TabCalques(k).nPolygones
             With TabCalques(k).FondPolygone(i)
@@ -49,6 +55,7 @@ Module Operations
                 ReDim Preserve .Coord(m)
             End With
         Next
+        RecalculerCentroides(k)
         CalqueEnCours = TabCalques(k)
     End Sub
 
@@ -56,6 +63,7 @@ Module Operations
         ''L'élément sous le clic (PtEnCours) est retiré (Inactif) ; un bip s'il n'y en a pas
         Dim i As Long = FN_ElementSousPoint(numCalque, PtEnCours)
         If i > 0 Then TabCalques(numCalque).FondPolygone(i).Inactif = True Else Beep()
+        RecalculerCentroides(numCalque)
         CalqueEnCours = TabCalques(numCalque)
     End Sub
 
@@ -123,6 +131,7 @@ Module Operations
                 Next
             End With
         Next
+        RecalculerCentroides(k)
         CalqueEnCours = TabCalques(k)
         DessinerFond()
         EnregistrerDigitalisation()
@@ -161,12 +170,14 @@ Module Operations
 
     ''' <summary>
     ''' The vertices of p from Repere(1) to Repere(3), walked the way that passes Repere(2); a
-    ''' closed ring is walked round. Nothing when p does not hold them in that order.
+    ''' surface's ring (open) or a closed line is walked round. Nothing when p does not hold them
+    ''' in that order.
     ''' </summary>
     Private Function FN_SuiteSommets(p As Polygone, Repere() As PointF) As List(Of PointF)
         Dim m As Long = p.nPointsPoly
-        Dim Anneau As Boolean = m > 2 AndAlso p.Coord(1) = p.Coord(m)
-        If Anneau Then m -= 1
+        Dim Ferme As Boolean = m > 2 AndAlso p.Coord(1) = p.Coord(m)
+        If Ferme Then m -= 1
+        Dim Anneau As Boolean = Ferme OrElse FN_TypeCalqueSelectionne(FN_NumCalqueSelectionne()) = ".S"
         If m < 1 Then Return Nothing
         Dim s As Long = Array.IndexOf(p.Coord, Repere(1), 1, CInt(m))
         If s < 1 Then Return Nothing
@@ -234,6 +245,7 @@ Module Operations
         If FN_IdenRefuse(Fform1.TextBox2) Then Exit Sub
         Dim k As Long = FN_NumCalqueSelectionne()
         TabCalques(k).FondPolygone(TabCalques(k).nPolygones).Iden = Fform1.TextBox2.Text
+        AjouterCentroideAssocie(k, TabCalques(k).nPolygones)
         CalqueEnCours = TabCalques(k)
         EnregistrerDigitalisation()
         FermerDialogueIdentifiant(Fform1.GroupBox3)
@@ -245,6 +257,7 @@ Module Operations
         If FN_IdenRefuse(Fform1.TextBox3) Then Exit Sub
         Dim k As Long = FN_NumCalqueSelectionne()
         TabCalques(k).FondPolygone(NumElementChangeIden).Iden = Fform1.TextBox3.Text
+        RecalculerCentroides(k)
         CalqueEnCours = TabCalques(k)
         JouerSon("IdenModifie")
         EnregistrerDigitalisation()

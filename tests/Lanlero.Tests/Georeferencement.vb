@@ -1,8 +1,16 @@
 Imports System.Xml.Linq
 
 Public Class Georeferencer
+    Private ReadOnly Dialogue As Dialog1
+
+    ''' <summary>
+    ''' Dialog1 is made before any reference point, as the program makes it: its construction
+    ''' checks RadioButton1, which draws the points there are through Dialog1 itself.
+    ''' </summary>
     Public Sub New()
         Preparer()
+        nGeoRefCoord = 0
+        Dialogue = Global.Lanlero.My.MyProject.Forms.Dialog1
     End Sub
 
     ''' <summary>Terms in the program's order: 1, X, X², XY, Y, Y².</summary>
@@ -32,6 +40,28 @@ Public Class Georeferencer
             Assert.InRange(Math.Abs(X_CoefficientsRegressionPolynomiale(i) - cx(i)), 0, Math.Abs(cx(i)) / 1000)
             Assert.InRange(Math.Abs(Y_CoefficientsRegressionPolynomiale(i) - cy(i)), 0, Math.Abs(cy(i)) / 1000)
         Next
+    End Sub
+
+    <Fact>
+    Public Sub ValiderUnPointNeLaissePasLeCollerSansPointEnAttente()
+        FichierPermGeoRef = Path.Combine(Path.GetTempPath(), "lanlero-valider.GeoRef")
+        Dialogue.CollerGeo_Button.Show()
+        Dialogue.TextBox1.Text = "2.35"
+        Dialogue.TextBox2.Text = "48.85"
+        Dialogue.Label1.Text = "IDEN = PARIS"
+        GetType(Dialog1).GetMethod("Valider_Click", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Dialogue, {Nothing, EventArgs.Empty})
+        Assert.Contains("PARIS", TexteGeoReferencement)
+        Assert.False(Outils.Montre(Dialogue.CollerGeo_Button))
+    End Sub
+
+    <Fact>
+    Public Sub DeNouveauxPointsDemandentLeurPropreFichier()
+        FichierTempGeoRef = Path.Combine(Path.GetTempPath(), "lanlero-nouveaux.GeoRef")
+        File.WriteAllText(FichierTempGeoRef, "")
+        FichierPermGeoRef = Path.Combine(Path.GetTempPath(), "points.GeoRef")
+        GetType(Dialog1).GetMethod("NouvGeo_Click", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Dialogue, {Nothing, EventArgs.Empty})
+        Assert.Equal(0, nGeoRefCoord)
+        Assert.Equal("", FichierPermGeoRef)
     End Sub
 
     ''' <summary>

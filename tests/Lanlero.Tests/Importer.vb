@@ -112,14 +112,21 @@ Public Class Importer
         Assert.Contains(vbTab & "ROUTES1", File.ReadAllText(Path.Combine(Dossier, "mif", "DataImport", "routes[Data].txt")))
     End Sub
 
-    <Fact>
-    Public Sub UnFichierTexteArriveParIdentifiantEtSegment()
-        FichierSAS = Fichier("sas/routes_L.txt", "A 0 0 1" & vbCrLf & "A 10 10 1" & vbCrLf & "A 20 0 2" & vbCrLf & "A 30 10 2" & vbCrLf & "B 5 5 1" & vbCrLf & "B 15 20 1" & vbCrLf)
+    <Theory>
+    <InlineData(vbCrLf)>
+    <InlineData(vbCr)>
+    <InlineData(vbLf)>
+    Public Sub UnFichierTexteArriveParIdentifiantEtSegment(fin As String)
+        ' B's ten vertices: more lines than characters a line, where a count of two end
+        ' characters a line against one goes past the file's length before its end.
+        Dim lignes As String() = {"A 0 0 1", "A 10 10 1", "A 20 0 2", "A 30 10 2"}.Concat(Enumerable.Range(1, 10).Select(Function(n) "B " & n & " 5 1")).ToArray()
+        FichierSAS = Fichier("sas/routes_L.txt", String.Join(fin, lignes) & fin)
         Using Repondre("")
             ImporterFichierSAS()
         End Using
 
         Assert.Equal({"ROUTES.L: A-1 A-2 B-1"}, Lus())
+        Assert.Equal(10, TabCalques(0).FondPolygone(3).nPointsPoly)
     End Sub
 
     <Fact>

@@ -15,6 +15,17 @@ Public Class Outils
         GetType(Form1).GetMethod(bouton & "_Click", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Fform1, {Fform1, EventArgs.Empty})
     End Sub
 
+    ''' <summary>GroupBox3 attend la saisie : iden est tapé et validé pendant l'attente.</summary>
+    Friend Shared Sub RepondreIdentifiant(iden As String)
+        Dim Valider As New Timer With {.Interval = 1}
+        AddHandler Valider.Tick, Sub()
+                                     Valider.Stop()
+                                     Fform1.TextBox2.Text = iden
+                                     Operations.ErreurIdenControlesCreation()
+                                 End Sub
+        Valider.Start()
+    End Sub
+
     Private Shared Function Sommets(k As Long, i As Long) As PointF()
         With TabCalques(k).FondPolygone(i)
             Return .Coord.Skip(1).Take(CInt(.nPointsPoly)).ToArray()
@@ -27,7 +38,7 @@ Public Class Outils
 
     <Fact>
     Public Sub UnNouvelElementVideSAjouteAuCalqueEtLeTraceRepartDeZero()
-        Dessin.Calques(Couche("Lacs.S", Dessin.Element(False, 10, 10, 30, 10, 30, 30, 10, 10)))
+        Dessin.Calques(Couche("Lacs.S", Dessin.Element(False, 10, 10, 30, 10, 30, 30)))
         PtAnte = New PointF(20, 20)
         ReDim ListeCopieSegment(2)
         Clic("BtnNewDigit")
@@ -45,28 +56,26 @@ Public Class Outils
         Clic("BtnStopDigit")
         Assert.Equal(1, TabCalques(0).nPolygones)
         Assert.False(YaNouveauPolygone)
+        ' Deux sommets et le clic de fermeture sur le premier : sous les trois sommets d'une surface.
+        Dessin.Calques(Couche("Lacs.S", Dessin.Element(False, 10, 10, 30, 10, 10, 10)))
+        Clic("BtnStopDigit")
+        Assert.Equal(0, TabCalques(0).nPolygones)
     End Sub
 
     <Fact>
-    Public Sub TerminerUneSurfaceLaFermeEtLuiDonneLIdentifiantSaisi()
-        Dessin.Calques(Couche("Lacs.S", Dessin.Element(False, 10, 10, 30, 10, 30, 30)))
+    Public Sub TerminerUneSurfaceLaisseSonAnneauOuvertEtLuiDonneLIdentifiantSaisi()
+        ' Trois sommets et le clic de fermeture sur le premier.
+        Dessin.Calques(Couche("Lacs.S", Dessin.Element(False, 10, 10, 30, 10, 30, 30, 10, 10)))
         YaNouveauPolygone = True
-        ' GroupBox3 attend la saisie : Valider arrive pendant l'attente.
-        Dim Valider As New Timer With {.Interval = 1}
-        AddHandler Valider.Tick, Sub()
-                                     Valider.Stop()
-                                     Fform1.TextBox2.Text = "LAC1"
-                                     Operations.ErreurIdenControlesCreation()
-                                 End Sub
-        Valider.Start()
+        RepondreIdentifiant("LAC1")
         Clic("BtnStopDigit")
-        Assert.Equal(Pts(10, 10, 30, 10, 30, 30, 10, 10), Sommets(0, 1))
+        Assert.Equal(Pts(10, 10, 30, 10, 30, 30), Sommets(0, 1))
         Assert.Equal("LAC1", TabCalques(0).FondPolygone(1).Iden)
     End Sub
 
     <Fact>
     Public Sub ChaqueOutilPrendSonModeEtArreteLesAutres()
-        Dessin.Calques(Couche("Lacs.S", Dessin.Element(False, 10, 10, 30, 10, 30, 30, 10, 10)))
+        Dessin.Calques(Couche("Lacs.S", Dessin.Element(False, 10, 10, 30, 10, 30, 30)))
         Clic("BtnMovePt")
         Assert.Equal(1, YaModifierPoint)
         Assert.Equal(Color.Red, Fform1.BtnMovePt.ForeColor)
@@ -79,8 +88,8 @@ Public Class Outils
 
     ''' <summary>Two squares side by side; their common side runs from (30, 10) to (30, 30).</summary>
     Private Shared Sub DeuxCarres()
-        Dessin.Calques(Couche("Zones.S", Dessin.Element(False, 10, 10, 30, 10, 30, 30, 10, 30, 10, 10),
-                                   Dessin.Element(False, 30, 30, 30, 10, 50, 10, 50, 30, 30, 30)))
+        Dessin.Calques(Couche("Zones.S", Dessin.Element(False, 10, 10, 30, 10, 30, 30, 10, 30),
+                                   Dessin.Element(False, 30, 30, 30, 10, 50, 10, 50, 30)))
     End Sub
 
     <Fact>
@@ -89,8 +98,8 @@ Public Class Outils
         Pt_a_Deplacer = New PointF(30, 10)
         PtEnregistre = New PointF(32, 8)
         DeplacerPointDansFond()
-        Assert.Equal(Pts(10, 10, 32, 8, 30, 30, 10, 30, 10, 10), Sommets(0, 1))
-        Assert.Equal(Pts(30, 30, 32, 8, 50, 10, 50, 30, 30, 30), Sommets(0, 2))
+        Assert.Equal(Pts(10, 10, 32, 8, 30, 30, 10, 30), Sommets(0, 1))
+        Assert.Equal(Pts(30, 30, 32, 8, 50, 10, 50, 30), Sommets(0, 2))
     End Sub
 
     <Fact>
@@ -100,17 +109,23 @@ Public Class Outils
         Pt_Pour_Ajouter2 = New PointF(30, 30)
         PtEnregistre = New PointF(31, 20)
         AjouterPointDansFond()
-        Assert.Equal(Pts(10, 10, 30, 10, 31, 20, 30, 30, 10, 30, 10, 10), Sommets(0, 1))
-        Assert.Equal(Pts(30, 30, 31, 20, 30, 10, 50, 10, 50, 30, 30, 30), Sommets(0, 2))
+        Assert.Equal(Pts(10, 10, 30, 10, 31, 20, 30, 30, 10, 30), Sommets(0, 1))
+        Assert.Equal(Pts(30, 30, 31, 20, 30, 10, 50, 10, 50, 30), Sommets(0, 2))
+        ' Le côté qui referme l'anneau ouvert du second carré, du dernier sommet au premier.
+        Pt_Pour_Ajouter1 = New PointF(30, 30)
+        Pt_Pour_Ajouter2 = New PointF(50, 30)
+        PtEnregistre = New PointF(40, 32)
+        AjouterPointDansFond()
+        Assert.Equal(Pts(30, 30, 31, 20, 30, 10, 50, 10, 50, 30, 40, 32), Sommets(0, 2))
     End Sub
 
     <Fact>
-    Public Sub SupprimerLePremierSommetDUnAnneauLeLaisseFerme()
+    Public Sub SupprimerLePremierSommetDUneSurfaceLaisseSonAnneauOuvert()
         DeuxCarres()
         Pt_a_Supprimer = New PointF(10, 10)
         SupprimerPointDansFond()
-        Assert.Equal(Pts(30, 10, 30, 30, 10, 30, 30, 10), Sommets(0, 1))
-        Assert.Equal(5, TabCalques(0).FondPolygone(2).nPointsPoly)
+        Assert.Equal(Pts(30, 10, 30, 30, 10, 30), Sommets(0, 1))
+        Assert.Equal(4, TabCalques(0).FondPolygone(2).nPointsPoly)
     End Sub
 
     <Fact>
@@ -140,7 +155,7 @@ Public Class Outils
 
     <Fact>
     Public Sub CopierUnArcPrendLesSommetsDansLeSensDuDeuxiemeClic()
-        Dessin.Calques(Couche("Zones.S", Dessin.Element(False, 10, 10, 30, 10, 30, 30, 10, 30, 10, 10), Dessin.Element(False, 5, 10, 10, 10)))
+        Dessin.Calques(Couche("Zones.S", Dessin.Element(False, 10, 10, 30, 10, 30, 30, 10, 30), Dessin.Element(False, 5, 10, 10, 10)))
         FacteurGrossissement = 2
         ' début (10, 10), sens (10, 30), fin (30, 30), cliqués à un pixel près
         ListeCopieSegment = {New PointF(0, 0), New PointF(21, 19), New PointF(19, 61), New PointF(61, 61)}
@@ -191,6 +206,28 @@ Public Class Outils
         Clic("Button51")
         Assert.Equal(Pts(10, 10, 20, 10), Sommets(0, 1))
         Assert.Equal(New PointF(40, 20), PtAnte)
+    End Sub
+
+    ''' <summary>
+    ''' Whether the control itself is shown, its form being closed in the tests: out of its parent,
+    ''' Visible reads the control's own state.
+    ''' </summary>
+    Friend Shared Function Montre(c As Control) As Boolean
+        Dim parent As Control = c.Parent
+        c.Parent = Nothing
+        Montre = c.Visible
+        c.Parent = parent
+    End Function
+
+    <Fact>
+    Public Sub UnPointPlaceNeLaissePasLAnnulationDuDernierPoint()
+        Dessin.Calques(Couche("Villes.P"))
+        RepondreIdentifiant("PARIS")
+        Clic("BtnNewDigit")
+        GetType(Form1).GetMethod("PictureBox1_MouseDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Fform1, {Fform1, New MouseEventArgs(MouseButtons.Left, 1, 40, 20, 0)})
+        Assert.Equal(Pts(40, 20), Sommets(0, 1))
+        Assert.Equal("PARIS", TabCalques(0).FondPolygone(1).Iden)
+        Assert.False(Montre(Fform1.Button51))
     End Sub
 
     ''' <summary>

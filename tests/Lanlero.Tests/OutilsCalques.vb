@@ -23,8 +23,8 @@ Public Class OutilsCalques
 
     <Fact>
     Public Sub AireEtCentreDUneSurfaceQuiContientSonCentre()
-        ' anneau fermé, parcouru dans l'autre sens que le U ci-dessous
-        Dim carre As Calque = Couche("Zone.S", Element("A", 0, 0, 0, 10, 10, 10, 10, 0, 0, 0))
+        ' parcouru dans l'autre sens que le U ci-dessous
+        Dim carre As Calque = Couche("Zone.S", Element("A", 0, 0, 0, 10, 10, 10, 10, 0))
         Assert.Equal(100.0, FN_PolygonArea(carre.FondPolygone(1)), 6)
         Assert.Equal(New PointF(5, 5), CalculerCentroide(carre, 1))
         Assert.False(PointHorsPolygone)
@@ -40,11 +40,63 @@ Public Class OutilsCalques
         Assert.True(PointHorsPolygone)
     End Sub
 
+    ''' <summary>Zones.S and its companion for centroids, Zones.P, paired as Button4 pairs them.</summary>
+    Private Sub ZonesEtCentroides(surfaces As Polygone(), ParamArray centroides As Polygone())
+        Dessin.Calques(Couche("Zones.S", surfaces), Couche("Zones.P", centroides))
+        TabCalques(0).NomCalqueAssocie = "Zones.P"
+        TabCalques(1).NomCalqueAssocie = "Zones.S"
+        FichierAIDigit = Path.Combine(Dossier, "projet.AI")
+        FacteurGrossissement = 1
+    End Sub
+
+    Private Shared Function Centroide(k As Long, i As Long) As PointF
+        Return TabCalques(k).FondPolygone(i).Coord(1)
+    End Function
+
+    <Fact>
+    Public Sub UneSurfaceIdentifieeDonneLeCentroideDeSaCleAuCalqueAssocie()
+        ZonesEtCentroides({Element("", 10, 10, 30, 10, 30, 30, 10, 30), Element("", 40, 10, 60, 10, 60, 30)})
+        TabCalques(0).nPolygones = 1 ' la seconde surface n'est pas encore tracée
+        For Each iden In {"A", "A"}
+            Fform1.TextBox2.Text = iden
+            Operations.ErreurIdenControlesCreation()
+            TabCalques(0).nPolygones = 2
+        Next
+        ' La seconde surface a la clé de la première (son identifiant), qui a déjà son centroïde.
+        Assert.Equal(1, TabCalques(1).nPolygones)
+        Assert.Equal("A-1", TabCalques(1).FondPolygone(1).Iden)
+        Assert.Equal(New PointF(20, 20), Centroide(1, 1))
+        Assert.Contains("%AI3_Note:A-1", File.ReadAllText(FichierAIDigit))
+    End Sub
+
+    <Fact>
+    Public Sub LaCase5RecalculeLesCentroidesApresUneModificationEtSinonLesLaisse()
+        ZonesEtCentroides({Element("A", 10, 10, 30, 10, 30, 30, 10, 30), Element("B", 40, 10, 60, 10, 60, 30, 40, 30)},
+                          Element("A-1", 20, 20), Element("B-1", 50, 20))
+        Fform1.CheckBox5.Checked = False
+        Pt_a_Deplacer = New PointF(10, 10)
+        PtEnregistre = New PointF(0, 0)
+        DeplacerPointDansFond()
+        Assert.Equal(New PointF(20, 20), Centroide(1, 1))
+
+        Fform1.CheckBox5.Checked = True
+        Pt_a_Deplacer = New PointF(30, 30)
+        PtEnregistre = New PointF(36, 36)
+        DeplacerPointDansFond()
+        Assert.Equal(CalculerCentroide(TabCalques(0), 1), Centroide(1, 1))
+        Assert.NotEqual(New PointF(20, 20), Centroide(1, 1))
+        PtEnCours = New PointF(50, 20)
+        SupprimerElement(0)
+        Fform1.CheckBox5.Checked = False
+        Assert.True(TabCalques(1).FondPolygone(2).Inactif)
+        Assert.Equal("B-1", TabCalques(1).FondPolygone(2).Iden)
+    End Sub
+
     <Fact>
     Public Sub PointsDansSurfacesEcritLaSurfaceDeChaquePointActif()
         Dim inactif As Polygone = Element("v4-1", 5, 5)
         inactif.Inactif = True
-        Dessin.Calques(Couche("Communes.S", Element("A-1", 0, 0, 10, 0, 10, 10, 0, 10, 0, 0), Element("B-2", 10, 0, 20, 0, 20, 10, 10, 10)),
+        Dessin.Calques(Couche("Communes.S", Element("A-1", 0, 0, 10, 0, 10, 10, 0, 10), Element("B-2", 10, 0, 20, 0, 20, 10, 10, 10)),
                 Couche("Villes.P", Element("v1-1", 5, 5), Element("v2-1", 15, 2), Element("v3-1", 25, 5), inactif),
                 Couche("Routes.L", Element("r-1", 0, 0, 20, 10)))
         FichierAIDigit = Path.Combine(Dossier, "projet.AI")
@@ -92,13 +144,13 @@ Public Class OutilsCalques
     End Sub
 
     ''' <summary>
-    ''' Generalising a closed ring: the point DP drops goes, even if an earlier run on another layer
+    ''' Generalising a surface's ring: the point DP drops goes, even if an earlier run on another layer
     ''' had it as a first vertex, and the first and last vertices stay once, in the new layer
     ''' and in the one made for the other surface layer (CheckBox11).
     ''' </summary>
     <Fact>
     Public Sub LaGeneralisationGardeUneFoisLePremierEtLeDernierSommet()
-        Dim anneau() As Single = {0, 0, 5, 0.01, 10, 0, 10, 10, 0, 10, 0, 0}
+        Dim anneau() As Single = {0, 0, 5, 0.01, 10, 0, 10, 10, 0, 10}
         Dessin.Calques(Couche("Zone.S", Element("A-1", anneau)), Couche("Parcelles.S", Element("P-1", anneau)))
         FichierAIDigit = Path.Combine(Dossier, "projet.AI")
         CouleursCalquesDefinir() ' comme au chargement de Form1
@@ -119,10 +171,10 @@ Public Class OutilsCalques
         Clic("Button47")
         minuterie.Stop()
 
-        Dim attendu = {New PointF(0, 0), New PointF(10, 0), New PointF(10, 10), New PointF(0, 10), New PointF(0, 0)}
+        Dim attendu = {New PointF(0, 0), New PointF(10, 0), New PointF(10, 10), New PointF(0, 10)}
         Assert.Equal({"Zone.S", "Parcelles.S", "Zone Gen[F=1].S", "Parcelles Gen[F=1]_R.S"}, Fform1.ListBox1.Items.Cast(Of String)())
         For Each generalise In {TabCalques(2), TabCalques(3)}
-            Assert.Equal(5L, generalise.FondPolygone(1).nPointsPoly)
+            Assert.Equal(4L, generalise.FondPolygone(1).nPointsPoly)
             Assert.Equal(attendu, generalise.FondPolygone(1).Coord.Skip(1))
         Next
     End Sub
