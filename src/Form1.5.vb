@@ -433,6 +433,9 @@ Partial Public Class Form1
             ReDim Preserve TabCalques(k).FondPolygone(TabCalques(k).nPolygones)
             CalqueEnCours = TabCalques(k)
         End If
+        ' Le premier clic du tracé a caché les panneaux des calques et des options.
+        GroupBox4.Show()
+        GroupBox5.Show()
         ReInitialiserVarBoutons()
         DessinerFond()
         GestionBarreOutils()

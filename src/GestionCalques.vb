@@ -508,6 +508,8 @@ CreerCalqueCentroidesFin:
         Dim kc As Long = FN_NumCalqueAssocie(TabCalques(k).NomCalqueAssocie)
         If Not Fform1.CheckBox5.Checked Or FN_TypeCalqueSelectionne(k) <> ".S" Or kc < 0 Then Exit Sub
         Dim Centroides As Calque = TabCalques(kc)
+        ' The table is refilled from slot 1: no old slot, nor its Inactif mark, is kept.
+        ReDim Centroides.FondPolygone(0)
         Centroides.nPolygones = FN_CentroidesParCle(TabCalques(k), Centroides)
         TabCalques(kc) = Centroides
     End Sub

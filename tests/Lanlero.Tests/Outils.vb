@@ -50,12 +50,16 @@ Public Class Outils
     End Sub
 
     <Fact>
-    Public Sub TerminerUnTraceTropCourtLeRetire()
-        Dessin.Calques(Couche("Routes.L", Dessin.Element(False, 10, 10, 30, 30), Dessin.Element(False, 50, 50)))
-        YaNouveauPolygone = True
+    Public Sub TerminerUnTraceTropCourtLeRetireEtRendLesPanneaux()
+        Dessin.Calques(Couche("Routes.L", Dessin.Element(False, 10, 10, 30, 30)))
+        Clic("BtnNewDigit")
+        ' Le premier clic du tracé cache les panneaux des calques et des options.
+        GetType(Form1).GetMethod("PictureBox1_MouseDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Fform1, {Fform1, New MouseEventArgs(MouseButtons.Left, 1, 50, 50, 0)})
+        Assert.False(Montre(Fform1.GroupBox4))
         Clic("BtnStopDigit")
         Assert.Equal(1, TabCalques(0).nPolygones)
         Assert.False(YaNouveauPolygone)
+        Assert.True(Montre(Fform1.GroupBox4) And Montre(Fform1.GroupBox5))
         ' Deux sommets et le clic de fermeture sur le premier : sous les trois sommets d'une surface.
         Dessin.Calques(Couche("Lacs.S", Dessin.Element(False, 10, 10, 30, 10, 10, 10)))
         Clic("BtnStopDigit")

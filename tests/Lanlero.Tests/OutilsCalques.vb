@@ -93,6 +93,26 @@ Public Class OutilsCalques
     End Sub
 
     <Fact>
+    Public Sub UnCentroideRecalculeNePrendPasLaMarqueDuRetireQuiOccupaitSaPlace()
+        ' A retirée, puis tracée de nouveau plus grande : le centroïde retiré de A tient la place 1.
+        Dim retire As Polygone = Element("A", 10, 10, 30, 10, 30, 30, 10, 30)
+        retire.Inactif = True
+        Dim centroideRetire As Polygone = Element("A-1", 20, 20)
+        centroideRetire.Inactif = True
+        ZonesEtCentroides({retire, Element("B", 40, 10, 60, 10, 60, 30, 40, 30), Element("A", 10, 40, 50, 40, 50, 80, 10, 80)},
+                          centroideRetire, Element("B-1", 50, 20), Element("A-1", 30, 60))
+        Fform1.CheckBox5.Checked = True
+        Pt_a_Deplacer = New PointF(60, 30)
+        PtEnregistre = New PointF(62, 32)
+        DeplacerPointDansFond()
+        Fform1.CheckBox5.Checked = False
+        Assert.Equal(2, TabCalques(1).nPolygones)
+        Assert.Equal({"B-1", "A-1"}, {TabCalques(1).FondPolygone(1).Iden, TabCalques(1).FondPolygone(2).Iden})
+        Assert.False(TabCalques(1).FondPolygone(1).Inactif Or TabCalques(1).FondPolygone(2).Inactif)
+        Assert.Equal(New PointF(30, 60), Centroide(1, 2))
+    End Sub
+
+    <Fact>
     Public Sub PointsDansSurfacesEcritLaSurfaceDeChaquePointActif()
         Dim inactif As Polygone = Element("v4-1", 5, 5)
         inactif.Inactif = True
