@@ -11,8 +11,13 @@ Public Class Outils
         Fform1.NumericUpDown2.Value = 3
     End Sub
 
-    Private Shared Sub Clic(bouton As String)
-        GetType(Form1).GetMethod(bouton & "_Click", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Fform1, {Fform1, EventArgs.Empty})
+    ''' <summary>Calls Form1's handler methode, as its event would, with the arguments e.</summary>
+    Private Shared Sub Appeler(methode As String, e As EventArgs)
+        GetType(Form1).GetMethod(methode, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Fform1, {Fform1, e})
+    End Sub
+
+    Friend Shared Sub Clic(bouton As String)
+        Appeler(bouton & "_Click", EventArgs.Empty)
     End Sub
 
     ''' <summary>GroupBox3 attend la saisie : iden est tapé et validé pendant l'attente.</summary>
@@ -54,7 +59,7 @@ Public Class Outils
         Dessin.Calques(Couche("Routes.L", Dessin.Element(False, 10, 10, 30, 30)))
         Clic("BtnNewDigit")
         ' Le premier clic du tracé cache les panneaux des calques et des options.
-        GetType(Form1).GetMethod("PictureBox1_MouseDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Fform1, {Fform1, New MouseEventArgs(MouseButtons.Left, 1, 50, 50, 0)})
+        Appeler("PictureBox1_MouseDown", New MouseEventArgs(MouseButtons.Left, 1, 50, 50, 0))
         Assert.False(Montre(Fform1.GroupBox4))
         Clic("BtnStopDigit")
         Assert.Equal(1, TabCalques(0).nPolygones)
@@ -228,7 +233,7 @@ Public Class Outils
         Dessin.Calques(Couche("Villes.P"))
         RepondreIdentifiant("PARIS")
         Clic("BtnNewDigit")
-        GetType(Form1).GetMethod("PictureBox1_MouseDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Fform1, {Fform1, New MouseEventArgs(MouseButtons.Left, 1, 40, 20, 0)})
+        Appeler("PictureBox1_MouseDown", New MouseEventArgs(MouseButtons.Left, 1, 40, 20, 0))
         Assert.Equal(Pts(40, 20), Sommets(0, 1))
         Assert.Equal("PARIS", TabCalques(0).FondPolygone(1).Iden)
         Assert.False(Montre(Fform1.Button51))
@@ -248,7 +253,7 @@ Public Class Outils
         Fform1.NumericUpDown7.Value = 1
         FacteurGrossissement = 2
         PtEnregistre = New PointF(10, 10)
-        GetType(Form1).GetMethod("PictureBox1_MouseMove", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Fform1, {Fform1, New MouseEventArgs(MouseButtons.Left, 0, 40, 20, 0)})
+        Appeler("PictureBox1_MouseMove", New MouseEventArgs(MouseButtons.Left, 0, 40, 20, 0))
         Assert.Equal(Pts(10, 10, 20, 10), Sommets(0, 1))
         Assert.Equal(New PointF(10, 10), PtEnregistre)
     End Sub

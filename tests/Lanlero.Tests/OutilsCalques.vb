@@ -17,10 +17,6 @@ Public Class OutilsCalques
         Element.Iden = iden
     End Function
 
-    Private Shared Sub Clic(bouton As String)
-        GetType(Form1).GetMethod(bouton & "_Click", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Fform1, {Fform1, EventArgs.Empty})
-    End Sub
-
     <Fact>
     Public Sub AireEtCentreDUneSurfaceQuiContientSonCentre()
         ' parcouru dans l'autre sens que le U ci-dessous
@@ -153,7 +149,7 @@ Public Class OutilsCalques
         AddHandler minuterie.Tick, Sub()
                                        If annule Then Fform1.ListBox4.SetSelected(0, True) : ControleBouton7 = 1 : Exit Sub
                                        annule = True
-                                       Clic("Button60")
+                                       Outils.Clic("Button60")
                                    End Sub
         minuterie.Start()
         AgregerPolys.LireDonneesAgregation()
@@ -188,7 +184,7 @@ Public Class OutilsCalques
                                        Next
                                    End Sub
         minuterie.Start()
-        Clic("Button47")
+        Outils.Clic("Button47")
         minuterie.Stop()
 
         Dim attendu = {New PointF(0, 0), New PointF(10, 0), New PointF(10, 10), New PointF(0, 10)}
