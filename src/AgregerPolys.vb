@@ -138,10 +138,11 @@ Module AgregerPolys
                         ReDim Preserve TabloSeNonExternes(nSe0 + i)
                         'Boucle de segment (fin de polygone)
                         For j = 1 To i
-                            ' Skips a segment that retraces the last stored one in either
-                            ' direction. Only the last stored segment is compared; duplicates
-                            ' elsewhere are removed by the pass below.
-                            If nSe0 > 1 Then
+                            ' Skips a segment that retraces the last one stored for this polygon
+                            ' in either direction. Only that segment is compared; a side shared
+                            ' with another polygon is stored for each, and the pass below drops
+                            ' both copies.
+                            If j > 1 Then
                                 If TabloSeNonExternes(nSe0).ptDepart = TabloPtsPoly(j) And
                                         TabloSeNonExternes(nSe0).ptArrivee = TabloPtsPoly(j - 1) Then
                                     GoTo 111
@@ -274,18 +275,6 @@ Module AgregerPolys
                             iSe = 1
                             GoTo 9
                         End If
-
-                        If SeCourant.ptDepart = SeTest.ptDepart Then
-                            nPtsPoly = nPtsPoly + 1
-                            ReDim Preserve TabloPtsPoly(nPtsPoly)
-                            TabloPtsPoly(nPtsPoly - 1) = SeTest.ptArrivee
-                            TabloSeExternes(iSe).valide = False
-                            nSe = nSe + 1
-                            SeCourant.ptDepart = SeTest.ptDepart
-                            SeCourant.ptArrivee = SeTest.ptArrivee
-                            iSe = 1
-                            GoTo 9
-                        End If
                     End If
 9:
                 Next
@@ -303,7 +292,7 @@ Module AgregerPolys
                         For j = 0 To Grpth.PointCount - 1
                             If Grpth.PathPoints(j) <> Grpth2.PathPoints(j) Then nPtsErr = nPtsErr + 1
                         Next j
-                        If nPtsErr = 0 Then GoTo 2999
+                        If nPtsErr = 0 Then Grpth.Dispose() : Grpth2.Dispose() : GoTo 2999
                     End If
                 End If
 
@@ -433,10 +422,10 @@ Module AgregerPolys
         Const True0 As Integer = 1
 
         Ext = ""
-        TexteCalque = ""
+        TexteCalque = NomCalque
         ' The loop does not stop at the first match, so the last assignment comes from the
-        ' leftmost ".". "zone.a.shp" gives "zone" and ".a.shp". A name with no "." leaves both
-        ' parts empty, and the result is only the resource text.
+        ' leftmost ".". "zone.a.shp" gives "zone" and ".a.shp". A name with no "." keeps the whole
+        ' name, with no extension.
         For i As Long = Len(NomCalque) To 1 Step -1
             If Mid(NomCalque, i, 1) = "." Then
                 Ext = Mid(NomCalque, i)
@@ -743,6 +732,7 @@ Module AgregerPolys
             Fform1.Label25.Text = CodeRegroup
             ' The combo box offers prefix lengths from 1 to the length of the first polygon's
             ' class key.
+            Fform1.ComboBox1.Items.Clear()
             Fform1.ComboBox1.Text = 1
             For k = 1 To lCod
                 Fform1.ComboBox1.Items.Add(k)
@@ -777,10 +767,10 @@ Module AgregerPolys
         Titre = RechercheResource("T0251")
         Fichier = System.IO.Path.GetDirectoryName(FichierAIDigit) & "\" & Titre & ".txt"
 
-        Dim writerAgreg As New IO.StreamWriter(Fichier)
-
-        ' ComboBox1 must hold a whole number, or CLng fails.
+        ' ComboBox1 must hold a whole number, or CLng fails before the file is opened.
         ncar = CLng(Fform1.ComboBox1.Text)
+
+        Dim writerAgreg As New IO.StreamWriter(Fichier)
         txt1 = ""
         Dim entete1, entete2 As String
         entete1 = RechercheResource("T0249")

@@ -871,8 +871,9 @@ fin:
         Dim StepMax As Long = Fform1.NumericUpDown5.Value
         Dim StepInc As Long = Fform1.NumericUpDown6.Value
         ' This is the number of tolerance values in the series. Example: from 2 to 20 by 3 gives
-        ' 18 / 3 + 1 = 7 steps: 2, 5, 8, 11, 14, 17, 20.
-        nIteration = (StepMax - StepMin) / StepInc
+        ' 18 / 3 + 1 = 7 steps: 2, 5, 8, 11, 14, 17, 20. The division is whole: from 1 to 20 by 4
+        ' gives 19 \ 4 + 1 = 5 steps, as the loop below.
+        nIteration = (StepMax - StepMin) \ StepInc
         nIteration += 1
         nStepIteration = 0
 
@@ -891,6 +892,10 @@ fin:
         StrMsg0 = StrMsg0 & RechercheResource("T0328") & Now.ToString("HH:mm:ss") & vbCrLf & StrDup(63, "=") & vbCrLf
         Form2.RichTextBox1.Text = StrMsg0
 
+        ' Index of each step's generalised layer, the first layer the step adds; CheckBox11 adds
+        ' the related layers after it. A step that adds none (a .P layer) gives the last layer.
+        Dim CalquesGeneralises As New List(Of Long)
+
         'boucle des différentes generalisations
         For ResoGen = StepMin To StepMax Step StepInc
 
@@ -903,8 +908,10 @@ fin:
 
             'compteur
             nStepIteration += 1
+            Dim kCalqueEtape As Long = Fform1.ListBox1.Items.Count
 
             Call Generaliser()
+            CalquesGeneralises.Add(Math.Min(kCalqueEtape, Fform1.ListBox1.Items.Count - 1))
 
             'message
             Dim num1 As Long = nStepIteration - 1
@@ -923,7 +930,7 @@ fin:
             StrMsg0 = StrMsg0 & RechercheResource("T0273") & FN_CompterElementsCalques(CalqueGeneralise).ToString & vbCrLf & vbCrLf
 
             'Calque modifié
-            Dim CalqueAfterDivision As Calque = TabCalques(Fform1.ListBox1.Items.Count - 1)
+            Dim CalqueAfterDivision As Calque = TabCalques(CalquesGeneralises(num1))
             StrMsg0 = StrMsg0 & RechercheResource("T0272") & CalqueAfterDivision.NomCalque & vbCrLf
             StrMsg0 = StrMsg0 & RechercheResource("T0274") & FN_CompterElementsCalques(CalqueAfterDivision).ToString & vbCrLf & vbCrLf
 
@@ -992,10 +999,7 @@ fin:
             StrMsg0 = StrMsg0 & StrDup(8 - Len(StrMsg2), " ") & StrMsg2
 
             ' pointpg
-            CalqueEnCours = TabCalques(TabCalques.Length - NbEtapes + nStepIteration - 1)
-            ' This assumes the series results are the last NbEtapes layers, in order. Example:
-            ' with 12 layers and 4 steps, step 1 is at index 8 and step 4 at index 11. Any other
-            ' layer appended during the series shifts this mapping.
+            CalqueEnCours = TabCalques(CalquesGeneralises(nStepIteration - 1))
             Dim NbPointsTotauxGeneralise As Long = FN_CompterElementsCalques(CalqueEnCours).ToString
             StrMsg2 = NbPointsTotauxGeneralise.ToString
             StrMsg0 = StrMsg0 & StrDup(10 - Len(StrMsg2), " ") & StrMsg2

@@ -577,7 +577,7 @@ suite:
                     ' A one-character suffix after the first dash is dropped before matching:
                     ' "A12-3" has its dash at position 4 of 5 and becomes "A12".
                     icarac = InStr(1, IdenCalque, "-")
-                    If icarac = Len(IdenCalque) - 1 Then
+                    If icarac > 0 And icarac = Len(IdenCalque) - 1 Then
                         IdenCalque = Mid(IdenCalque, 1, icarac - 1)
                     End If
                     Try
@@ -819,7 +819,7 @@ suite:
                     Dim icarac As Long
                     icarac = InStr(1, IdenCalque, "-")
                     ' This is the same suffix rule as the text import: "A12-3" becomes "A12".
-                    If icarac = Len(IdenCalque) - 1 Then
+                    If icarac > 0 And icarac = Len(IdenCalque) - 1 Then
                         IdenCalque = Mid(IdenCalque, 1, icarac - 1)
                     End If
                     Try

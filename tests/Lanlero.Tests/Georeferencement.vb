@@ -107,4 +107,61 @@ Public Class Georeferencer
         Dim route = XDocument.Load(Path.Combine(dossier, "KML", "ROUTES_L.kml")).Descendants(ns + "LineString").Single()
         Assert.Equal("2,45 3,44", route.Element(ns + "coordinates").Value)
     End Sub
+
+    ''' <summary>Calls Dialog1's Button4 handler, as its click would, in the state etat.</summary>
+    Private Sub Button4(etat As Integer)
+        YaChoixFeuilleExcelIdenLonLat = etat
+        GetType(Dialog1).GetMethod("Button4_Click", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Dialogue, {Nothing, EventArgs.Empty})
+    End Sub
+
+    ''' <summary>
+    ''' Identifiers and real coordinates read from a text file, then from a sheet (Dialog1's
+    ''' Button4): an element whose identifier is one character, with no dash, takes its row, and
+    ''' "A12-3" takes the row of A12.
+    ''' </summary>
+    <Fact>
+    Public Sub UnIdentifiantDUnCaractereTrouveSaLigneDuTexteEtDeLaFeuille()
+        Dim dossier As String = Path.Combine(Path.GetTempPath(), "lanlero-idenlonlat-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(dossier)
+        Dessin.Calques(Couche("Villes.P", Element("5", False, New PointF(30, 40)), Element("A12-3", False, New PointF(50, 60))))
+        FichierTempGeoRef = Path.Combine(dossier, "temp.GeoRef")
+        Dim lignes As String()() = {New String() {"IDEN", "LON", "LAT"}, New String() {"5", "2.35", "48.85"}, New String() {"A12", "1.5", "43.6"}}
+        Dim attendu As String = "5" & vbTab & "30" & vbTab & "40" & vbTab & "2.35" & vbTab & "48.85" & vbCrLf &
+                                "A12" & vbTab & "50" & vbTab & "60" & vbTab & "1.5" & vbTab & "43.6" & vbCrLf
+        Dim messages As New List(Of String)
+        Dim fermer As Timer = FermerMessages(messages)
+
+        FichierIdenLonLat = Path.Combine(dossier, "villes.txt")
+        File.WriteAllLines(FichierIdenLonLat, lignes.Select(Function(l) String.Join(vbTab, l)))
+        DefinirIdenLonLatTexte(FichierIdenLonLat)
+        Dialogue.ListBox2.SelectedIndex = 0 : Dialogue.ListBox3.SelectedIndex = 1 : Dialogue.ListBox4.SelectedIndex = 2
+        Button4(1)
+        Assert.EndsWith(vbCrLf & attendu, File.ReadAllText(Path.Combine(dossier, "villes.georef")))
+
+        ' La même table en feuille Villes d'un classeur, en chaînes en ligne.
+        FichierIdenLonLat = Path.Combine(dossier, "villes.xlsx")
+        Using classeur = DocumentFormat.OpenXml.Packaging.SpreadsheetDocument.Create(FichierIdenLonLat, DocumentFormat.OpenXml.SpreadsheetDocumentType.Workbook)
+            Dim partie = classeur.AddWorkbookPart()
+            Dim feuille = partie.AddNewPart(Of DocumentFormat.OpenXml.Packaging.WorksheetPart)()
+            Dim donnees As New DocumentFormat.OpenXml.Spreadsheet.SheetData()
+            For r = 0 To lignes.Length - 1
+                Dim rang As New DocumentFormat.OpenXml.Spreadsheet.Row With {.RowIndex = CUInt(r + 1)}
+                For col = 0 To 2
+                    rang.Append(New DocumentFormat.OpenXml.Spreadsheet.Cell With {.CellReference = "ABC".Substring(col, 1) & (r + 1),
+                        .DataType = DocumentFormat.OpenXml.Spreadsheet.CellValues.InlineString,
+                        .InlineString = New DocumentFormat.OpenXml.Spreadsheet.InlineString(New DocumentFormat.OpenXml.Spreadsheet.Text(lignes(r)(col)))})
+                Next
+                donnees.Append(rang)
+            Next
+            feuille.Worksheet = New DocumentFormat.OpenXml.Spreadsheet.Worksheet(donnees)
+            partie.Workbook = New DocumentFormat.OpenXml.Spreadsheet.Workbook(New DocumentFormat.OpenXml.Spreadsheet.Sheets(
+                New DocumentFormat.OpenXml.Spreadsheet.Sheet With {.Id = partie.GetIdOfPart(feuille), .SheetId = 1UI, .Name = "Villes"}))
+        End Using
+        NomFeuilleExcelIdenLonLat = "Villes"
+        DefinirIdenLonLatExcel(FichierIdenLonLat)
+        Dialogue.ListBox2.SelectedIndex = 0 : Dialogue.ListBox3.SelectedIndex = 1 : Dialogue.ListBox4.SelectedIndex = 2
+        Button4(3)
+        fermer.Stop()
+        Assert.EndsWith(vbCrLf & attendu, File.ReadAllText(Path.Combine(dossier, "Villes.georef")))
+    End Sub
 End Class

@@ -1,6 +1,7 @@
 ''' <summary>
 ''' Layer tools of the layer box: area and centroid of a surface, points in surfaces, the
-''' cancel of the grouping's column choice, and the generalisation's vertex counts.
+''' cancel of the grouping's column choice, the aggregation's outline, and the generalisation's
+''' vertex counts and series report.
 ''' </summary>
 Public Class OutilsCalques
     Private ReadOnly Dossier As String = Path.Combine(Path.GetTempPath(), "lanlero-outils-" & Guid.NewGuid().ToString("N"))
@@ -192,6 +193,69 @@ Public Class OutilsCalques
         For Each generalise In {TabCalques(2), TabCalques(3)}
             Assert.Equal(4L, generalise.FondPolygone(1).nPointsPoly)
             Assert.Equal(attendu, generalise.FondPolygone(1).Coord.Skip(1))
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Button35 traces the outline of adjoining surfaces. B, traced the other way round, shares
+    ''' A's right side and C its left side; C, drawn right after A, begins on the side they share.
+    ''' </summary>
+    <Fact>
+    Public Sub LAgregationSuitLeContourDesSurfacesJointives()
+        Dim a As Polygone = Element("A", 0, 0, 10, 0, 10, 10, 0, 10)
+        Dim b As Polygone = Element("B", 10, 0, 10, 10, 20, 10, 20, 0)
+        Dim c As Polygone = Element("C", 0, 0, 0, 10, -10, 10, -10, 0)
+        FichierAIDigit = Path.Combine(Dossier, "projet.AI")
+        YaRegroupement = False
+        Dim agreger = Sub(surfaces As Polygone(), contour As Single())
+                          Dessin.Calques(Couche("Zones.S", surfaces))
+                          CouleursCalquesDefinir()
+                          Outils.Clic("Button35")
+                          Assert.Equal(1L, TabCalques(1).nPolygones)
+                          With TabCalques(1).FondPolygone(1)
+                              Assert.Equal(Dessin.Element(False, contour).Coord.Skip(1), .Coord.Skip(1).Take(CInt(.nPointsPoly)))
+                          End With
+                      End Sub
+        agreger({a, b, c}, {10, 0, 0, 0, -10, 0, -10, 10, 0, 10, 10, 10, 20, 10, 20, 0})
+        agreger({a, c}, {10, 0, 0, 0, -10, 0, -10, 10, 0, 10, 10, 10})
+    End Sub
+
+    ''' <summary>
+    ''' A series of two generalisations (RadioButton30) that also makes the other surface layer's
+    ''' (CheckBox11): each step's report and the closing table count the generalised layer of
+    ''' that step, not the other layer's.
+    ''' </summary>
+    <Fact>
+    Public Sub LaSerieRapporteLeCalqueGeneraliseDeChaqueEtape()
+        Dessin.Calques(Couche("Zone.S", Element("A-1", 0, 0, 5, 0.15, 10, 0, 10, 10, 0, 10)),
+                       Couche("Parcelles.S", Element("P-1", 20, 0, 30, 0, 30, 10, 25, 10, 22, 10, 20, 10)))
+        FichierAIDigit = Path.Combine(Dossier, "projet.AI")
+        CouleursCalquesDefinir()
+        Fform1.RadioButton30.Checked = True
+        Fform1.RadioButton34.Checked = True
+        Fform1.NumericUpDown4.Value = 1
+        Fform1.NumericUpDown5.Value = 2
+        Fform1.NumericUpDown6.Value = 1
+        Fform1.CheckBox9.Checked = False
+        Fform1.CheckBox11.Checked = True
+        Dim minuterie As New Timer With {.Interval = 200}
+        AddHandler minuterie.Tick, Sub()
+                                       For Each rapport In Application.OpenForms.OfType(Of Form2)().ToList()
+                                           rapport.Hide()
+                                       Next
+                                   End Sub
+        minuterie.Start()
+        Outils.Clic("Button47")
+        minuterie.Stop()
+        Fform1.RadioButton29.Checked = True
+
+        Dim texte As String = Global.Lanlero.My.MyProject.Forms.Form2.RichTextBox1.Text.Replace(vbCr, "")
+        For etape = 1 To 2
+            Dim generalise As Calque = TabCalques(2 * etape)
+            Assert.Equal("Zone Gen[" & etape & "] DP[F=" & etape & "].S", generalise.NomCalque)
+            Dim n As String = FN_CompterElementsCalques(generalise).ToString
+            Assert.Contains(RechercheResource("T0272") & generalise.NomCalque & vbLf & RechercheResource("T0274") & n & vbLf, texte)
+            Assert.Contains(vbLf & etape.ToString.PadLeft(7) & etape.ToString.PadLeft(8) & "5".PadLeft(8) & n.PadLeft(10), texte)
         Next
     End Sub
 End Class
