@@ -161,23 +161,15 @@ Public Class OutilsCalques
     End Sub
 
     ''' <summary>
-    ''' Generalising a surface's ring: the point DP drops goes, even if an earlier run on another layer
-    ''' had it as a first vertex, and the first and last vertices stay once, in the new layer
-    ''' and in the one made for the other surface layer (CheckBox11).
+    ''' Button47 with Douglas-Peucker, applied to the other layers too (CheckBox11); the reports
+    ''' (Form2) are closed as the user closes them.
     ''' </summary>
-    <Fact>
-    Public Sub LaGeneralisationGardeUneFoisLePremierEtLeDernierSommet()
-        Dim anneau() As Single = {0, 0, 5, 0.01, 10, 0, 10, 10, 0, 10}
-        Dessin.Calques(Couche("Zone.S", Element("A-1", anneau)), Couche("Parcelles.S", Element("P-1", anneau)))
+    Private Sub GeneraliserAussiLesAutresCalques()
         FichierAIDigit = Path.Combine(Dossier, "projet.AI")
         CouleursCalquesDefinir() ' comme au chargement de Form1
-        Fform1.RadioButton29.Checked = True
         Fform1.RadioButton34.Checked = True
-        Fform1.NumericUpDown3.Value = 1
         Fform1.CheckBox9.Checked = False
         Fform1.CheckBox11.Checked = True
-        YaIterationGeneralisation = False
-        PointsPremiersPolygones.Add(New PointF(5, 0.01)) ' premier sommet d'un calque généralisé avant
         Dim minuterie As New Timer With {.Interval = 200}
         AddHandler minuterie.Tick, Sub()
                                        For Each rapport In Application.OpenForms.OfType(Of Form2)().ToList()
@@ -187,6 +179,22 @@ Public Class OutilsCalques
         minuterie.Start()
         Outils.Clic("Button47")
         minuterie.Stop()
+    End Sub
+
+    ''' <summary>
+    ''' Generalising a surface's ring: the point DP drops goes, even if an earlier run on another layer
+    ''' had it as a first vertex, and the first and last vertices stay once, in the new layer
+    ''' and in the one made for the other surface layer (CheckBox11).
+    ''' </summary>
+    <Fact>
+    Public Sub LaGeneralisationGardeUneFoisLePremierEtLeDernierSommet()
+        Dim anneau() As Single = {0, 0, 5, 0.01, 10, 0, 10, 10, 0, 10}
+        Dessin.Calques(Couche("Zone.S", Element("A-1", anneau)), Couche("Parcelles.S", Element("P-1", anneau)))
+        Fform1.RadioButton29.Checked = True
+        Fform1.NumericUpDown3.Value = 1
+        YaIterationGeneralisation = False
+        PointsPremiersPolygones.Add(New PointF(5, 0.01)) ' premier sommet d'un calque généralisé avant
+        GeneraliserAussiLesAutresCalques()
 
         Dim attendu = {New PointF(0, 0), New PointF(10, 0), New PointF(10, 10), New PointF(0, 10)}
         Assert.Equal({"Zone.S", "Parcelles.S", "Zone Gen[F=1].S", "Parcelles Gen[F=1]_R.S"}, Fform1.ListBox1.Items.Cast(Of String)())
@@ -229,24 +237,11 @@ Public Class OutilsCalques
     Public Sub LaSerieRapporteLeCalqueGeneraliseDeChaqueEtape()
         Dessin.Calques(Couche("Zone.S", Element("A-1", 0, 0, 5, 0.15, 10, 0, 10, 10, 0, 10)),
                        Couche("Parcelles.S", Element("P-1", 20, 0, 30, 0, 30, 10, 25, 10, 22, 10, 20, 10)))
-        FichierAIDigit = Path.Combine(Dossier, "projet.AI")
-        CouleursCalquesDefinir()
         Fform1.RadioButton30.Checked = True
-        Fform1.RadioButton34.Checked = True
         Fform1.NumericUpDown4.Value = 1
         Fform1.NumericUpDown5.Value = 2
         Fform1.NumericUpDown6.Value = 1
-        Fform1.CheckBox9.Checked = False
-        Fform1.CheckBox11.Checked = True
-        Dim minuterie As New Timer With {.Interval = 200}
-        AddHandler minuterie.Tick, Sub()
-                                       For Each rapport In Application.OpenForms.OfType(Of Form2)().ToList()
-                                           rapport.Hide()
-                                       Next
-                                   End Sub
-        minuterie.Start()
-        Outils.Clic("Button47")
-        minuterie.Stop()
+        GeneraliserAussiLesAutresCalques()
         Fform1.RadioButton29.Checked = True
 
         Dim texte As String = Global.Lanlero.My.MyProject.Forms.Form2.RichTextBox1.Text.Replace(vbCr, "")
