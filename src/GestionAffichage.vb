@@ -139,7 +139,8 @@ Partial Module GestionAffichage
             NomFichierBitmap = fd.FileName
             If PathFichierAI <> "" Then
                 ''Copier le fichier bitmap dans le path du fichier .AI du Projet de Digitalisation
-                File.Copy(NomFichierBitmap, PathFichierAI & Path.GetFileName(NomFichierBitmap))
+                ' An image of the same name is replaced; the image already in the folder stays as it is.
+                If NomFichierBitmap <> PathFichierAI & Path.GetFileName(NomFichierBitmap) Then File.Copy(NomFichierBitmap, PathFichierAI & Path.GetFileName(NomFichierBitmap), True)
                 MsgBox(strMess1 & vbCrLf & vbCrLf & " '" & NomFichierBitmap & "'" & vbCrLf & vbCrLf & strMess1 & vbCrLf & vbCrLf & PathFichierAI, vbInformation, "Lanlero")
                 ''Mets à jour le nom du fichier Bitmap dans le Path du .AI
                 NomFichierBitmap = PathFichierAI & Path.GetFileName(NomFichierBitmap)
@@ -174,6 +175,7 @@ Partial Module GestionAffichage
         Graphics1.DrawLine(Pen, Ligne, Ligne1)
         MarquerPoint(Ligne, "bleu")
         MarquerPoint(Ligne1, "bleu")
+        Graphics1.Dispose() : Pen.Dispose()
         ''End
     End Sub
     '**************************************************************************
@@ -205,6 +207,7 @@ Partial Module GestionAffichage
             Pen.Width = 2
             Pen.DashStyle = Drawing2D.DashStyle.Dot
             Affichage.DrawPolygon(Pen, PointsPolygones)
+            Pen.Dispose()
         Else
             Dim Pen As New Pen(Color.DarkSlateBlue)
             Pen.Width = 2
@@ -213,11 +216,13 @@ Partial Module GestionAffichage
             ' vertex) has no line: DrawLines needs at least two points.
             ReDim Preserve PointsPolygones(xPoints - 1)
             If xPoints > 1 Then Affichage.DrawLines(Pen, PointsPolygones)
+            Pen.Dispose()
         End If
         ''Tracer les Points
         For n = 0 To xPoints - 1
             MarquerPoint(PointsPolygones(n), "bleu")
         Next
+        Affichage.Dispose()
         ''End
     End Sub
     '**************************************************************************
@@ -373,7 +378,10 @@ Partial Module GestionAffichage
             Exit Sub
         End Try
         ''  End
+        ' The previous drawing is released; the scan itself (ImageBitmap) is kept.
+        Dim AncienneImage As Image = Fform1.PictureBox1.Image
         Fform1.PictureBox1.Image = BitmapBuf
+        If AncienneImage IsNot Nothing AndAlso AncienneImage IsNot ImageBitmap Then AncienneImage.Dispose()
         ''Libère la mémoire des Bitmaps et Graphics
         If IsNothing(Bitmap1) = False Then Bitmap1.Dispose()
         If IsNothing(Graphics1) = False Then Graphics1.Dispose()
@@ -600,8 +608,8 @@ Partial Module GestionAffichage
     End Sub
     '**************************************************************************
     Private Sub DefinirColorMatrixTransparente(ByRef ColorMatrice As ColorMatrix)
-        ' Identity matrix except Matrix44, which is 0.4 rather than 1. The colour and alpha rows
-        ' are untouched.
+        ' Identity matrix except Matrix33, which scales alpha to 0.4, so the layers are drawn
+        ' translucent over the scan.
         ColorMatrice.Matrix00 = 1
         ColorMatrice.Matrix01 = 0
         ColorMatrice.Matrix02 = 0
@@ -620,13 +628,13 @@ Partial Module GestionAffichage
         ColorMatrice.Matrix30 = 0
         ColorMatrice.Matrix31 = 0
         ColorMatrice.Matrix32 = 0
-        ColorMatrice.Matrix33 = 1
+        ColorMatrice.Matrix33 = 0.4
         ColorMatrice.Matrix34 = 0
         ColorMatrice.Matrix40 = 0
         ColorMatrice.Matrix41 = 0
         ColorMatrice.Matrix42 = 0
         ColorMatrice.Matrix43 = 0
-        ColorMatrice.Matrix44 = 0.4
+        ColorMatrice.Matrix44 = 1
     End Sub
     '**************************************************************************
     ' LES RESOURCES ET LEURS TRADUCTIONS SONT ENREGISTRES DANS UN ARRAY : ResourceTraduction
@@ -761,6 +769,7 @@ Partial Module GestionAffichage
             Case 1
                 ''Affiche le 1° Point Bleu
                 MarquerPoint(Ligne, "bleu")
+                Affichage.Dispose() : Pen.Dispose()
                 ''End
                 Exit Sub
             Case 2
@@ -771,6 +780,7 @@ Partial Module GestionAffichage
                 ''S'il y a accrochage le Point d'accrochage est Vert "Couleur = L"
                 MarquerPoint(Ligne, "bleu")
                 MarquerPoint(Ligne1, "vert")
+                Affichage.Dispose() : Pen.Dispose()
                 ''End
                 Exit Sub
         End Select
@@ -788,6 +798,7 @@ Partial Module GestionAffichage
             ''End
             Ligne = Ligne1
         Next
+        Affichage.Dispose() : Pen.Dispose()
         ''End
     End Sub
 

@@ -219,7 +219,8 @@ SupprimerCalqueSortie:
     End Sub
 
     ''' <summary>
-    ''' Restores the snapshot, redraws, and then saves through EnregistrerDigitalisation.
+    ''' Restores the snapshot, and ListBox1 and CheckedListBox2 from it, redraws, and then saves
+    ''' through EnregistrerDigitalisation.
     ''' </summary>
     Public Sub CopierDepuisUndo()
         Dim Calq As Calque
@@ -231,6 +232,9 @@ SupprimerCalqueSortie:
         ReInitialiserVarBoutons()
 
         Calq = New Calque
+        Dim IndexCalque As Long = FN_NumCalqueSelectionne()
+        Fform1.ListBox1.Items.Clear()
+        Fform1.CheckedListBox2.Items.Clear()
 
         ReDim TabCalques(UndonCalques - 1)
         ReDim TabCalquesCheck(UndonCalques - 1)
@@ -240,7 +244,11 @@ SupprimerCalqueSortie:
             TabCalques(i) = Calq
             TabCalquesCheck(i) = UndoTabCalquesCheck(i)
             TabCalquesCouleur(i) = UndoTabCalquesCouleur(i)
+            Fform1.ListBox1.Items.Add(TabCalques(i).NomCalque)
+            Fform1.CheckedListBox2.Items.Add(TabCalques(i).NomCalque)
+            Fform1.CheckedListBox2.SetItemChecked(i, TabCalquesCheck(i))
         Next
+        If IndexCalque >= 0 Then Fform1.ListBox1.SetSelected(Math.Min(IndexCalque, UndonCalques - 1), True)
 
         nCalques = UndonCalques
         DessinerFond()
@@ -328,6 +336,8 @@ SupprimerCalqueSortie:
 
         ' déterminer la nom du calque des centroïdes à afficher dans la listbox
         NomCalqueGenere = FN_NomCalqueCentroides(NomCalque)
+        ' "" when a layer of that name exists, whatever its case.
+        If NomCalqueGenere = "" Then Beep() : GoTo CreerCalqueCentroidesFin
 
         ' création du calque de centroïdes.   lire et garder l'adresse du calque de lignes
         CalqueCentroides = TabCalques(FN_NumCalqueSelectionne())
@@ -872,7 +882,7 @@ CreerCalqueCentroidesFin:
 
     ''' <summary>
     ''' Sens is "VersLeHaut" or "VersLeBas". The selected layer is swapped with its neighbour in
-    ''' ListBox1, in the CheckedListBox2 check state, and in TabCalques, TabCalquesCheck and
+    ''' ListBox1, in CheckedListBox2 (name and check state), and in TabCalques, TabCalquesCheck and
     ''' TabCalquesCouleur, so all stay aligned by index.
     ''' </summary>
     Public Sub DeplacerCalque(ByVal Sens As String)
@@ -935,6 +945,8 @@ CreerCalqueCentroidesFin:
         Checked2 = Fform1.CheckedListBox2.GetItemCheckState(IndexCalqueDestination)
 
         ' Intervertir les 2 NomCalques
+        Fform1.CheckedListBox2.Items(IndexCalqueSelectionne) = NomCalqueDestination
+        Fform1.CheckedListBox2.Items(IndexCalqueDestination) = NomCalque
         Fform1.CheckedListBox2.SetItemCheckState(IndexCalqueSelectionne, Checked2)
         ' CBool on a CheckState gives False for Unchecked and True for both Checked and
         ' Indeterminate.
@@ -1030,11 +1042,11 @@ CreerCalqueCentroidesFin:
         Dim Asc1 As Long
         Dim IndexPointVirgule As Long
 
-        ' The first backslash and the three characters after it are removed: "Roads\012.S" gives
+        ' A first backslash followed by three digits is removed with them: "Roads\012.S" gives
         ' "Roads.S".
         IndexPointVirgule = InStr(1, NomCalque, "\")
         If IndexPointVirgule > 0 Then
-            If IsNumeric(CLng(Val(Mid(NomCalque, IndexPointVirgule + 1, 3)))) Then
+            If Mid(NomCalque, IndexPointVirgule + 1, 3) Like "###" Then
                 NomCalque = Mid(NomCalque, 1, IndexPointVirgule - 1) & Mid(NomCalque, IndexPointVirgule + 4)
             End If
         End If
@@ -1177,15 +1189,15 @@ CreerCalqueCentroidesFin:
             Exit Sub
         End If
 
-        Fform1.ListBox1.Items.Add(NomCalque)
-        Fform1.CheckedListBox2.Items.Add(NomCalque)
-
-        nCalques = Fform1.ListBox1.Items.Count
+        ' The arrays grow before the lists, whose drawing of the new item reads its colour.
+        nCalques = Fform1.ListBox1.Items.Count + 1
         ReDim Preserve TabCalques(nCalques - 1)
         ReDim Preserve TabCalquesCheck(nCalques - 1)
         ReDim Preserve TabCalquesCouleur(nCalques - 1)
         TabCalques(nCalques - 1).NomCalque = NomCalque
         TabCalquesCouleur(nCalques - 1) = FN_ChoixCouleurCalque()
+        Fform1.ListBox1.Items.Add(NomCalque)
+        Fform1.CheckedListBox2.Items.Add(NomCalque)
 
         Fform1.ListBox1.SetSelected(nCalques - 1, True)
         Fform1.CheckedListBox2.SetItemChecked(nCalques - 1, True)

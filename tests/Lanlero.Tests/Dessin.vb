@@ -90,6 +90,27 @@ Public Class Dessin
         Assert.True(Enumerable.Range(105, 20).Any(Function(x) Enumerable.Range(45, 25).Any(Function(y) b.GetPixel(x, y).A > 0)))
     End Sub
 
+    ''' <summary>
+    ''' DessinerFond, as each redraw calls it, lays the layers over the scan translucent (0.4): the
+    ''' white scan shows through the fill of a surface.
+    ''' </summary>
+    <Fact>
+    Public Sub LesCalquesSePosentEnTransparenceSurLImage()
+        Calques(Couche("Lacs.S", Element(False, 10, 10, 30, 10, 30, 30, 10, 30)))
+        FacteurGrossissement = 1
+        Fform1.ColorDialog1.Color = Color.LightSlateGray ' (119, 136, 153)
+        Fform1.CheckBox2.Checked = True
+        ImageBitmap = New Bitmap(50, 50)
+        Using g As Graphics = Graphics.FromImage(ImageBitmap)
+            g.Clear(Color.White)
+        End Using
+        DessinerFond()
+        Dim p As Color = CType(Fform1.PictureBox1.Image, Bitmap).GetPixel(20, 20)
+        ImageBitmap = Nothing
+        Assert.InRange(CInt(p.R), 199, 202) ' 0.4 x 119 + 0.6 x 255
+        Assert.InRange(CInt(p.B), 213, 216) ' 0.4 x 153 + 0.6 x 255
+    End Sub
+
     <Fact>
     Public Sub UnClicPrendLeSommetActifDansLaToleranceEtPasAuDela()
         ' The removed element has a vertex right under the click; the active one is 2 px away.

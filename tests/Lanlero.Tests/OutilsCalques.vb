@@ -108,6 +108,54 @@ Public Class OutilsCalques
         Assert.Equal(New PointF(30, 60), Centroide(1, 2))
     End Sub
 
+    ''' <summary>
+    ''' Button22 while a point layer of the name it would make exists in another case: no layer is
+    ''' made, not even one without a name.
+    ''' </summary>
+    <Fact>
+    Public Sub LesCentroidesNeFontAucunCalqueQuandLeurNomExisteAutrementEcrit()
+        Dessin.Calques(Couche("Lacs.S", Element("A", 10, 10, 30, 10, 30, 30)), Couche("LACS.P"))
+        FichierAIDigit = Path.Combine(Dossier, "projet.AI")
+        Dim minuterie As Timer = FermerMessages(New List(Of String))
+        Outils.Clic("Button22")
+        minuterie.Stop()
+        Assert.Equal({"Lacs.S", "LACS.P"}, Fform1.ListBox1.Items.Cast(Of String)())
+    End Sub
+
+    ''' <summary>Moving a layer down (PictureBox4) takes its name and check mark along in both lists.</summary>
+    <Fact>
+    Public Sub DescendreUnCalqueEmporteSonNomEtSaCocheDansLesDeuxListes()
+        Dessin.Calques(Couche("Lacs.S"), Couche("Routes.L"))
+        FichierAIDigit = Path.Combine(Dossier, "projet.AI")
+        Outils.Clic("PictureBox4")
+        Assert.Equal({"Routes.L", "Lacs.S"}, Fform1.ListBox1.Items.Cast(Of String)())
+        Assert.Equal({"Routes.L", "Lacs.S"}, Fform1.CheckedListBox2.Items.Cast(Of String)())
+        Assert.Equal({1}, Fform1.CheckedListBox2.CheckedIndices.Cast(Of Integer)())
+    End Sub
+
+    ''' <summary>
+    ''' Undo (Button14) after a merge has added a layer: the lists hold the layers of the snapshot
+    ''' taken before, as TabCalques does.
+    ''' </summary>
+    <Fact>
+    Public Sub AnnulerApresUneFusionRendAuxListesLesCalquesRestaures()
+        Dessin.Calques(Couche("Routes.L", Element("R", 0, 0, 10, 10)), Couche("Chemins.L", Element("C", 0, 10, 10, 0)))
+        FichierAIDigit = Path.Combine(Dossier, "projet.AI")
+        CouleursCalquesDefinir() ' comme au chargement de Form1
+        Outils.Clic("BtnNewDigit") ' copie pour l'annulation, avec deux calques
+        Outils.Clic("BtnStopDigit")
+        Outils.Clic("Button38")
+        Fform1.RadioButton25.Checked = True
+        Fform1.ListBox5.SetSelected(0, True)
+        Fform1.ListBox5.SetSelected(1, True)
+        Fform1.TextBox9.Text = "Toutes"
+        Outils.Clic("Button40")
+        Assert.Equal(3, Fform1.ListBox1.Items.Count)
+        Outils.Clic("Button14")
+        Assert.Equal({"Routes.L", "Chemins.L"}, Fform1.ListBox1.Items.Cast(Of String)())
+        Assert.Equal({"Routes.L", "Chemins.L"}, Fform1.CheckedListBox2.Items.Cast(Of String)())
+    End Sub
+
     <Fact>
     Public Sub PointsDansSurfacesEcritLaSurfaceDeChaquePointActif()
         Dim inactif As Polygone = Element("v4-1", 5, 5)
