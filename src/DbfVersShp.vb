@@ -30,13 +30,13 @@ Module DbfVersShp
             Dim Repdata = New DirectoryInfo(RepertoireSelection).GetFiles()
             Dim elem As Long
             ' Only top-level files are counted; a folder holding only subfolders is kept without
-            ' asking.
+            ' asking, and so is a folder holding the source table, which emptying would delete.
             For Each file As Object In Repdata                             'vider le repertoire de sortie
                 elem += 1
             Next file
             Dim texte1 As String = ""
             texte1 = RechercheResource("Rdigit579")
-            If elem > 0 Then
+            If elem > 0 And Not Path.GetFullPath(FichierDBF).StartsWith(Path.GetFullPath(RepertoireSelection), StringComparison.OrdinalIgnoreCase) Then
                 Dim reponse As MsgBoxResult = MsgBox(texte1, MsgBoxStyle.YesNo)
                 If reponse = vbYes Then
                     ' Removes the folder with all its content and recreates it empty; each loop
@@ -122,7 +122,7 @@ Module DbfVersShp
         OF9.Close()
         ' The Mid positions below match byte offsets only while the system ANSI code page uses one
         ' byte per character.
-        Dim TexteFichierDBF As String = New System.IO.StreamReader(FichierDbf, System.Text.Encoding.Default).ReadToEnd
+        Dim TexteFichierDBF As String = File.ReadAllText(FichierDbf, System.Text.Encoding.Default)
         ' Mid is 1-based, and field descriptors begin after the 32-byte file header.
         Dim Adresse As Int64 = 1 + 32
         NombreDeVariablesDbf = 0
@@ -287,6 +287,7 @@ Module DbfVersShp
             If File.Exists(FichierShx) = True Then File.Delete(FichierShx)
         Catch
             MsgBox(Texte1 & Chr(13) & Chr(10) & FichierShx & Chr(13) & Chr(10) & Texte2 & Chr(13) & Chr(10) & Chr(13) & Chr(10) & Texte3, vbExclamation)
+            BWShp0.Close()
             Exit Sub
         End Try
 
@@ -298,6 +299,8 @@ Module DbfVersShp
             If File.Exists(FichierDbfSortie) = True Then File.Delete(FichierDbfSortie)
         Catch
             MsgBox(Texte1 & Chr(13) & Chr(10) & FichierDbfSortie & Chr(13) & Chr(10) & Texte2 & Chr(13) & Chr(10) & Chr(13) & Chr(10) & Texte3, vbExclamation)
+            BWShp0.Close()
+            BWShx0.Close()
             Exit Sub
         End Try
         Dim OF19 As New FileStream(FichierDbfSortie, FileMode.CreateNew, FileAccess.Write)
@@ -309,7 +312,9 @@ Module DbfVersShp
         Ymax = -1E+99
         Lh = 0
         Cf1 = 0
-        Decalage = CType((2 * 54 + 10 * 2 * NombreEnregistrementsDBF) / 2, Int64)
+        ' Longueur de l'entête seule, en mots de 16 bits : les longueurs des deux fichiers et leur
+        ' emprise sont réécrites une fois les points écrits.
+        Decalage = 50
         CodeFmt = 9994
         TailleLig = 1000
         IndicaTypeShape = 0                                               'type Nul
@@ -332,7 +337,7 @@ Module DbfVersShp
         BWShx0.Write(WTbyte)
         EcrireBigEndian32(Decalage, WTbyte)
         BWShp0.Write(WTbyte)
-        EcrireBigEndian32(50 + 4 * LongueurLigne, WTbyte)
+        EcrireBigEndian32(Decalage, WTbyte)
         BWShx0.Write(WTbyte)
         ' Version 1000 and shape type 1 (Point) are little-endian, unlike the file code and
         ' length.
@@ -374,26 +379,23 @@ Module DbfVersShp
             Fform1.ProgressBar3.Minimum = 0
             Fform1.ProgressBar3.Maximum = CType(NombreEnregistrementsDBF, Integer)
             Fform1.ProgressBar3.Visible = True
-            ChaineA = ""
+            Dim ClesComptees As New HashSet(Of String)
             NbreNeuv = 0
             For Compteur = 1 To NombreEnregistrementsDBF
                 If (Compteur / 100) = (Compteur / 100) Then
                     Fform1.ProgressBar3.Value = CType(Compteur, Integer)
                 End If
                 ValeurAbscisse = TabDbf(SelectionNeuvillage, Compteur)
-                EnregC = "**" & ValeurAbscisse
-                ' Each seen value is appended with a "**" prefix to one string, so a search finds
-                ' earlier occurrences.
-                If InStr(1, ChaineA, EnregC) <= 0 Then
+                ' Each seen value goes into a set, whose Add is False for a value already there.
+                If ClesComptees.Add(ValeurAbscisse) Then
                     NbreNeuv = NbreNeuv + 1
-                    ChaineA = ChaineA & EnregC
                 End If
             Next Compteur
             Fform1.ProgressBar3.Visible = False
         End If
         NumMax = CType(NbreNeuv, Int32)
         ' This count must equal the records written below. With CheckBox7 it is the number of
-        ' distinct key values, found with the same "**" test used when writing.
+        ' distinct key values, found with the same set test used when writing.
         BWDbf0.Write(NumMax)
         ' The header is the 32-byte file header, one 32-byte descriptor per source field plus two
         ' more for the key copy and SEQUENCE, and a terminator byte; e.g. 5 fields give 7 * 32 +
@@ -518,20 +520,18 @@ Module DbfVersShp
         Fform1.ProgressBar3.Minimum = 0
         Fform1.ProgressBar3.Maximum = CType((NombreEnregistrementsDBF), Integer)
         Fform1.ProgressBar3.Visible = True
-        ChaineA = ""
+        Dim ClesEcrites As New HashSet(Of String)
         For Compteur = 1 To NombreEnregistrementsDBF
             If (Compteur / 100) = (Compteur / 100) Then
                 Fform1.ProgressBar3.Value = CType(Compteur, Integer)
             End If
 
             ValeurAbscisse = TabDbf(SelectionNeuvillage, Compteur)
-            EnregC = "**" & ValeurAbscisse
             ' Only when CheckBox7 is set, later records whose key was already written are skipped;
             ' the first one is kept.
-            If Fform1.CheckBox7.Checked = True AndAlso InStr(1, ChaineA, EnregC) > 0 Then Continue For
+            If Fform1.CheckBox7.Checked = True AndAlso Not ClesEcrites.Add(ValeurAbscisse) Then Continue For
             ' Offset is the 1-based record number and also the final count shown to the user.
             Offset = Offset + 1
-            ChaineA = ChaineA & EnregC
             WTbyte = New Byte(3) {}
             ' Record number and content length are big-endian. The shape type and coordinates that
             ' follow go through BinaryWriter in little-endian order, as the shapefile format mixes
@@ -554,6 +554,10 @@ Module DbfVersShp
             DoneeY = Val(TabDbf(CodeBright, Compteur))
             BWShp0.Write(DoneeX)
             BWShp0.Write(DoneeY)
+            Xmin = Math.Min(Xmin, DoneeX)
+            Ymin = Math.Min(Ymin, DoneeY)
+            Xmax = Math.Max(Xmax, DoneeX)
+            Ymax = Math.Max(Ymax, DoneeY)
             WTbyteShx = New Byte(3) {}
             EcrireBigEndian32(Lh, WTbyteShx)
 
@@ -601,6 +605,19 @@ Module DbfVersShp
             Next NbVarSHP
             BWDbf0.Write(WTbyteDbf)
         Next Compteur
+
+        '... Longueurs (en-tête de 50 mots plus 14 mots par point au .shp, 4 à l'index) et emprise
+        '... réécrites à l'octet 24 et aux octets 36 à 67 des deux en-têtes
+        For Each BW As BinaryWriter In {BWShp0, BWShx0}
+            BW.Seek(24, SeekOrigin.Begin)
+            EcrireBigEndian32(If(BW Is BWShp0, Lh, 50 + 4 * Offset), WTbyte)
+            BW.Write(WTbyte)
+            BW.Seek(36, SeekOrigin.Begin)
+            BW.Write(Xmin)
+            BW.Write(Ymin)
+            BW.Write(Xmax)
+            BW.Write(Ymax)
+        Next BW
 
         '... Clotures du fichier shp et shx
         BWShp0.Close()

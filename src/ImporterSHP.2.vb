@@ -141,6 +141,10 @@ Partial Module ImporterSHP
 
                     LireElementSHP(BinaryReaderSHP, ShapeType, CalquePoints0, PreDbfRecord, NumCalquesAI, FondAI)
 
+                Else
+                    ' Un enregistrement sans identifiant n'est pas lu, mais son entrée d'index (8 octets)
+                    ' est passée, pour que l'enregistrement suivant retrouve la sienne.
+                    BinaryReaderSHX.ReadBytes(8)
                 End If
 
             Catch
@@ -258,6 +262,8 @@ Partial Module ImporterSHP
             SqueezeMax = HauteurEcran / Heuteur
             Fform1.RadioButton5.Text = ML_Tot2 + Str(HauteurEcran) + ML0_fin + vbNewLine + ML_Exag + Str(Math.Round(SqueezeMax * 100, 0)) + " %)"
         End If
+        ' Une emprise réduite à un point (largeur et hauteur nulles) garde l'échelle 1.
+        If Double.IsInfinity(SqueezeMax) Then SqueezeMax = 1
 
         ' An Illustrator drawing is already on a page: GroupBox9 (these labels) asks whether to keep
         ' its size, adapt it to the screen, or multiply it by NumericUpDown1 %.
@@ -354,12 +360,13 @@ Partial Module ImporterSHP
                             End If
                         End With
                     Next PolyNum
-
-                    Dim fin As String = "%AI5_EndLayer--"
-                    fin = "LB" + vbNewLine + fin
-                    FichierAI.WriteLine(fin)
-
                 End If
+
+                ' Un calque sans élément est fermé comme les autres.
+                Dim fin As String = "%AI5_EndLayer--"
+                fin = "LB" + vbNewLine + fin
+                FichierAI.WriteLine(fin)
+
             End With
         Next CalqueNum
 

@@ -31,8 +31,10 @@ Partial Friend Module ImporterSHP
             Case "ASCII"
                 EncodageDBF = "ASCII"
                 Return GetEncoding(EncodageDBF).GetString(octets)
+            ' BIGENDIANUNICODE is not a name that GetEncoding knows: the set is stored under its
+            ' registered name, as in the 1201 branch.
             Case "BIGENDIANUNICODE"
-                EncodageDBF = "BIGENDIANUNICODE"
+                EncodageDBF = "UNICODEFFFE"
                 Return GetEncoding(EncodageDBF).GetString(octets)
             Case "UNICODE"
                 EncodageDBF = "UNICODE"
@@ -482,11 +484,11 @@ Partial Friend Module ImporterSHP
             Case "UTF-8", "65001", "UNICODE (UTF-8)", "UTF8"
                 EncodageDBF = "UTF-8"
                 Return GetEncoding(EncodageDBF).GetString(octets)
-            ' An unknown name leaves EncodageDBF as it was and decodes with the set stored by the
-            ' last call that matched. The same bytes can therefore give different text depending
-            ' on what was read before. This is why every branch must store a name that GetEncoding
-            ' accepts: the stored value is fed back here unchanged.
-            Case Else : Return GetEncoding(EncodageDBF).GetString(octets)
+            ' Any other name, or a name in another case, is stored and decoded as given: GetEncoding
+            ' matches names without regard to case, and throws for a name it does not know.
+            Case Else
+                EncodageDBF = Encodage
+                Return GetEncoding(EncodageDBF).GetString(octets)
         End Select
     End Function
 

@@ -78,7 +78,8 @@ Module Importer_ExporterGEOJSON
              vbNewLine & ListeCompteRendu, MsgBoxStyle.Information, "Lanlero")
     End If
 
-    ' Only the first .shp found is imported; enumeration order decides which one.
+    ' Only the first .shp found is imported; enumeration order decides which one. With no file
+    ' converted there is none, and nothing is imported.
     Dim FichiersGeojsonSHP = New DirectoryInfo(GeojsonSHP).GetFiles
     For Each CAFichiersGeojsonSHP In FichiersGeojsonSHP
       If UCase(Path.GetExtension(CAFichiersGeojsonSHP.name)) = ".SHP" Then
@@ -89,7 +90,7 @@ Module Importer_ExporterGEOJSON
       End If
     Next
 
-    ImporterFichierSHP()
+    If CompteRenduCA > 0 Then ImporterFichierSHP()
     Try : Directory.Delete(GeojsonSHP, True) : Catch : End Try
 
   End Sub

@@ -47,8 +47,9 @@ Module Importer_ExporterGPKG
                 .WaitForExit()
                 .Close()
 
-                ' Success is judged only by the output folder existing. The exit code is not read.
-                If Not System.IO.Directory.Exists(Dossiersortie) Then
+                ' Success is judged only by the output folder holding a shapefile. The exit code is
+                ' not read.
+                If Not System.IO.Directory.Exists(Dossiersortie) OrElse System.IO.Directory.GetFiles(Dossiersortie, "*.shp").Length = 0 Then
                     MsgBox(RechercheResource("T0440") & ControlChars.CrLf & ControlChars.CrLf & FichierGPKG & ControlChars.CrLf & ControlChars.CrLf & RechercheResource("T0298"), MsgBoxStyle.Critical, "Lanlero")
                     End
                 End If
@@ -61,8 +62,8 @@ Module Importer_ExporterGPKG
 
         info = (New IO.DirectoryInfo(Dossiersortie)).GetFiles
 
-        ' Only the first .shp in listing order is imported. If there is none, FichierSHP is left
-        ' unchanged.
+        ' FichierSHP is set to the first .shp in listing order; the check above makes sure there is
+        ' one.
         For Each objetshp In info
             If UCase(System.IO.Path.GetExtension(objetshp.name)) = ".SHP" Then
                 FichierSHP = objetshp.fullname
@@ -143,6 +144,9 @@ Module Importer_ExporterGPKG
 
             With monprocess
                 FichierGPKG = ValeurDossierRacine & "Export_GPKG.gpkg"
+                ' The file of an earlier export is removed, so that only this conversion can leave
+                ' the file checked below.
+                System.IO.File.Delete(FichierGPKG)
                 ' With a folder as the source, one run writes every shapefile in it as a layer of
                 ' the single GeoPackage.
                 ValeurCommand = " -f " & Chr(34) & "GPKG" & Chr(34) & " " & Chr(34) & FichierGPKG & Chr(34) & " " & Chr(34) & Dossierentree & Chr(34)
@@ -154,7 +158,7 @@ Module Importer_ExporterGPKG
                 .WaitForExit()
                 .Close()
 
-                If Not System.IO.Directory.Exists(System.IO.Path.GetDirectoryName(ValeurDossierRacine)) Then
+                If Not System.IO.File.Exists(FichierGPKG) Then
                     MsgBox(RechercheResource("T0440") & ControlChars.CrLf & ControlChars.CrLf & FichierGPKG & ControlChars.CrLf & ControlChars.CrLf & RechercheResource("T0298"), MsgBoxStyle.Critical, "Lanlero")
                     End
                 End If

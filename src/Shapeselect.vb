@@ -188,7 +188,7 @@ Module Shapeselect
 
         ' The file is read again as text so Mid can address it. Positions equal byte offsets only
         ' while Encoding.Default decodes each byte to exactly one character.
-        Dim DBaseType5 As String = New IO.StreamReader(FichierDbf, System.Text.Encoding.Default).ReadToEnd
+        Dim DBaseType5 As String = IO.File.ReadAllText(FichierDbf, System.Text.Encoding.Default)
 
         Dim NombreAOctetsLus, TypeNombre, LongueurVar, Cpt, Cpt1, Nombre, Longueur As Long
         ' Mid is 1-based, so position 33 is byte offset 32, where the first 32-byte field
@@ -464,14 +464,14 @@ Module Shapeselect
         LecturePlageShxbin.BaseStream.Seek(0, IO.SeekOrigin.Begin)
 
         If IO.File.Exists(NomFichierSelectionShp) Then IO.File.Delete(NomFichierSelectionShp)
-        ' FileMode.CreateNew throws IOException if a TempSHP is still in the folder. The selection
-        ' files are deleted first for the same reason.
-        FluxEcritureShpBin = New IO.FileStream(NomFichierTempShp, IO.FileMode.CreateNew, IO.FileAccess.Write)
+        ' FileMode.Create empties a TempSHP or TempSHX left by an earlier run. The selection files,
+        ' written later with FileMode.CreateNew, are deleted first.
+        FluxEcritureShpBin = New IO.FileStream(NomFichierTempShp, IO.FileMode.Create, IO.FileAccess.Write)
         EcritureSHPbin = New IO.BinaryWriter(FluxEcritureShpBin)
         EcritureSHPbin.BaseStream.Seek(0, IO.SeekOrigin.Begin) ' on prépare l'écriture en début de fichier shp temporaire
 
         If IO.File.Exists(NomFichierSelectionShx) Then IO.File.Delete(NomFichierSelectionShx)
-        FluxEcritureShxBin = New IO.FileStream(NomFichierTempShx, IO.FileMode.CreateNew, IO.FileAccess.Write)
+        FluxEcritureShxBin = New IO.FileStream(NomFichierTempShx, IO.FileMode.Create, IO.FileAccess.Write)
         EcritureSHXbin = New IO.BinaryWriter(FluxEcritureShxBin)
         EcritureSHXbin.BaseStream.Seek(0, IO.SeekOrigin.Begin) ' on prépare l'écriture en début de fichier shx temporaire
 
@@ -565,7 +565,8 @@ Module Shapeselect
                 FichierSelection.write(ValeurVarDbf1)
                 ' si un enregistrement valide (sélectionné) a été trouvé, on écrit son code binaire dans le fichier SHP de sélection et sa position dans le fichier SHX
                 NbEnregistrementsRetenus = NbEnregistrementsRetenus + 1 ' on ajoute 1 au compteur d'enregistrements retenus
-                RangSHP0 = RangSHP0 + 1
+                ' Les enregistrements retenus sont numérotés de 1 à la suite.
+                RangSHP0 = NbEnregistrementsRetenus
                 EcrireBigEndian32(RangSHP0, LectureValeurShp0)
                 EcritureSHPbin.Write(LectureValeurShp0)
                 EcritureSHPbin.Write(LectureLongueurShp0)
@@ -837,7 +838,7 @@ Module Shapeselect
             End Select
             NomVariable2 = NomVariable2 + Caractere
         Next j
-        NomFichier.Replace("__", "_")
+        NomVariable2 = NomVariable2.Replace("__", "_")
         Msg = GestionAffichage.RechercheResource("Rdigit570")
         If Len(NomVariable2) = 0 Then
             NomVariable2 = Msg

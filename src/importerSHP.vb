@@ -356,6 +356,7 @@ Encore:
             Next
             binreader7.ReadChars(1)
         Next
+        binreader7.Close()
 
         For ii As Integer = 1 To NombreDeVariablesDbf Step +1
             For i = 1 To NombreEnregistrementsDBF Step +1

@@ -95,6 +95,24 @@ Public Class Importer
     End Sub
 
     <Fact>
+    Public Sub UnGeoJsonQuiNeSeConvertitPasNImporteRienDAutre()
+        ' Le shapefile d'une importation précédente reste nommé dans FichierSHP.
+        Ogr2ogr("-f ""ESRI Shapefile"" """ & Path.Combine(Dossier, "ancien") & """ """ & Fichier("villes.geojson", Villes) & """")
+        FichierSHP = Path.Combine(Dossier, "ancien", "villes.shp")
+        FichierGEOJSON = Fichier("casse/casse.geojson", "pas du GeoJSON")
+        OKFichierGEOJSON = "GEOJSON"
+        nCalques = 0
+        Dim messages As New List(Of String)
+        Using reponses = Repondre("NOM"), boites = FermerMessages(messages)
+            ConvertirGEOJSON2SHP()
+        End Using
+
+        ' Le seul message dit qu'aucun fichier n'a été converti, et aucun calque n'arrive.
+        Assert.Equal({"Lanlero"}, messages)
+        Assert.Empty(Lus())
+    End Sub
+
+    <Fact>
     Public Sub UnePaireMifMidArriveObjetParObjet()
         Dim mif As String = Fichier("mif/routes.mif", "Version 300" & vbCrLf & "Charset ""WindowsLatin1""" & vbCrLf & "Delimiter "",""" & vbCrLf &
             "Columns 2" & vbCrLf & "  NOM Char(10)" & vbCrLf & "  NUM Integer" & vbCrLf & "Data" & vbCrLf & vbCrLf &
