@@ -79,7 +79,7 @@ Module Importer_ExporterGEOJSON
     End If
 
     ' Only the first .shp found is imported; enumeration order decides which one. With no file
-    ' converted there is none, and nothing is imported.
+    ' converted there is none: nothing is imported, and the start panel is shown again.
     Dim FichiersGeojsonSHP = New DirectoryInfo(GeojsonSHP).GetFiles
     For Each CAFichiersGeojsonSHP In FichiersGeojsonSHP
       If UCase(Path.GetExtension(CAFichiersGeojsonSHP.name)) = ".SHP" Then
@@ -90,7 +90,7 @@ Module Importer_ExporterGEOJSON
       End If
     Next
 
-    If CompteRenduCA > 0 Then ImporterFichierSHP()
+    If CompteRenduCA > 0 Then ImporterFichierSHP() Else Fform1.GroupBox7.Show()
     Try : Directory.Delete(GeojsonSHP, True) : Catch : End Try
 
   End Sub
