@@ -59,6 +59,8 @@ Module ImporterAI
 
         'lecture ligne suivante
         FinLigne = InStr(DebutLigne, ChaineFichier, vbCrLf)  'renvoi de la position 1er caractère CRLF
+        ' After the last line there is no next one: it reads as empty, up to the end of the text.
+        If FinLigne = 0 Then FinLigne = Len(ChaineFichier) + 1
         ligne2 = Mid(ChaineFichier, DebutLigne, FinLigne - DebutLigne) 'lecture de la ligne
         'recherche de la limite finale
         DebutLigne2 = FinLigne + 2 'lignes suivante
@@ -481,8 +483,10 @@ Module ImporterAI
     ''' </summary>
     Public Sub ImporterFichierAI(Fichier As String)
         Dim FondCarteAI As String = File.ReadAllText(Fichier, System.Text.Encoding.Default)
-        ' LireLigneAI needs CRLF after every line, whatever the system that wrote the file.
+        ' LireLigneAI needs CRLF after every line, the last one too, whatever the system that wrote
+        ' the file.
         FondCarteAI = Replace(Replace(Replace(FondCarteAI, vbCrLf, vbLf), vbCr, vbLf), vbLf, vbCrLf)
+        If Right(FondCarteAI, 2) <> vbCrLf Then FondCarteAI = FondCarteAI & vbCrLf
         If Not AInumeroVersion(FondCarteAI) Then AlerteIllustZeroCalque()
         ProjeterAI(FondCarteAI)
 

@@ -215,11 +215,12 @@ Module ImporterMIF
 
         Do
             LongueurPrecedente = Len(ContenantMif)
-            ContenantMif = Replace(ContenantMif, vbCr & vbLf, vbCr)
+            ' The CR that a blank line's CRLF becomes joins the line end before it.
+            ContenantMif = Replace(Replace(ContenantMif, vbCr & vbLf, vbCr), vbCr & vbCr, vbCr)
             Longueur = Len(ContenantMif)
         Loop While LongueurPrecedente <> Longueur
 
-        ' Every CR and CRLF line end is now a single CRLF.
+        ' Every CR and CRLF line end is now a single CRLF, and no blank line is left between lines.
         ContenantMif = Replace(ContenantMif, vbCr, vbCrLf)
 
         ' FichierMif is ByRef, so from here on the caller's name also points to the ".txt" copy;
@@ -235,6 +236,7 @@ Module ImporterMIF
         'Lecture du fichier MID, suppression des lignes vierges, reformattage puis écriture dans un fichier temporaire
         Dim FlecheurMid As TextReader = New StreamReader(FichierMid, System.Text.Encoding.GetEncoding(EncodageMid))
         Dim ContenantMid As String = FlecheurMid.ReadToEnd
+        FlecheurMid.Close()
 
         Do
             LongueurPrecedente = Len(ContenantMid)
@@ -244,7 +246,7 @@ Module ImporterMIF
 
         Do
             LongueurPrecedente = Len(ContenantMid)
-            ContenantMid = Replace(ContenantMid, vbCr & vbLf, vbCr)
+            ContenantMid = Replace(Replace(ContenantMid, vbCr & vbLf, vbCr), vbCr & vbCr, vbCr)
             Longueur = Len(ContenantMid)
         Loop While LongueurPrecedente <> Longueur
 
@@ -270,9 +272,9 @@ Module ImporterMIF
         Dim Position As Long
 
         'Vérification du délimiteur
-        Do While ColonneEnCours <> ""
-            ' The Columns search below continues from the line after Delimiter, so Delimiter must
-            ' come before Columns in the header.
+        Do While ColonneEnCours <> "" AndAlso InStr(1, UCase(ColonneEnCours), "COLUMNS") = 0
+            ' Delimiter, when given, comes before Columns in the header; without it the loop stops
+            ' on the Columns line, which the search below then keeps.
             ColonneEnCours = FlecheurMif.ReadLine
             Position = InStr(1, UCase(ColonneEnCours), "DELIMITER")
             If Position > 0 Then
@@ -285,7 +287,6 @@ Module ImporterMIF
         If Delimiteur = "" Then Delimiteur = vbTab
 
         'Défilement jusqu'à la ligne "Columns x"
-        ColonneEnCours = ""
         Do While InStr(1, UCase(ColonneEnCours), "COLUMNS") = 0
             ColonneEnCours = FlecheurMif.ReadLine
         Loop
@@ -328,8 +329,8 @@ Module ImporterMIF
         Dim DelimiteurVirgule As String = ", "
         Dim DelimiteurParDefaut As String = "_"
         ' Any exception in the loop ends reading silently and keeps the rows read so far. Reading
-        ' also stops at the first empty line, so a blank line inside the MID ends the import of
-        ' that file.
+        ' also stops at the first empty line, the one WriteLine added after the last record, as
+        ' the blank lines between records were removed above.
         Try
             Do While ColonneEnCours <> ""
                 ColonneEnCours = FlecheurMid.ReadLine
@@ -442,7 +443,7 @@ Module ImporterMIF
                 Return "UNICODE"
             Case "37", "IBM037", "IBM EBCDIC (US-CANADA)"
                 Return "IBM037"
-            Case "437", "IBM437", "OEM UNITED STATES"
+            Case "437", "IBM437", "OEM UNITED STATES", "CODEPAGE437"
                 Return "IBM437"
             Case "500", "IBM500", "IBM EBCDIC (INTERNATIONAL)"
                 Return "IBM500"
@@ -454,45 +455,45 @@ Module ImporterMIF
                 Return "IBM737"
             Case "775", "IBM775", "BALTIC (DOS)"
                 Return "IBM775"
-            Case "850", "IBM850", "WESTERN EUROPEAN (DOS)"
+            Case "850", "IBM850", "WESTERN EUROPEAN (DOS)", "CODEPAGE850"
                 Return "IBM850"
-            Case "852", "IBM852", "CENTRAL EUROPEAN (DOS)"
+            Case "852", "IBM852", "CENTRAL EUROPEAN (DOS)", "CODEPAGE852"
                 Return "IBM852"
-            Case "855", "IBM855", "OEM CYRILLIC"
+            Case "855", "IBM855", "OEM CYRILLIC", "CODEPAGE855"
                 Return "IBM855"
-            Case "857", "IBM857", "TURKISH (DOS)"
+            Case "857", "IBM857", "TURKISH (DOS)", "CODEPAGE857"
                 Return "IBM857"
             Case "858", "IBM00858", "OEM MULTILINGUAL LATIN I"
                 Return "IBM00858"
-            Case "860", "IBM860", "PORTUGUESE (DOS)"
+            Case "860", "IBM860", "PORTUGUESE (DOS)", "CODEPAGE860"
                 Return "IBM860"
-            Case "861", "IBM861", "ICELANDIC (DOS)"
+            Case "861", "IBM861", "ICELANDIC (DOS)", "CODEPAGE861"
                 Return "IBM861"
             Case "862", "DOS-862", "HEBREW (DOS)"
                 Return "DOS-862"
-            Case "863", "IBM863", "FRENCH CANADIAN (DOS)"
+            Case "863", "IBM863", "FRENCH CANADIAN (DOS)", "CODEPAGE863"
                 Return "IBM863"
-            Case "864", "IBM864", "ARABIC (864)"
+            Case "864", "IBM864", "ARABIC (864)", "CODEPAGE864"
                 Return "IBM864"
-            Case "865", "IBM865", "NORDIC (DOS)"
+            Case "865", "IBM865", "NORDIC (DOS)", "CODEPAGE865"
                 Return "IBM865"
             Case "866", "CP866", "CYRILLIC (DOS)"
                 Return "CP866"
-            Case "869", "IBM869", "GREEK, MODERN (DOS)"
+            Case "869", "IBM869", "GREEK, MODERN (DOS)", "CODEPAGE869"
                 Return "IBM869"
             Case "870", "IBM870", "IBM EBCDIC (MULTILINGUAL LATIN-2)"
                 Return "IBM870"
-            Case "874", "WINDOWS-874", "THAI (WINDOWS)"
+            Case "874", "WINDOWS-874", "THAI (WINDOWS)", "WINDOWSTHAI"
                 Return "WINDOWS-874"
             Case "875", "CP875", "IBM EBCDIC (GREEK MODERN)"
                 Return "CP875"
-            Case "932", "SHIFT_JIS", "JAPANESE (SHIFT-JIS)"
+            Case "932", "SHIFT_JIS", "JAPANESE (SHIFT-JIS)", "WINDOWSJAPANESE"
                 Return "SHIFT_JIS"
-            Case "936", "GB2312", "CHINESE SIMPLIFIED (GB2312)"
+            Case "936", "GB2312", "CHINESE SIMPLIFIED (GB2312)", "WINDOWSSIMPCHINESE"
                 Return "GB2312"
-            Case "949", "KS_C_5601-1987", "KOREAN"
+            Case "949", "KS_C_5601-1987", "KOREAN", "WINDOWSKOREAN"
                 Return "KS_C_5601-1987"
-            Case "950", "BIG5", "CHINESE TRADITIONAL (BIG5)"
+            Case "950", "BIG5", "CHINESE TRADITIONAL (BIG5)", "WINDOWSTRADCHINESE"
                 Return "BIG5"
             Case "1026", "IBM1026", "IBM EBCDIC (TURKISH LATIN-5)"
                 Return "IBM1026"
@@ -522,23 +523,23 @@ Module ImporterMIF
                 Return "UTF-16"
             Case "1201", "UNICODEFFFE", "UNICODE (BIG ENDIAN)"
                 Return "UNICODEFFFE"
-            Case "1250", "WINDOWS-1250", "CENTRAL EUROPEAN (WINDOWS)"
+            Case "1250", "WINDOWS-1250", "CENTRAL EUROPEAN (WINDOWS)", "WINDOWSLATIN2"
                 Return "WINDOWS-1250"
-            Case "1251", "WINDOWS-1251", "CYRILLIC (WINDOWS)"
+            Case "1251", "WINDOWS-1251", "CYRILLIC (WINDOWS)", "WINDOWSCYRILLIC"
                 Return "WINDOWS-1251"
-            Case "1252", "WINDOWS-1252", "WESTERN EUROPEAN (WINDOWS)", "CP1252", "CP-1252"
+            Case "1252", "WINDOWS-1252", "WESTERN EUROPEAN (WINDOWS)", "CP1252", "CP-1252", "WINDOWSLATIN1"
                 Return "WINDOWS-1252"
-            Case "1253", "WINDOWS-1253", "GREEK (WINDOWS)", "CP1253", "CP-1253"
+            Case "1253", "WINDOWS-1253", "GREEK (WINDOWS)", "CP1253", "CP-1253", "WINDOWSGREEK"
                 Return "WINDOWS-1253"
-            Case "1254", "WINDOWS-1254", "TURKISH (WINDOWS)", "CP1254", "CP-1254"
+            Case "1254", "WINDOWS-1254", "TURKISH (WINDOWS)", "CP1254", "CP-1254", "WINDOWSTURKISH"
                 Return "WINDOWS-1254"
-            Case "1255", "WINDOWS-1255", "HEBREW (WINDOWS)", "CP1255", "CP-1255"
+            Case "1255", "WINDOWS-1255", "HEBREW (WINDOWS)", "CP1255", "CP-1255", "WINDOWSHEBREW"
                 Return "WINDOWS-1255"
-            Case "1256", "WINDOWS-1256", "ARABIC (WINDOWS)", "CP1256", "CP-1256"
+            Case "1256", "WINDOWS-1256", "ARABIC (WINDOWS)", "CP1256", "CP-1256", "WINDOWSARABIC"
                 Return "WINDOWS-1256"
-            Case "1257", "WINDOWS-1257", "BALTIC (WINDOWS)", "CP1257", "CP-1257"
+            Case "1257", "WINDOWS-1257", "BALTIC (WINDOWS)", "CP1257", "CP-1257", "WINDOWSBALTICRIM"
                 Return "WINDOWS-1257"
-            Case "1258", "WINDOWS-1258", "VIETNAMESE (WINDOWS)", "CP1258", "CP-1258"
+            Case "1258", "WINDOWS-1258", "VIETNAMESE (WINDOWS)", "CP1258", "CP-1258", "WINDOWSVIETNAMESE"
                 Return "WINDOWS-1258"
             Case "1361", "JOHAB", "KOREAN (JOHAB)"
                 Return "JOHAB"
@@ -640,7 +641,7 @@ Module ImporterMIF
                 Return "IBM905"
             Case "20924", "IBM00924"
                 Return "IBM00924"
-            Case "20932", "EUC-JP", "JAPANESE (JIS 0208-1990 AND 0212-1990)"
+            Case "20932", "EUC-JP", "JAPANESE (JIS 0208-1990 AND 0212-1990)", "PACKEDEUCJAPANESE"
                 Return "EUC-JP"
             Case "20936", "X-CP20936", "CHINESE SIMPLIFIED (GB2312-80)"
                 Return "X-CP20936"
@@ -650,23 +651,23 @@ Module ImporterMIF
                 Return "CP1025"
             Case "21866", "KOI8-U", "CYRILLIC (KOI8-U)"
                 Return "KOI8-U"
-            Case "28591", "ISO-8859-1", "WESTERN EUROPEAN (ISO)"
+            Case "28591", "ISO-8859-1", "WESTERN EUROPEAN (ISO)", "ISO8859_1"
                 Return "ISO-8859-1"
-            Case "28592", "ISO-8859-2", "CENTRAL EUROPEAN (ISO)"
+            Case "28592", "ISO-8859-2", "CENTRAL EUROPEAN (ISO)", "ISO8859_2"
                 Return "ISO-8859-2"
-            Case "28593", "ISO-8859-3", "LATIN 3 (ISO)"
+            Case "28593", "ISO-8859-3", "LATIN 3 (ISO)", "ISO8859_3"
                 Return "ISO-8859-3"
-            Case "28594", "ISO-8859-4", "BALTIC (ISO)"
+            Case "28594", "ISO-8859-4", "BALTIC (ISO)", "ISO8859_4"
                 Return "ISO-8859-4"
-            Case "28595", "ISO-8859-5", "CYRILLIC (ISO)"
+            Case "28595", "ISO-8859-5", "CYRILLIC (ISO)", "ISO8859_5"
                 Return "ISO-8859-5"
-            Case "28596", "ISO-8859-6", "ARABIC (ISO)"
+            Case "28596", "ISO-8859-6", "ARABIC (ISO)", "ISO8859_6"
                 Return "ISO-8859-6"
-            Case "28597", "ISO-8859-7", "GREEK (ISO)"
+            Case "28597", "ISO-8859-7", "GREEK (ISO)", "ISO8859_7"
                 Return "ISO-8859-7"
-            Case "28598", "ISO-8859-8", "HEBREW (ISO-VISUAL)"
+            Case "28598", "ISO-8859-8", "HEBREW (ISO-VISUAL)", "ISO8859_8"
                 Return "ISO-8859-8"
-            Case "28599", "ISO-8859-9", "TURKISH (ISO)"
+            Case "28599", "ISO-8859-9", "TURKISH (ISO)", "ISO8859_9"
                 Return "ISO-8859-9"
             Case "28603", "ISO-8859-13", "ESTONIAN (ISO)"
                 Return "ISO-8859-13"

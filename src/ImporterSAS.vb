@@ -63,6 +63,10 @@ Module ImporterSAS
 
                         NF += 1
                         LireSAS(FondAI, NumCalquesAI, Rep & "\" & Lig)
+                        ' Each file decides for its own layer: without segment numbers its elements
+                        ' are numbered by identifier, in place, through a one-layer copy that holds
+                        ' the same array of elements.
+                        If NePasRechercherSegment = Faux Then AffecterSegment2(1, {Nothing, FondAI(NumCalquesAI)})
                         ' Indexed by layer number like FondAI, which LireSAS has just incremented.
                         ReDim Preserve TabNomFichiersSegments(NumCalquesAI)
                         TabNomFichiersSegments(NumCalquesAI) = (Rep & "\DataImport\" & NomB & "[NbPolygones].txt")
@@ -80,8 +84,6 @@ Module ImporterSAS
                                 RechercheResource("T0047")
         Fform1.GroupBox17.Show()
         Application.DoEvents()
-
-        If NePasRechercherSegment = Faux Then AffecterSegment2(NumCalquesAI, FondAI)
 
         EnregistrerSegmentsTexte2(NumCalquesAI, FondAI)
 
@@ -113,7 +115,7 @@ Module ImporterSAS
         Extrait = Replace(Extrait, vbCrLf, vbCr)
         Extrait = Replace(Extrait, vbLf, vbCr)
         Extrait = Replace(Extrait, vbCr, vbCrLf)
-        Dim FichierTempo As New System.IO.StreamWriter(CheminMesDocumentsLanlero & "Temp.txt")
+        Dim FichierTempo As New System.IO.StreamWriter(CheminMesDocumentsLanlero & "Temp.txt", False, System.Text.Encoding.Default)
         FichierTempo.Write(Extrait)
         Reader.Close()
         FichierTempo.Close()
@@ -124,10 +126,9 @@ Module ImporterSAS
 
         Dim nbcaractLu As Long
 
-        ' Lecture et calcul de la longueur du fichier SAS
+        ' Lecture et calcul de la longueur du fichier SAS, en caractères comme le compte ci-dessous
         Dim Longueur As Long
-        Dim FInfo As New IO.FileInfo(CheminMesDocumentsLanlero & "Temp.txt")
-        Longueur = FInfo.Length
+        Longueur = Len(Extrait)
 
         ' Initialisation des variables lecture csv
 
@@ -154,7 +155,9 @@ Module ImporterSAS
                 nbcaractLu = nbcaractLu + Len(LigneLue) + 2
 
                 LigneLue = Replace(LigneLue, Chr(9), " ")      ' Remplace tabulations par espace
-                LigneLue = Replace(LigneLue, " " & " ", " ")   ' Supprime doubles espaces
+                Do While InStr(LigneLue, " " & " ") > 0
+                    LigneLue = Replace(LigneLue, " " & " ", " ")   ' Supprime doubles espaces
+                Loop
                 LigneLue = LTrim(LigneLue)
 
                 'Reglage de la taille de TabLigAI au nombre de coordonnées à 2 Values près
@@ -380,8 +383,7 @@ Module ImporterSAS
                     .Iden = .Iden & "-" & Mid$(Str(.NumSegment), 2)
                 End With
             Next
-            ' This flag is shared by all files, so the last file read decides whether
-            ' AffecterSegment2 runs after the import.
+            ' The caller reads this flag right after each file, for that file's layer alone.
             NePasRechercherSegment = Vrai
         Else
 

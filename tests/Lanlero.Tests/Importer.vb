@@ -112,6 +112,23 @@ Public Class Importer
         Assert.Contains(vbTab & "ROUTES1", File.ReadAllText(Path.Combine(Dossier, "mif", "DataImport", "routes[Data].txt")))
     End Sub
 
+    <Fact>
+    Public Sub UnePaireMifMidSansDelimiteurLitSonJeuDeCaracteresEtPasseLesLignesVides()
+        ' No Delimiter line: the MID is tab-separated, in the MIF's Windows Latin 1, with a blank
+        ' line between two records.
+        Dim mif As String = Fichier("mif/routes.mif", "Version 300" & vbCrLf & "Charset ""WindowsLatin1""" & vbCrLf &
+            "Columns 2" & vbCrLf & "  NOM Char(10)" & vbCrLf & "  NUM Integer" & vbCrLf & "Data" & vbCrLf &
+            "Line 0 0 10 10" & vbCrLf & "Line 20 0 30 10" & vbCrLf & "Line 40 0 50 10" & vbCrLf)
+        File.WriteAllText(Path.Combine(Dossier, "mif", "routes.mid"), "Étang" & vbTab & "1" & vbCrLf & vbCrLf & "Sud" & vbTab & "2" & vbCrLf & "Est" & vbTab & "3" & vbCrLf, Text.Encoding.GetEncoding(1252))
+        FichierMIF = mif
+        Using Repondre("NOM")
+            ImporterFichierMIF()
+        End Using
+
+        Assert.Equal({"routes.L: TANG-1 SUD-1 EST-1"}, Lus())
+        Assert.Contains("Étang" & vbTab & "1", File.ReadAllText(Path.Combine(Dossier, "mif", "DataImport", "routes[Data].txt")))
+    End Sub
+
     <Theory>
     <InlineData(vbCrLf)>
     <InlineData(vbCr)>
@@ -130,11 +147,27 @@ Public Class Importer
     End Sub
 
     <Fact>
-    Public Sub UnFichierIllustratorDemandeLeTypeDuCalqueSansTypeEtGardeSaTaille()
+    Public Sub DesFichiersTexteGardentChacunLeursSegmentsLeursAccentsEtLeursColonnes()
+        ' One file with segment numbers, accents and columns three spaces apart, one without.
+        Fichier("sas/routes_L.txt", String.Join(vbCrLf, {"Été   0   0   1", "Été   10   10   1", "Été   20   0   2", "Été   30   10   2"}) & vbCrLf)
+        FichierSAS = Fichier("sas/rivieres_L.txt", String.Join(vbCrLf, {"R 0 50", "R 10 60", "S 20 50", "S 30 60"}) & vbCrLf)
+        Using Repondre("")
+            ImporterFichierSAS()
+        End Using
+
+        Assert.Equal({"RIVIERES.L: R-1 S-1", "ROUTES.L: Été-1 Été-2"}, Lus())
+    End Sub
+
+    <Theory>
+    <InlineData(vbCr & "S" & vbCr & "LB" & vbCr & "%AI5_EndLayer--" & vbCr & "%%EOF" & vbCr)>
+    <InlineData(vbCr & "S" & vbCr & "LB" & vbCr & "%AI5_EndLayer--" & vbCr & "%%EOF")>
+    <InlineData("")>
+    Public Sub UnFichierIllustratorDemandeLeTypeDuCalqueSansTypeEtGardeSaTaille(fin As String)
+        ' fin ends the file after its last vertex: as written, with the end marker but no line
+        ' end after it, or cut right there.
         Dim ai As String = Fichier("ai/dessin.ai", "%!PS-Adobe-3.0" & vbCr & "%%Creator: Adobe Illustrator(R) 11" & vbCr &
             "%AI5_BeginLayer" & vbCr & "(Lacs.S) Ln" & vbCr & "%AI3_Note:LAC1" & vbCr & "100 100 m" & vbCr & "200 100 l" & vbCr & "200 300 l" & vbCr & "s" & vbCr & "LB" & vbCr & "%AI5_EndLayer--" & vbCr &
-            "%AI5_BeginLayer" & vbCr & "(Calque 2) Ln" & vbCr & "%AI3_Note:R1" & vbCr & "100 300 m" & vbCr & "150 250 l" & vbCr & "S" & vbCr & "%AI3_Note:R2" & vbCr & "300 100 m" & vbCr & "300 200 L" & vbCr & "S" & vbCr & "LB" & vbCr & "%AI5_EndLayer--" & vbCr &
-            "%%EOF" & vbCr)
+            "%AI5_BeginLayer" & vbCr & "(Calque 2) Ln" & vbCr & "%AI3_Note:R1" & vbCr & "100 300 m" & vbCr & "150 250 l" & vbCr & "S" & vbCr & "%AI3_Note:R2" & vbCr & "300 100 m" & vbCr & "300 200 L" & fin)
         Fform1.RadioButton16.Checked = True
         Fform1.RadioButton8.Checked = True
         Fform1.RadioButton4.Checked = True
