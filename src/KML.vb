@@ -24,17 +24,18 @@ Module KML
                 n = n + 1
                 Dim Ligne As String = item
                 Ligne = UCase(Ligne)
-                ' The markers are tried in the order .S, .P, .L, and the first occurrence wins.
-                ' ext keeps the letter after the dot, for example "DEPARTEMENTS.P" gives "P".
-                Dim p As Long = InStr(Ligne, ".S")
+                ' The markers .S, .P, .L are looked for in the last two characters only, so a dot
+                ' inside the name ("ST.PIERRE.L") is not taken for one. ext keeps the letter after
+                ' the dot, for example "DEPARTEMENTS.P" gives "P".
+                Dim p As Long = InStr(Math.Max(1, Len(Ligne) - 1), Ligne, ".S")
                 If p > 0 Then
                     ext = Mid(Ligne, p + 1)
                 Else
-                    p = InStr(Ligne, ".P")
+                    p = InStr(Math.Max(1, Len(Ligne) - 1), Ligne, ".P")
                     If p > 0 Then
                         ext = Mid(Ligne, p + 1)
                     Else
-                        p = InStr(Ligne, ".L")
+                        p = InStr(Math.Max(1, Len(Ligne) - 1), Ligne, ".L")
                         If p > 0 Then
                             ext = Mid(Ligne, p + 1)
                         Else

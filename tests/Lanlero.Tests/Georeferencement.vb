@@ -67,7 +67,8 @@ Public Class Georeferencer
     ''' <summary>
     ''' A layer's KML: one Placemark per active element, the ring closed, "." as the decimal
     ''' separator under a comma culture, the identifier escaped. A layer name without .S/.L/.P
-    ''' between two marked ones is skipped and the export goes on.
+    ''' between two marked ones is skipped and the export goes on; a dot inside a name is not its
+    ''' type's.
     ''' </summary>
     <Fact>
     Public Sub LeKmlDUnCalqueAUnPlacemarkParElementActifEtSesCoordonnees()
@@ -79,8 +80,8 @@ Public Class Georeferencer
         Array.Clear(Y_CoefficientsRegressionPolynomiale, 0, 6)
         X_CoefficientsRegressionPolynomiale(0) = 2 : X_CoefficientsRegressionPolynomiale(1) = 0.01
         Y_CoefficientsRegressionPolynomiale(0) = 45 : Y_CoefficientsRegressionPolynomiale(4) = -0.01
-        nCalques = 3
-        ReDim TabCalques(2)
+        nCalques = 4
+        ReDim TabCalques(3)
         TabCalques(0) = New Calque With {.NomCalque = "Communes.S", .nPolygones = 3, .FondPolygone = {Nothing,
             Element("A&B<1>", False, New PointF(0, 0), New PointF(50, 0), New PointF(50, 50)),
             Element("Z", True, New PointF(0, 0), New PointF(10, 10), New PointF(0, 10)),
@@ -88,8 +89,10 @@ Public Class Georeferencer
         TabCalques(1) = New Calque With {.NomCalque = "Notes", .nPolygones = 0}
         TabCalques(2) = New Calque With {.NomCalque = "Routes.L", .nPolygones = 1, .FondPolygone = {Nothing,
             Element("R1", False, New PointF(0, 0), New PointF(100, 100))}}
+        TabCalques(3) = New Calque With {.NomCalque = "St.Pierre.L", .nPolygones = 1, .FondPolygone = {Nothing,
+            Element("R2", False, New PointF(0, 0), New PointF(100, 100))}}
         Fform1.ListBox1.Items.Clear()
-        Fform1.ListBox1.Items.AddRange({"Communes.S", "Notes", "Routes.L"})
+        Fform1.ListBox1.Items.AddRange({"Communes.S", "Notes", "Routes.L", "St.Pierre.L"})
 
         Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("fr-FR")
@@ -106,5 +109,6 @@ Public Class Georeferencer
         Assert.Equal("2.1,44.9 2.2,44.9 2.2,44.8 2.1,44.9", placemarks(1).Descendants(ns + "coordinates").Single().Value)
         Dim route = XDocument.Load(Path.Combine(dossier, "KML", "ROUTES_L.kml")).Descendants(ns + "LineString").Single()
         Assert.Equal("2,45 3,44", route.Element(ns + "coordinates").Value)
+        XDocument.Load(Path.Combine(dossier, "KML", "ST.PIERRE_L.kml")).Descendants(ns + "LineString").Single()
     End Sub
 End Class
