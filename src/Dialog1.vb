@@ -14,12 +14,6 @@ Public Class Dialog1
             TexteGeoReferencement = "IDEN" & vbTab & "Xdigit" & vbTab & "Ydigit" & vbTab & "Longitude (XGeo)" & vbTab & "Latitude (YGeo)" & vbCrLf
         End If
 
-        If nGeoRefCoord = 0 Then
-            nGeoRefCoord = 1
-        Else
-            nGeoRefCoord = nGeoRefCoord + 1
-        End If
-
         If TextBox1.Text = "XGéo" Or TextBox1.Text = "" Then
             Beep()
             TextBox1.ForeColor = Color.Red
@@ -45,15 +39,16 @@ Public Class Dialog1
         End If
 
         Longitude = TextBox1.Text
-        ' Val reads only a dot as the decimal separator, whatever the culture, and stops at the
-        ' first character it cannot use: "2,35" would give 2, while "2.35" gives 2.35.
+        ' The coordinates are read with a dot as the decimal separator, whatever the culture, so
+        ' "2,35" becomes "2.35"; text that is not a number from end to end, such as "2x" or "abc",
+        ' throws.
         Longitude = Replace(Longitude, ",", ".")
         Latitude = TextBox2.Text
         Latitude = Replace(Latitude, ",", ".")
 
         Dim XGeo_ As Double
         Try
-            XGeo_ = Val(Longitude)
+            XGeo_ = Double.Parse(Longitude, CultureInfo.InvariantCulture)
         Catch
             Beep()
             TextBox1.ForeColor = Color.Red
@@ -69,7 +64,7 @@ Public Class Dialog1
 
         Dim YGéo_ As Double
         Try
-            YGéo_ = Val(Latitude)
+            YGéo_ = Double.Parse(Latitude, CultureInfo.InvariantCulture)
         Catch
             Beep()
             TextBox2.ForeColor = Color.Red
@@ -96,7 +91,7 @@ Public Class Dialog1
             Exit Sub
         End If
 
-        If YGéo_ < -180 Or YGéo_ > 180 Then
+        If YGéo_ < -90 Or YGéo_ > 90 Then
             Beep()
             TextBox2.ForeColor = Color.Red
             TextBox2.BackColor = Color.Red
@@ -113,6 +108,13 @@ Public Class Dialog1
         ' not "2.35".
         Longitude = XGeo_.ToString
         Latitude = YGéo_.ToString
+
+        ' The point is counted only once both coordinates are accepted.
+        If nGeoRefCoord = 0 Then
+            nGeoRefCoord = 1
+        Else
+            nGeoRefCoord = nGeoRefCoord + 1
+        End If
 
         ligne = Label1.Text
         ' The identifier is the text after "IDEN = " (7 characters) in Label1. Without that marker

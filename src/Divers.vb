@@ -50,9 +50,10 @@ Module Divers
         Dim NomExe As String
 
         NomExe = System.Reflection.Assembly.GetExecutingAssembly.Location()
-        ' The binary compare is case-sensitive, so "\Bin" is missed and the result is empty. For
-        ' "C:\App\bin\x.exe", pos is 7 and the result is "C:\App\".
-        pos = InStr(1, NomExe, "\bin", CompareMethod.Binary)
+        ' The folder that holds the last folder named bin, whatever its case, or else the
+        ' executable's own folder. For "C:\App\bin\x.exe", pos is 7 and the result is "C:\App\".
+        pos = InStrRev(NomExe, IO.Path.DirectorySeparatorChar & "bin" & IO.Path.DirectorySeparatorChar, , CompareMethod.Text)
+        If pos = 0 Then pos = InStrRev(NomExe, IO.Path.DirectorySeparatorChar)
         AppPath = Mid(NomExe, 1, pos)
 
     End Function

@@ -23,6 +23,10 @@ Partial Public Class Form1
 
         YaAlignerPoints = False
 
+        ' The centre of the view is read before the panel and the picture are hidden, which
+        ' sets the scroll bars back to 0.
+        ValeurHScroll = Panel1.HorizontalScroll.Value + Panel1.ClientSize.Width / 2
+        ValeurVScroll = Panel1.VerticalScroll.Value + Panel1.ClientSize.Height / 2
         ' The panel and picture stay hidden while the factor and scroll position change. DoEvents
         ' lets the hide paint before the redraw starts.
         Panel1.Hide()
@@ -37,8 +41,6 @@ Partial Public Class Form1
 
         ' Sauvegarde des paramètres antérieurs
         Dim OldFacteurGrossissement As Double = FacteurGrossissement
-        ValeurHScroll = Panel1.HorizontalScroll.Value
-        ValeurVScroll = Panel1.VerticalScroll.Value
 
         ' Calcul du nouveau facteur de grossissement
         If FacteurGrossissement < 1 Then
@@ -146,15 +148,13 @@ Partial Public Class Form1
         ' leaves the bar wherever the redraw left it, and the vertical bar is not updated if the
         ' horizontal one failed.
         Try
-            Dim DiffGrossissement As Double
-
-            DiffGrossissement = FacteurGrossissement - OldFacteurGrossissement
-            ' This keeps the view centred. Half the extra size the image gains from the factor
-            ' change is added to the old scroll offset. Example: width 2000, factor 1 to 2 gives
-            ' 2000 * 1 / 2, so the bar moves 1000 further right. Zooming out gives a negative
-            ' shift.
-            Panel1.HorizontalScroll.Value = CInt(ValeurHScroll + (ImageBitmap.Width * (DiffGrossissement / 2)))
-            Panel1.VerticalScroll.Value = CInt(ValeurVScroll + (ImageBitmap.Height * (DiffGrossissement / 2)))
+            ' This keeps the view centred. ValeurHScroll and ValeurVScroll hold the centre of the
+            ' old view, in pixels of the old factor; scaled to the new factor, it is put back at
+            ' the centre of the view. Example: view 500 wide scrolled to 100, factor 1 to 2: the
+            ' centre 350 becomes 700, and the bar goes to 450. Near the top or left edge the bar
+            ' stops at 0.
+            Panel1.HorizontalScroll.Value = Math.Max(0, CInt(ValeurHScroll * FacteurGrossissement / OldFacteurGrossissement - Panel1.ClientSize.Width / 2))
+            Panel1.VerticalScroll.Value = Math.Max(0, CInt(ValeurVScroll * FacteurGrossissement / OldFacteurGrossissement - Panel1.ClientSize.Height / 2))
 
         Catch
         End Try
@@ -181,6 +181,8 @@ Partial Public Class Form1
 
         YaAlignerPoints = False
 
+        ValeurHScroll = Panel1.HorizontalScroll.Value + Panel1.ClientSize.Width / 2
+        ValeurVScroll = Panel1.VerticalScroll.Value + Panel1.ClientSize.Height / 2
         Panel1.Hide()
         PictureBox1.Hide()
         Application.DoEvents()
@@ -192,9 +194,6 @@ Partial Public Class Form1
 
         ' Sauvegarde de l'ancien paramètre
         Dim OldFacteurGrossissement As Double = FacteurGrossissement
-
-        ValeurHScroll = Panel1.HorizontalScroll.Value
-        ValeurVScroll = Panel1.VerticalScroll.Value
 
         If FacteurGrossissement >= 1 Then
             If Environment.Is64BitProcess = True Then
@@ -274,7 +273,6 @@ Partial Public Class Form1
                     FacteurGrossissement = FacteurGrossissement - 1
                 End If
             Else
-                ' In this 32-bit table, factors 11 to 15 have no case and only beep.
                 If Control.ModifierKeys And Keys.Control Then
                     Select Case FacteurGrossissement
                         Case 30
@@ -305,7 +303,7 @@ Partial Public Class Form1
                             FacteurGrossissement = 10
                         Case 17
                             FacteurGrossissement = 10
-                        Case 16
+                        Case 11 To 16
                             FacteurGrossissement = 10
 
                         Case 10
@@ -340,9 +338,9 @@ Partial Public Class Form1
             End If
         End If
 
-        ' A whole step down from 1 gives 0, which becomes 0.99 here and then 0.9 below. This means
-        ' the first factor under 1 is always 0.9.
-        If FacteurGrossissement = 0 Then
+        ' A whole step down that falls under 1 (1 gives 0, 1.2 gives 0.2) becomes 0.99 here and
+        ' then 0.9 below. This means the first factor under 1 is always 0.9.
+        If FacteurGrossissement < 1 And OldFacteurGrossissement >= 1 Then
             FacteurGrossissement = 0.99
         End If
 
@@ -371,11 +369,8 @@ Partial Public Class Form1
         DessinerFond()
 
         Try
-            Dim DiffGrossissement As Double
-
-            DiffGrossissement = FacteurGrossissement - OldFacteurGrossissement
-            Panel1.HorizontalScroll.Value = CInt(ValeurHScroll + (ImageBitmap.Width * (DiffGrossissement / 2)))
-            Panel1.VerticalScroll.Value = CInt(ValeurVScroll + (ImageBitmap.Height * (DiffGrossissement / 2)))
+            Panel1.HorizontalScroll.Value = Math.Max(0, CInt(ValeurHScroll * FacteurGrossissement / OldFacteurGrossissement - Panel1.ClientSize.Width / 2))
+            Panel1.VerticalScroll.Value = Math.Max(0, CInt(ValeurVScroll * FacteurGrossissement / OldFacteurGrossissement - Panel1.ClientSize.Height / 2))
 
         Catch
         End Try
@@ -402,6 +397,8 @@ Partial Public Class Form1
 
         YaAlignerPoints = False
 
+        ValeurHScroll = Panel1.HorizontalScroll.Value + Panel1.ClientSize.Width / 2
+        ValeurVScroll = Panel1.VerticalScroll.Value + Panel1.ClientSize.Height / 2
         Panel1.Hide()
         PictureBox1.Hide()
         Application.DoEvents()
@@ -415,8 +412,6 @@ Partial Public Class Form1
 
         ' Sauvegarde des paramètres antérieurs
         Dim OldFacteurGrossissement As Double = FacteurGrossissement
-        ValeurHScroll = Panel1.HorizontalScroll.Value
-        ValeurVScroll = Panel1.VerticalScroll.Value
 
         If FacteurGrossissement < 1 Then
             FacteurGrossissement += 0.1
@@ -447,11 +442,8 @@ Partial Public Class Form1
         DessinerFond()
 
         Try
-            Dim DiffGrossissement As Double
-
-            DiffGrossissement = FacteurGrossissement - OldFacteurGrossissement
-            Panel1.HorizontalScroll.Value = CInt(ValeurHScroll + (ImageBitmap.Width * (DiffGrossissement / 2)))
-            Panel1.VerticalScroll.Value = CInt(ValeurVScroll + (ImageBitmap.Height * (DiffGrossissement / 2)))
+            Panel1.HorizontalScroll.Value = Math.Max(0, CInt(ValeurHScroll * FacteurGrossissement / OldFacteurGrossissement - Panel1.ClientSize.Width / 2))
+            Panel1.VerticalScroll.Value = Math.Max(0, CInt(ValeurVScroll * FacteurGrossissement / OldFacteurGrossissement - Panel1.ClientSize.Height / 2))
 
         Catch
         End Try
@@ -478,6 +470,8 @@ Partial Public Class Form1
 
         YaAlignerPoints = False
 
+        ValeurHScroll = Panel1.HorizontalScroll.Value + Panel1.ClientSize.Width / 2
+        ValeurVScroll = Panel1.VerticalScroll.Value + Panel1.ClientSize.Height / 2
         Panel1.Hide()
         PictureBox1.Hide()
         Application.DoEvents()
@@ -491,8 +485,6 @@ Partial Public Class Form1
 
         ' Sauvegarde des paramètres antérieurs
         Dim OldFacteurGrossissement As Double = FacteurGrossissement
-        ValeurHScroll = Panel1.HorizontalScroll.Value
-        ValeurVScroll = Panel1.VerticalScroll.Value
 
         ' Below 1 this button steps up by 0.1 rather than jumping to 1. From 1 upward it always
         ' resets to 1.
@@ -520,11 +512,8 @@ Partial Public Class Form1
         DessinerFond()
 
         Try
-            Dim DiffGrossissement As Double
-
-            DiffGrossissement = FacteurGrossissement - OldFacteurGrossissement
-            Panel1.HorizontalScroll.Value = CInt(ValeurHScroll + (ImageBitmap.Width * (DiffGrossissement / 2)))
-            Panel1.VerticalScroll.Value = CInt(ValeurVScroll + (ImageBitmap.Height * (DiffGrossissement / 2)))
+            Panel1.HorizontalScroll.Value = Math.Max(0, CInt(ValeurHScroll * FacteurGrossissement / OldFacteurGrossissement - Panel1.ClientSize.Width / 2))
+            Panel1.VerticalScroll.Value = Math.Max(0, CInt(ValeurVScroll * FacteurGrossissement / OldFacteurGrossissement - Panel1.ClientSize.Height / 2))
 
         Catch
         End Try
@@ -808,6 +797,7 @@ Partial Public Class Form1
         Else
             e.Graphics.DrawString(text, font, textbrush, bounds)
         End If
+        boldfont.Dispose() : backbrush.Dispose() : whitebrush.Dispose() : textbrush.Dispose() : brush.Dispose()
 
         ' Synchroniser le défilement de la liste des cases à cocher
         CheckedListBox2.TopIndex = ListBox1.TopIndex

@@ -155,7 +155,7 @@ Partial Public Class Form1
     Dim YaRef As Boolean = True
     ' ========== GÉORÉFÉRENCEMENT (inchangé) ==========
     If YaGeoreferencement Then
-      ' Any exception while geo-referencing ends the click with no message.
+      ' Any exception while geo-referencing ends the click with its message.
       Try
         PtEnCours = e.Location
         PtEnregistre = New System.Drawing.PointF(0, 0)
@@ -166,9 +166,9 @@ Partial Public Class Form1
             ' both in the saved text and in GeoRefCoord, so it no longer matches its vertex.
             Dim MonNew As String = CStr(PtEnregistre.X - 999999) + vbTab + CStr(PtEnregistre.Y - 999999)
             Dim MonOld As String = CStr(PtEnregistre.X) + vbTab + CStr(PtEnregistre.Y)
-            ' With the count left out, Replace changes every occurrence of the old pair, using a
-            ' case-sensitive binary compare.
-            TexteGeoReferencement = Replace(TexteGeoReferencement, MonOld, MonNew, 1, , 0)
+            ' The old pair is changed only where it fills a row's Xdigit and Ydigit columns, in
+            ' every such row, so a pair whose text lies inside another row's values stays.
+            TexteGeoReferencement = System.Text.RegularExpressions.Regex.Replace(TexteGeoReferencement, "(?m)^([^\t\r\n]*\t)" & System.Text.RegularExpressions.Regex.Escape(MonOld) & "\t", "${1}" & MonNew & vbTab)
             For i = 1 To nGeoRefCoord
               ' Both sides are cut to three decimals before comparing, so float noise past the
               ' third decimal is ignored. For example, 12.34567 and 12.3459 both become 12.345.
@@ -264,7 +264,8 @@ suite:
             Next nCalque
           End If
         End If
-      Catch
+      Catch ex As Exception
+        MsgBox(ex.Message, MsgBoxStyle.Critical, "Lanlero")
       End Try
       ' ========== ALIGNEMENT DE POINTS ==========
     ElseIf YaAlignerPoints AndAlso e.Button = Windows.Forms.MouseButtons.Left Then

@@ -106,6 +106,8 @@ Partial Public Class Form1
                         LeGraph.drawline(MonCrayon3, PtTemporaire, PtTemporaire1)
                         DernierPointContinue = PtTemporaire1
                     End If
+                    LeGraph.Dispose()
+                    MonCrayon3.Dispose()
 
                     ' ENSUITE : enregistrement du polygone dans la variable polygone - on ne cherche que les polygones terminés
                     CalqueEnCours = TabCalques(GestionCalques.FN_NumCalqueSelectionne)
@@ -149,6 +151,8 @@ Partial Public Class Form1
                 For j = 1 To ZoneAlignerPointsListe.Count - 1
                     LeGraph.drawline(MonCrayon3, ZoneAlignerPointsListe(j - 1), ZoneAlignerPointsListe(j))
                 Next
+                LeGraph.Dispose()
+                MonCrayon3.Dispose()
                 Exit Sub
             End If
         End If
@@ -168,11 +172,14 @@ Partial Public Class Form1
         If PtDeplacerSouris <> Nothing Then ' déplacement de la vue dans pb1 par simple pichenette de souris
             ' The scroll offset is the distance moved since the last event, in screen coordinates.
             ' Storing the current position afterwards keeps each step incremental. A value outside
-            ' the scroll range throws and that step is skipped.
+            ' the scroll range throws and that step is skipped on that axis alone.
             Deplace = PtDeplacerSouris.X - MousePosition.X
             DeplaceVertical = PtDeplacerSouris.Y - MousePosition.Y
             Try
                 Panel1.HorizontalScroll.Value = Panel1.HorizontalScroll.Value + Deplace
+            Catch
+            End Try
+            Try
                 Panel1.VerticalScroll.Value = Panel1.VerticalScroll.Value + DeplaceVertical
             Catch
             End Try
@@ -237,6 +244,8 @@ Partial Public Class Form1
                     For j As Long = 1 To ZoneAlignerPointsListe.Count - 1
                         LeGraph.drawline(MonCrayon3, ZoneAlignerPointsListe(j - 1), ZoneAlignerPointsListe(j))
                     Next
+                    LeGraph.Dispose()
+                    MonCrayon3.Dispose()
                     AlignerPoints() ' Aligner !
                 End If
             End If

@@ -293,9 +293,9 @@ Partial Public Class Form1
             ToolTip1.SetToolTip(Button55, "GeoJson")
 
             FrameworkEnCours = RuntimeInformation.FrameworkDescription.ToString()
-            ' InStr is 1-based and returns 0 when the text is absent. Any framework description
-            ' containing ".NET" becomes ".NET", and every other description becomes "Framework".
-            If InStr(1, FrameworkEnCours, ".NET") > 0 Then
+            ' InStr is 1-based and returns 0 when the text is absent. A description containing
+            ' ".NET" but not ".NET Framework" becomes ".NET", and every other one "Framework".
+            If InStr(1, FrameworkEnCours, ".NET") > 0 And InStr(1, FrameworkEnCours, ".NET Framework") = 0 Then
                 FrameworkEnCours = ".NET"
             Else
                 FrameworkEnCours = "Framework"

@@ -75,6 +75,8 @@ Public Class Splash
 		pStr = RechercheResource("T0448")
 		pValue = (300 - Len(pStr))
 		pValue = pValue / 2
+		' A message longer than 300 characters gets no padding.
+		If pValue < 0 Then pValue = 0
 		pStr = StrDup(pValue, " ") & pStr & StrDup(pValue, " ")
 		Label6.Text = pStr
 		Timer1.Enabled = True

@@ -12,7 +12,7 @@ Public Class Outils
     End Sub
 
     ''' <summary>Calls Form1's handler methode, as its event would, with the arguments e.</summary>
-    Private Shared Sub Appeler(methode As String, e As EventArgs)
+    Friend Shared Sub Appeler(methode As String, e As EventArgs)
         GetType(Form1).GetMethod(methode, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Fform1, {Fform1, e})
     End Sub
 
