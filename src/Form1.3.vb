@@ -151,10 +151,10 @@ Partial Public Class Form1
             ' This keeps the view centred. ValeurHScroll and ValeurVScroll hold the centre of the
             ' old view, in pixels of the old factor; scaled to the new factor, it is put back at
             ' the centre of the view. Example: view 500 wide scrolled to 100, factor 1 to 2: the
-            ' centre 350 becomes 700, and the bar goes to 450. Near the top or left edge the bar
-            ' stops at 0.
-            Panel1.HorizontalScroll.Value = Math.Max(0, CInt(ValeurHScroll * FacteurGrossissement / OldFacteurGrossissement - Panel1.ClientSize.Width / 2))
-            Panel1.VerticalScroll.Value = Math.Max(0, CInt(ValeurVScroll * FacteurGrossissement / OldFacteurGrossissement - Panel1.ClientSize.Height / 2))
+            ' centre 350 becomes 700, and the bar goes to 450. Near an edge of the image the bar
+            ' stops at its end.
+            Panel1.HorizontalScroll.Value = Math.Max(0, Math.Min(CInt(ValeurHScroll * FacteurGrossissement / OldFacteurGrossissement - Panel1.ClientSize.Width / 2), Panel1.HorizontalScroll.Maximum - Panel1.HorizontalScroll.LargeChange + 1))
+            Panel1.VerticalScroll.Value = Math.Max(0, Math.Min(CInt(ValeurVScroll * FacteurGrossissement / OldFacteurGrossissement - Panel1.ClientSize.Height / 2), Panel1.VerticalScroll.Maximum - Panel1.VerticalScroll.LargeChange + 1))
 
         Catch
         End Try
@@ -369,8 +369,8 @@ Partial Public Class Form1
         DessinerFond()
 
         Try
-            Panel1.HorizontalScroll.Value = Math.Max(0, CInt(ValeurHScroll * FacteurGrossissement / OldFacteurGrossissement - Panel1.ClientSize.Width / 2))
-            Panel1.VerticalScroll.Value = Math.Max(0, CInt(ValeurVScroll * FacteurGrossissement / OldFacteurGrossissement - Panel1.ClientSize.Height / 2))
+            Panel1.HorizontalScroll.Value = Math.Max(0, Math.Min(CInt(ValeurHScroll * FacteurGrossissement / OldFacteurGrossissement - Panel1.ClientSize.Width / 2), Panel1.HorizontalScroll.Maximum - Panel1.HorizontalScroll.LargeChange + 1))
+            Panel1.VerticalScroll.Value = Math.Max(0, Math.Min(CInt(ValeurVScroll * FacteurGrossissement / OldFacteurGrossissement - Panel1.ClientSize.Height / 2), Panel1.VerticalScroll.Maximum - Panel1.VerticalScroll.LargeChange + 1))
 
         Catch
         End Try
@@ -442,8 +442,8 @@ Partial Public Class Form1
         DessinerFond()
 
         Try
-            Panel1.HorizontalScroll.Value = Math.Max(0, CInt(ValeurHScroll * FacteurGrossissement / OldFacteurGrossissement - Panel1.ClientSize.Width / 2))
-            Panel1.VerticalScroll.Value = Math.Max(0, CInt(ValeurVScroll * FacteurGrossissement / OldFacteurGrossissement - Panel1.ClientSize.Height / 2))
+            Panel1.HorizontalScroll.Value = Math.Max(0, Math.Min(CInt(ValeurHScroll * FacteurGrossissement / OldFacteurGrossissement - Panel1.ClientSize.Width / 2), Panel1.HorizontalScroll.Maximum - Panel1.HorizontalScroll.LargeChange + 1))
+            Panel1.VerticalScroll.Value = Math.Max(0, Math.Min(CInt(ValeurVScroll * FacteurGrossissement / OldFacteurGrossissement - Panel1.ClientSize.Height / 2), Panel1.VerticalScroll.Maximum - Panel1.VerticalScroll.LargeChange + 1))
 
         Catch
         End Try
@@ -512,8 +512,8 @@ Partial Public Class Form1
         DessinerFond()
 
         Try
-            Panel1.HorizontalScroll.Value = Math.Max(0, CInt(ValeurHScroll * FacteurGrossissement / OldFacteurGrossissement - Panel1.ClientSize.Width / 2))
-            Panel1.VerticalScroll.Value = Math.Max(0, CInt(ValeurVScroll * FacteurGrossissement / OldFacteurGrossissement - Panel1.ClientSize.Height / 2))
+            Panel1.HorizontalScroll.Value = Math.Max(0, Math.Min(CInt(ValeurHScroll * FacteurGrossissement / OldFacteurGrossissement - Panel1.ClientSize.Width / 2), Panel1.HorizontalScroll.Maximum - Panel1.HorizontalScroll.LargeChange + 1))
+            Panel1.VerticalScroll.Value = Math.Max(0, Math.Min(CInt(ValeurVScroll * FacteurGrossissement / OldFacteurGrossissement - Panel1.ClientSize.Height / 2), Panel1.VerticalScroll.Maximum - Panel1.VerticalScroll.LargeChange + 1))
 
         Catch
         End Try
