@@ -144,9 +144,9 @@ Partial Public Class Form1
         AfficherBitmap(False)
         DessinerFond()
 
-        ' Setting Value outside the scroll bar's Minimum..Maximum throws. The empty Catch then
-        ' leaves the bar wherever the redraw left it, and the vertical bar is not updated if the
-        ' horizontal one failed.
+        ' Setting Value outside the scroll bar's Minimum..Maximum throws, so each value is kept
+        ' within the bar's range below. The empty Catch would leave the bar wherever the redraw
+        ' left it.
         Try
             ' This keeps the view centred. ValeurHScroll and ValeurVScroll hold the centre of the
             ' old view, in pixels of the old factor; scaled to the new factor, it is put back at
