@@ -252,7 +252,6 @@ Module DbfVersShp
         Dim Ilib As Integer
         Dim CodeId As Long
         Dim CodeBright As Long
-        Dim EnregC As String
         Dim nEnr As Long
         Dim SelectionNeuvillage As Int32
         Dim Byte1 As Byte

@@ -972,7 +972,6 @@ fin:
         StrMsg0 = StrMsg0 & RechercheResource("T0450") & vbCrLf
 
         'boucle pour afficher la generalisation
-        Dim NbEtapes As Long = nStepIteration
         nStepIteration = 0
 
         For ResoGen = StepMin To StepMax Step StepInc

@@ -27,15 +27,16 @@ Module KML
                 ' The markers .S, .P, .L are looked for in the last two characters only, so a dot
                 ' inside the name ("ST.PIERRE.L") is not taken for one. ext keeps the letter after
                 ' the dot, for example "DEPARTEMENTS.P" gives "P".
-                Dim p As Long = InStr(Math.Max(1, Len(Ligne) - 1), Ligne, ".S")
+                Dim DebutType As Integer = Math.Max(1, Len(Ligne) - 1)
+                Dim p As Long = InStr(DebutType, Ligne, ".S")
                 If p > 0 Then
                     ext = Mid(Ligne, p + 1)
                 Else
-                    p = InStr(Math.Max(1, Len(Ligne) - 1), Ligne, ".P")
+                    p = InStr(DebutType, Ligne, ".P")
                     If p > 0 Then
                         ext = Mid(Ligne, p + 1)
                     Else
-                        p = InStr(Math.Max(1, Len(Ligne) - 1), Ligne, ".L")
+                        p = InStr(DebutType, Ligne, ".L")
                         If p > 0 Then
                             ext = Mid(Ligne, p + 1)
                         Else
