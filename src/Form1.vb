@@ -25,50 +25,50 @@ Partial Public Class Form1
 
     Private Sub Form1_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         Dim texte1, texte2 As String
-        Dim NomDossier As String
+        Dim FichierCurseur As String
         ' Each cursor file is loaded in its own Try. A missing or unreadable file under Curseurs
         ' falls back to a stock cursor and does not block the other cursors or the interface
         ' setup.
         Try
-            NomDossier = Application.StartupPath() & "\Curseurs\Lasso.cur"
-            CurseurLasso = New Cursor(Operations.LoadCursorFromFile(NomDossier))
+            FichierCurseur = Application.StartupPath() & "\Curseurs\Lasso.cur"
+            CurseurLasso = New Cursor(Operations.LoadCursorFromFile(FichierCurseur))
         Catch ex As Exception
             CurseurLasso = Cursors.Arrow
         End Try
         Try
-            NomDossier = Application.StartupPath() & "\Curseurs\ForClick.ani"
-            CurseurClickSurPoint = New Cursor(Operations.LoadCursorFromFile(NomDossier))
+            FichierCurseur = Application.StartupPath() & "\Curseurs\ForClick.ani"
+            CurseurClickSurPoint = New Cursor(Operations.LoadCursorFromFile(FichierCurseur))
         Catch ex As Exception
             CurseurClickSurPoint = Cursors.Hand
         End Try
         Try
-            NomDossier = Application.StartupPath() & "\Curseurs\Montre.ani"
-            CurseurMontre = New Cursor(Operations.LoadCursorFromFile(NomDossier))
+            FichierCurseur = Application.StartupPath() & "\Curseurs\Montre.ani"
+            CurseurMontre = New Cursor(Operations.LoadCursorFromFile(FichierCurseur))
         Catch ex As Exception
             CurseurMontre = Cursors.WaitCursor
         End Try
         Try
-            NomDossier = Application.StartupPath() & "\Curseurs\Busy.ani"
-            CurseurBusy = New Cursor(Operations.LoadCursorFromFile(NomDossier))
+            FichierCurseur = Application.StartupPath() & "\Curseurs\Busy.ani"
+            CurseurBusy = New Cursor(Operations.LoadCursorFromFile(FichierCurseur))
         Catch ex As Exception
             CurseurBusy = Cursors.Cross
         End Try
         Try
-            NomDossier = Application.StartupPath() & "\Curseurs\Croix.ani"
-            CurseurCroix = New Cursor(Operations.LoadCursorFromFile(NomDossier))
+            FichierCurseur = Application.StartupPath() & "\Curseurs\Croix.ani"
+            CurseurCroix = New Cursor(Operations.LoadCursorFromFile(FichierCurseur))
         Catch ex As Exception
             CurseurCroix = Cursors.UpArrow
         End Try
         Try
-            NomDossier = Application.StartupPath() & "\Curseurs\MainZeus.ani"
-            CurseurMainZeus = New Cursor(Operations.LoadCursorFromFile(NomDossier))
+            FichierCurseur = Application.StartupPath() & "\Curseurs\MainZeus.ani"
+            CurseurMainZeus = New Cursor(Operations.LoadCursorFromFile(FichierCurseur))
 
         Catch ex As Exception
             CurseurMainZeus = Cursors.Hand
         End Try
         Try
-            NomDossier = Application.StartupPath() & "\Curseurs\Rotring.cur"
-            CurseurRotring = New Cursor(Operations.LoadCursorFromFile(NomDossier))
+            FichierCurseur = Application.StartupPath() & "\Curseurs\Rotring.cur"
+            CurseurRotring = New Cursor(Operations.LoadCursorFromFile(FichierCurseur))
         Catch ex As Exception
             CurseurRotring = Cursors.Arrow
         End Try
@@ -354,7 +354,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub Button1_Click(sender As System.Object, e As System.EventArgs) Handles Button1.Click
-        Dim NomFichierBitmap1 As String
+        Dim DossierFichierAI As String
         ' Maximizing the form and hiding GroupBox7 before DoEvents lets the window repaint before
         ' the file is opened and the bitmap is loaded.
         Fform1.WindowState = FormWindowState.Maximized
@@ -362,8 +362,8 @@ Partial Public Class Form1
         Application.DoEvents()
 
         ' Cleared so that no earlier value is passed into OuvrirFichierBitmap.
-        NomFichierBitmap1 = ""
-        OuvrirFichierBitmap(NomFichierBitmap, NomFichierBitmap1)
+        DossierFichierAI = ""
+        OuvrirFichierBitmap(NomFichierBitmap, DossierFichierAI)
 
         ' The bitmap is built from NomFichierBitmap, which OuvrirFichierBitmap receives as its
         ' first argument.
