@@ -152,7 +152,6 @@ Partial Public Class Form1
     Dim YaPoint As Boolean
     ' CODE DE FORM1.VB 
     ' Traitement des événements souris et saisie de données
-    Dim YaRef As Boolean = True
     ' ========== GÉORÉFÉRENCEMENT (inchangé) ==========
     If YaGeoreferencement Then
       ' Any exception while geo-referencing ends the click with its message.
@@ -160,7 +159,7 @@ Partial Public Class Form1
         PtEnCours = e.Location
         PtEnregistre = New System.Drawing.PointF(0, 0)
         CapturerPoint(ListBox1.SelectedIndex, YaPoint)  ' On cherche à voir s'il y a un point de couleur proche
-        If YaPoint = YaRef Then
+        If YaPoint = True Then
           If (ModifierKeys = Keys.Control) Then
             ' Ctrl-click turns a reference point off by moving both coordinates down by 999999,
             ' both in the saved text and in GeoRefCoord, so it no longer matches its vertex.
@@ -301,7 +300,7 @@ suite:
       ' instead of panning.
       If YaNouveauPolygone AndAlso e.Button = MouseButtons.Right Then   ' COPY ARC
         If YaPointDansFond Then
-          If YaPointDansFond = YaRef Then  ' le point cliqué existe : on continue
+          If YaPointDansFond = True Then  ' le point cliqué existe : on continue
             ' Slot 0 of ListeCopieSegment is unused, so after the increment x is the number of
             ' points stored.
             Dim x As Long = UBound(ListeCopieSegment)
@@ -377,7 +376,7 @@ suite:
           Msg2 = RechercheResource("T0213") ' "Annuler (ESCape) ou continuer."
           If YaSupprimerPoints = 1 Then
             If YaPointDansFond Then
-              If YaPointDansFond = YaRef Then   '====  On trouve le point
+              If YaPointDansFond = True Then   '====  On trouve le point
                 CopierVersUndo()
                 MarquerPoint(PtEnCours, "rouge")
                 Pt_a_Supprimer = PtEnregistre
@@ -409,7 +408,7 @@ suite:
             Select Case YaModifierPoint
               Case 1                                           ' Déplacement
                 If YaPointDansFond Then
-                  If YaPointDansFond = YaRef Then  '====  On trouve le point
+                  If YaPointDansFond = True Then  '====  On trouve le point
                     GroupBox4.Hide()
                     GroupBox5.Hide()
                     Application.DoEvents()
@@ -464,7 +463,7 @@ suite:
             Select Case YaAjouterPoints
               Case 1
                 If YaPointDansFond Then
-                  If YaPointDansFond = YaRef Then
+                  If YaPointDansFond = True Then
                     PtDeplacerSouris = New System.Drawing.PointF(0, 0)
                     GroupBox4.Hide()
                     GroupBox5.Hide()
@@ -496,7 +495,7 @@ suite:
                 End If
               Case 2
                 If YaPointDansFond Then
-                  If YaPointDansFond = YaRef Then
+                  If YaPointDansFond = True Then
                     MarquerPoint(PtEnCours, "rouge")
                     Pt_Pour_Ajouter2 = PtEnregistre
                     YaAjouterPoints = 3
