@@ -150,9 +150,8 @@ Partial Public Class Form1
 
   Private Sub PictureBox1_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox1.MouseDown
     Dim YaPoint As Boolean
-    ' CODE DE FORM1.VB 
     ' Traitement des événements souris et saisie de données
-    ' ========== GÉORÉFÉRENCEMENT (inchangé) ==========
+    ' ========== GÉORÉFÉRENCEMENT ==========
     If YaGeoreferencement Then
       ' Any exception while geo-referencing ends the click with its message.
       Try
@@ -173,9 +172,9 @@ Partial Public Class Form1
               ' third decimal is ignored. For example, 12.34567 and 12.3459 both become 12.345.
               Dim XX As Double = Math.Truncate(PtEnregistre.X * 1000) / 1000
               Dim YY As Double = Math.Truncate(PtEnregistre.Y * 1000) / 1000
-              Dim xy As Double = Math.Truncate(GeoRefCoord(1, i) * 1000) / 1000
+              Dim xg As Double = Math.Truncate(GeoRefCoord(1, i) * 1000) / 1000
               Dim yg As Double = Math.Truncate(GeoRefCoord(2, i) * 1000) / 1000
-              If xy = XX And yg = YY Then
+              If xg = XX And yg = YY Then
                 GeoRefCoord(1, i) -= 999999
                 GeoRefCoord(2, i) -= 999999
                 Beep()
@@ -191,7 +190,7 @@ Partial Public Class Form1
             Dialog1.Enregistrer_Button.PerformClick()
             Dialog1.Enregistrer_Button.Hide()
           Else   ' Le point rouge est trouvé
-            Dim TXI As String  ' Pour extraire les informations de l'iden
+            Dim TexteIden As String  ' Pour extraire les informations de l'iden
             Dim nbCalquesTotal, nCalque, nPoly, PosTiret As Long
             nbCalquesTotal = FN_NbCalquesTotal() : If nbCalquesTotal = 0 Then Exit Sub
             For nCalque = 0 To nbCalquesTotal - 1
@@ -208,12 +207,12 @@ Partial Public Class Form1
                         ' The match uses exact PointF equality with PtEnregistre, which was reset
                         ' to (0,0) before CapturerPoint.
                         If PtEnregistre = .Coord(PointSuivant) Then
-                          TXI = .Iden
+                          TexteIden = .Iden
                           ' The identifier is cut at its first hyphen. For example, "A12-3"
                           ' becomes "A12"; without a hyphen it is kept whole.
-                          PosTiret = InStr(1, TXI, "-")
-                          If PosTiret > 0 Then TXI = Mid$(TXI, 1, PosTiret - 1)
-                          Dialog1.Label1.Text = "IDEN = " + TXI
+                          PosTiret = InStr(1, TexteIden, "-")
+                          If PosTiret > 0 Then TexteIden = Mid$(TexteIden, 1, PosTiret - 1)
+                          Dialog1.Label1.Text = "IDEN = " + TexteIden
 
                           Dialog1.Label2.Text = "X = " + CStr(.Coord(PointSuivant).X)
                           XGeo = CStr(.Coord(PointSuivant).X)
