@@ -25,7 +25,7 @@ Partial Public Class Form1
         Dim LargeurPinceau As Double
         Dim Deplace As Long
         Dim DeplaceVertical As Long
-        Dim YaTruc As Boolean
+        Dim YaPointSousSouris As Boolean
 
         ' coordonnées de la souris      
         Try
@@ -36,8 +36,8 @@ Partial Public Class Form1
                 PtEnCours = e.Location
                 PtEnregistre.X = PtEnCours.X / FacteurGrossissement
                 PtEnregistre.Y = PtEnCours.Y / FacteurGrossissement
-                CapturerPoint(ListBox1.SelectedIndex, YaTruc)
-                If YaTruc = True Then
+                CapturerPoint(ListBox1.SelectedIndex, YaPointSousSouris)
+                If YaPointSousSouris = True Then
                     Fform1.PictureBox1.Cursor = CurseurClickSurPoint
                     Application.DoEvents()
                 Else
@@ -190,9 +190,9 @@ Partial Public Class Form1
         ' PtEnregistre is left alone: a move that the DoEvents of MouseDown lets through must not
         ' replace the vertex that the click has just captured before MouseDown stores it.
         PtEnCours = e.Location
-        YaTruc = RepererPointDansFond() ' sert à repérer éventuellement le n° de point qui survole
-        If YaTruc Then
-            If YaTruc = True Then
+        YaPointSousSouris = RepererPointDansFond() ' sert à repérer éventuellement le n° de point qui survole
+        If YaPointSousSouris Then
+            If YaPointSousSouris = True Then
                 ' A red ForeColor on these buttons marks point-editing mode. Hovering a point
                 ' outside these modes shows the T0314 warning and the busy cursor instead.
                 If BtnMovePt.ForeColor = Color.Red Or BtnAddPt.ForeColor = Color.Red Or BtnRemPt.ForeColor = Color.Red Or YaNouveauPolygone Then
@@ -258,17 +258,17 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub PictureBox3_Click(ByVal Evenement As Object, ByVal e As System.EventArgs) Handles PictureBox3.Click
+    Private Sub PictureBox3_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox3.Click
         DeplacerCalque("VersLeHaut")
         Button14.Hide()
     End Sub
 
-    Private Sub PictureBox4_Click(ByVal Evenement As Object, ByVal e As System.EventArgs) Handles PictureBox4.Click
+    Private Sub PictureBox4_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox4.Click
         DeplacerCalque("VersLeBas")
         Button14.Hide()
     End Sub
 
-    Private Sub PictureBox5_Click(ByVal Evenement As Object, ByVal e As System.EventArgs) Handles PictureBox5.Click
+    Private Sub PictureBox5_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox5.Click
         Dim Chaine As String = ListBox2.SelectedItem
         If Chaine <> "" Then
             ListBox3.Items.Add(Chaine)
@@ -282,7 +282,7 @@ Partial Public Class Form1
         Application.DoEvents()
     End Sub
 
-    Private Sub PictureBox6_Click(ByVal Evenement As Object, ByVal e As System.EventArgs) Handles PictureBox6.Click
+    Private Sub PictureBox6_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox6.Click
         Dim Numero As Long
         Numero = ListBox3.SelectedIndex
         If Numero > -1 Then
@@ -296,7 +296,7 @@ Partial Public Class Form1
     End Sub
 
 
-    Private Sub PictureBox7_Click(ByVal Evenement As Object, ByVal e As System.EventArgs) Handles PictureBox7.Click
+    Private Sub PictureBox7_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox7.Click
 
         AfficherNombrePointsCalqueSelectionne()
 
@@ -592,9 +592,9 @@ Partial Public Class Form1
             DessinerFond()
         Else
             ' recherche si un nom d'image a été sélectionné dans la liste déroulante
-            Dim Pt As String = ListBox1.SelectedItem
+            Dim NomCalque As String = ListBox1.SelectedItem
             ' With no image selected, the mode is not entered and the normal layout is restored.
-            If Pt = "" Then
+            If NomCalque = "" Then
                 MsgBox(RechercheResource("T0474") + vbCrLf + vbCrLf +
                        RechercheResource("T0475") + vbCrLf + vbCrLf +
                        RechercheResource("T0476"), vbCritical, "Lanlero")
@@ -609,7 +609,7 @@ Partial Public Class Form1
             End If
 
             Dim Reponse As Long = MsgBox(RechercheResource("T0477") + vbCrLf +
-                                    "« " + Pt + " »" + vbCrLf + vbCrLf +
+                                    "« " + NomCalque + " »" + vbCrLf + vbCrLf +
                                     RechercheResource("T0478") + vbCrLf + vbCrLf,
                                     MsgBoxStyle.YesNo, "Lanlero")
             Fform1.PictureBox1.Refresh()
