@@ -86,15 +86,15 @@ Partial Public Class Form1
         data = Mid(data, 1, Ldata - 1)
         ' Keep this list in step with the favoured codes in Button54_Click.
         If data = "00000" Or data = "1252" Or data = "12000" Or data = "65001" Then
-            e.Graphics.DrawString(CType(ListBox10.Items(e.Index).ToString(), String), e.Font, Brushes.ForestGreen, New PointF(e.Bounds.X, e.Bounds.Y))
+            e.Graphics.DrawString(ListBox10.Items(e.Index).ToString(), e.Font, Brushes.ForestGreen, New PointF(e.Bounds.X, e.Bounds.Y))
         Else
-            e.Graphics.DrawString(CType(ListBox10.Items(e.Index).ToString(), String), e.Font, Brushes.Black, New PointF(e.Bounds.X, e.Bounds.Y))
+            e.Graphics.DrawString(ListBox10.Items(e.Index).ToString(), e.Font, Brushes.Black, New PointF(e.Bounds.X, e.Bounds.Y))
         End If
 
         ' A selected item is painted over, so its text is drawn again on the fill.
-        If CType(e.State And DrawItemState.Selected, Integer) = DrawItemState.Selected Then
+        If (e.State And DrawItemState.Selected) = DrawItemState.Selected Then
             e.Graphics.FillRectangle(Brushes.PaleGreen, e.Bounds)
-            e.Graphics.DrawString(CType(ListBox10.Items(e.Index).ToString(), String), e.Font, Brushes.DarkOliveGreen, New PointF(e.Bounds.X, e.Bounds.Y))
+            e.Graphics.DrawString(ListBox10.Items(e.Index).ToString(), e.Font, Brushes.DarkOliveGreen, New PointF(e.Bounds.X, e.Bounds.Y))
         End If
         e.DrawFocusRectangle()
 
