@@ -21,7 +21,7 @@ Partial Public Class Form1
         ListBox10.Items.Clear()
         Dim CodePage As String
         Dim DisplayName As String
-        Dim Edit As String
+        Dim NumeroPage As String
         Dim Pages As List(Of String) = New List(Of String)
         Dim AutresPages As List(Of String) = New List(Of String)
         Dim i2 As Long
@@ -35,15 +35,15 @@ Partial Public Class Form1
         For i2 = 0 To System.Text.Encoding.GetEncodings().Length - 1
             DisplayName = System.Text.Encoding.GetEncodings()(i2).DisplayName.ToString()
             CodePage = (System.Text.Encoding.GetEncodings()(i2).CodePage)
-            Edit = CodePage.ToString()
+            NumeroPage = CodePage.ToString()
             ' These codes must match the green highlight test in ListBox10_DrawItem.
-            If Edit = "12000" Or Edit = "1252" Or Edit = "65001" Then
+            If NumeroPage = "12000" Or NumeroPage = "1252" Or NumeroPage = "65001" Then
 
-                Pages.Add(Edit & " " & DisplayName)
+                Pages.Add(NumeroPage & " " & DisplayName)
 
             Else
 
-                AutresPages.Add(Edit & " " & DisplayName)
+                AutresPages.Add(NumeroPage & " " & DisplayName)
 
             End If
         Next i2
@@ -82,8 +82,8 @@ Partial Public Class Form1
         Dim data As String = CType(ListBox10.Items(e.Index), String)
         ' This needs a space in every item. With no space, InStr returns 0 and Mid gets a length
         ' of -1.
-        Dim Ldata As Long = InStr(1, data, " ", CompareMethod.Binary)
-        data = Mid(data, 1, Ldata - 1)
+        Dim PosEspace As Long = InStr(1, data, " ", CompareMethod.Binary)
+        data = Mid(data, 1, PosEspace - 1)
         ' Keep this list in step with the favoured codes in Button54_Click.
         If data = "00000" Or data = "1252" Or data = "12000" Or data = "65001" Then
             e.Graphics.DrawString(ListBox10.Items(e.Index).ToString(), e.Font, Brushes.ForestGreen, New PointF(e.Bounds.X, e.Bounds.Y))
@@ -101,16 +101,16 @@ Partial Public Class Form1
     End Sub
 
     Private Sub Button70_Click(sender As Object, e As EventArgs) Handles Button70.Click
-        Dim Ldata As Long
+        Dim PosEspace As Long
         ' With no selection this is Nothing, and Nothing = "" is True in VB, so the user hears a
         ' beep.
         EncodageDBF = ListBox10.SelectedItem
         If EncodageDBF = "" Then
             Beep()
         Else
-            Ldata = InStr(1, EncodageDBF, " ", CompareMethod.Binary)
+            PosEspace = InStr(1, EncodageDBF, " ", CompareMethod.Binary)
             ' For example, "65001 Unicode (UTF-8)" gives "65001".
-            EncodageDBF = Mid(EncodageDBF, 1, Ldata - 1)
+            EncodageDBF = Mid(EncodageDBF, 1, PosEspace - 1)
             ChangeEncodageDBF = True
             ' The import views are cleared so that no rows read with the old encoding are left on
             ' screen.
