@@ -305,8 +305,8 @@ Encore:
         HeaderNom = NettoyerNomVarDBF(HeaderNom)
         NomVarDbf(NombreDeVariablesDbf) = HeaderNom
         TypeVarDbf(NombreDeVariablesDbf) = Mid(HeaderNomTemp, 12, 1)
-        Dim Bytesw2 As Byte() = binreader7.ReadBytes(1)
-        LongueurVarDbf(NombreDeVariablesDbf) = Bytesw2(0)
+        Dim OctetLongueur As Byte() = binreader7.ReadBytes(1)
+        LongueurVarDbf(NombreDeVariablesDbf) = OctetLongueur(0)
         HeaderNomTemp = New String(binreader7.ReadChars(15))
         ' PeekChar returns the next code, and 13 ends the descriptor list. res is a String, so the
         ' number is compared as text.
@@ -488,7 +488,7 @@ Encore:
                 ' Values are joined in the order of ListBox3, so NUM "12" and RUE "A" give "12A".
                 Ajout = Ajout & TabDbf(VariablesDBF(j), i)
             Next
-            Ajout = VeridIdenDBF(Ajout)
+            Ajout = VerifierIdenDBF(Ajout)
             ' A record whose chosen fields hold no letter or digit still gets a non-empty
             ' identifier.
             If Ajout = "" Then Ajout = "XIDEN"
@@ -505,11 +505,11 @@ Encore:
         Application.DoEvents()
 
     End Sub
-    Private Function VeridIdenDBF(ByVal Texte As String) As String
+    Private Function VerifierIdenDBF(ByVal Texte As String) As String
 
         Dim Nettoyage As String
         Dim c As String
-        Dim int As Long
+        Dim CodeCaractere As Long
         Dim LongueurTexte As Long
 
         Texte = UCase(Texte)
@@ -520,10 +520,10 @@ Encore:
 
         For i As Long = 1 To LongueurTexte Step +1
             c = Mid(Texte, i, 1)
-            If FrameworkEnCours <> ".NET" Then int = Asc(c) Else int = AscW(c)
+            If FrameworkEnCours <> ".NET" Then CodeCaractere = Asc(c) Else CodeCaractere = AscW(c)
             ' Only A–Z and 0–9 are kept, so accented letters and punctuation are dropped. "Rue
             ' 12-b" gives "RUE12B", and then at most 20 characters remain.
-            Select Case int
+            Select Case CodeCaractere
                 Case 48 To 57
                     Nettoyage = Nettoyage & c
                 Case 65 To 90
@@ -532,7 +532,7 @@ Encore:
         Next
 
         If Len(Nettoyage) > 20 Then Nettoyage = Mid(Nettoyage, 1, 20)
-        VeridIdenDBF = Nettoyage
+        VerifierIdenDBF = Nettoyage
     End Function
     Private Sub OuvrirStreamSHX(FichierSHX As String, ByRef FileStreamSHX As FileStream, ByRef BinaryReaderSHX As BinaryReader)
 
