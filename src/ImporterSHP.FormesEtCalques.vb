@@ -84,8 +84,8 @@ Partial Module ImporterSHP
         Fform1.Refresh()
         Application.DoEvents()
 
-        Dim CalquePoints0 As Long = 0
-        Dim NbPointsPoly0 As Object = 0
+        Dim NombreElementsCalque As Long = 0
+        Dim LongueurTotaleContenus As Object = 0
 
         nUnitesEnCoursMax = 1000
         ReDim FondAI(NumCalquesAI).FondPolygone(nUnitesEnCoursMax)
@@ -137,9 +137,9 @@ Partial Module ImporterSHP
                     ' reads.
                     Dim SegmentNumero As Long = BigEndian32(BinaryReaderSHP.ReadBytes(4)) 'Enregistrement #
                     Dim SegmentContentLength As Long = BigEndian32(BinaryReaderSHP.ReadBytes(4)) * 2    '16 bits words ->Byte
-                    NbPointsPoly0 = NbPointsPoly0 + SegmentContentLength
+                    LongueurTotaleContenus = LongueurTotaleContenus + SegmentContentLength
 
-                    LireElementSHP(BinaryReaderSHP, ShapeType, CalquePoints0, PreDbfRecord, NumCalquesAI, FondAI)
+                    LireElementSHP(BinaryReaderSHP, ShapeType, NombreElementsCalque, PreDbfRecord, NumCalquesAI, FondAI)
 
                 Else
                     ' Un enregistrement sans identifiant n'est pas lu, mais son entrée d'index (8 octets)
@@ -154,10 +154,10 @@ Partial Module ImporterSHP
         Next IndexDbf
 
         'on reajuste la taille du tableau contenant la liste des points
-        ReDim Preserve FondAI(NumCalquesAI).FondPolygone(CalquePoints0)
+        ReDim Preserve FondAI(NumCalquesAI).FondPolygone(NombreElementsCalque)
 
         'on met à jour le nb total de vertex
-        FondAI(NumCalquesAI).nPolygones = CalquePoints0
+        FondAI(NumCalquesAI).nPolygones = NombreElementsCalque
 
         FermerStreamsSHX(FileStreamSHX, BinaryReaderSHX)
         FermerStreamsSHP(FileStreamSHP, BinaryReaderSHP)
@@ -235,8 +235,8 @@ Partial Module ImporterSHP
         FichierBoutDePapier = Path.GetFullPath(FichierBoutDePapier)
 
         Dim Larg As Double = XmaxTousCalques - XminTousCalques
-        Dim Heuteur As Double = YmaxTousCalques - YminTousCalques
-        Dim Format_Largeur_Hauteur As Double = Larg / Heuteur
+        Dim Hauteur As Double = YmaxTousCalques - YminTousCalques
+        Dim Format_Largeur_Hauteur As Double = Larg / Hauteur
 
         Dim ML0_Larg As String = RechercheResource("T0163")      'Largeur %  
         Dim ML0_fin As String = RechercheResource("T0164")       'mètres/     
@@ -247,7 +247,7 @@ Partial Module ImporterSHP
 
         'on place les dimensions Terrain en haut et à droite de l'ecran
         Fform1.Label10.Text = ML0_Larg + Str(Int(Larg)) + ML0_fin
-        Fform1.Label11.Text = ML0_H + Str(Int(Heuteur)) + ML0_fin
+        Fform1.Label11.Text = ML0_H + Str(Int(Hauteur)) + ML0_fin
 
         Dim LargeurEcran As Double = Int(Screen.PrimaryScreen.Bounds.Width - Fform1.GroupBox1.Width - 60)
         Dim HauteurEcran As Double = Int(Screen.PrimaryScreen.Bounds.Height - 150)
@@ -259,7 +259,7 @@ Partial Module ImporterSHP
             SqueezeMax = LargeurEcran / Larg
             Fform1.RadioButton5.Text = ML_Tot + Str(LargeurEcran) + ML0_fin + vbNewLine + ML_Exag + Str(Math.Round(SqueezeMax * 100, 0)) + " %)"
         Else
-            SqueezeMax = HauteurEcran / Heuteur
+            SqueezeMax = HauteurEcran / Hauteur
             Fform1.RadioButton5.Text = ML_Tot2 + Str(HauteurEcran) + ML0_fin + vbNewLine + ML_Exag + Str(Math.Round(SqueezeMax * 100, 0)) + " %)"
         End If
         ' Une emprise réduite à un point (largeur et hauteur nulles) garde l'échelle 1.
@@ -276,7 +276,7 @@ Partial Module ImporterSHP
         ' The extra 30 pixels is a 15-pixel margin on each side, matching the +15 added to every
         ' coordinate below.
         Dim w0 As Integer = CInt(Larg * SqueezeMax + 30)
-        Dim h0 As Object = Heuteur * SqueezeMax + 30
+        Dim h0 As Object = Hauteur * SqueezeMax + 30
         bit = New Drawing.Bitmap(w0, h0)
         bit.Save(FichierBoutDePapier)
 
@@ -555,9 +555,9 @@ Partial Module ImporterSHP
                     NomSegment = .FondPolygone(PolyNum).Iden
                     ' Cuts at the first hyphen, so an identifier that already contained "-" is
                     ' truncated there as well, not only at the suffix added by AffecterSegment2.
-                    Dim Seg0 As Long = InStr(1, NomSegment, "-")
-                    If Seg0 > 0 Then
-                        NomSegment = Mid(NomSegment, 1, Seg0 - 1)
+                    Dim PositionTiret As Long = InStr(1, NomSegment, "-")
+                    If PositionTiret > 0 Then
+                        NomSegment = Mid(NomSegment, 1, PositionTiret - 1)
                     End If
                     tab_Iden(PolyNum) = NomSegment
                 Next PolyNum
@@ -601,7 +601,7 @@ Partial Module ImporterSHP
     ''' Z and M values follow the points and are not read). Every element takes the identifier
     ''' PreDbfRecord, and its vertices widen XminTousCalques … YmaxTousCalques.
     ''' </summary>
-    Private Sub LireElementSHP(reader As BinaryReader, ShapeType As Long, ByRef CalquePoints0 As Long, PreDbfRecord As String, NumCalquesAI As Integer, FondAI() As Calque)
+    Private Sub LireElementSHP(reader As BinaryReader, ShapeType As Long, ByRef NombreElementsCalque As Long, PreDbfRecord As String, NumCalquesAI As Integer, FondAI() As Calque)
 
         ' A record of any layer may be a null shape (type 0), which holds nothing more.
         If reader.ReadInt32() = 0 Then Exit Sub
@@ -622,11 +622,11 @@ Partial Module ImporterSHP
 
         For Partie As Integer = 0 To NbParties - 1
             Dim Fin As Integer = If(Partie < NbParties - 1, Parties(Partie + 1), NbPoints)
-            CalquePoints0 = CalquePoints0 + 1
+            NombreElementsCalque = NombreElementsCalque + 1
             With FondAI(NumCalquesAI)
                 ' The table starts with nUnitesEnCoursMax elements and grows by as many again.
-                If CalquePoints0 > UBound(.FondPolygone) Then ReDim Preserve .FondPolygone(CalquePoints0 + nUnitesEnCoursMax)
-                With .FondPolygone(CalquePoints0)
+                If NombreElementsCalque > UBound(.FondPolygone) Then ReDim Preserve .FondPolygone(NombreElementsCalque + nUnitesEnCoursMax)
+                With .FondPolygone(NombreElementsCalque)
                     .Iden = PreDbfRecord
                     .nPointsPoly = Fin - Parties(Partie)
                     ReDim .Coord(.nPointsPoly)
