@@ -19,7 +19,7 @@ Module Importer_ExporterGEOJSON
       End If
     End If
 
-    Dim CompteRenduCA As Long = 0
+    Dim NombreConvertis As Long = 0
     Dim ListeCompteRendu As String = ""
 
     Try : Directory.Delete(GeojsonSHP, True) : Catch : End Try
@@ -27,11 +27,11 @@ Module Importer_ExporterGEOJSON
 
     ' Every file in the folder of the chosen file is examined, not just that file.
     For Each fichier As String In Directory.GetFiles(Path.GetDirectoryName(FichierGEOJSON))
-      Dim FichierGEOJSON As String = fichier.ToString
-      Dim ExtensionFichier As String = Path.GetExtension(FichierGEOJSON)
-      Dim NomFichier As String = Path.GetFileNameWithoutExtension(FichierGEOJSON)
+      Dim FichierSource As String = fichier
+      Dim ExtensionFichier As String = Path.GetExtension(FichierSource)
+      Dim NomFichier As String = Path.GetFileNameWithoutExtension(FichierSource)
       Dim FichierGEOJSON2SHP As String = GeojsonSHP & "\" & NomFichier & ".shp"
-      Dim ProcesDL As New Process
+      Dim ProcessusConversion As New Process
 
       Try
 
@@ -40,10 +40,10 @@ Module Importer_ExporterGEOJSON
 
           Case ".GEOJSON"
 
-            With ProcesDL
+            With ProcessusConversion
               ' The output path comes before the source path, and both are quoted so that paths
               ' with spaces stay whole.
-              Dim ParamConv As String = " -f ""ESRI Shapefile"" """ & FichierGEOJSON2SHP & """ """ & FichierGEOJSON & """"
+              Dim ParamConv As String = " -f ""ESRI Shapefile"" """ & FichierGEOJSON2SHP & """ """ & FichierSource & """"
               .StartInfo.FileName = Application.StartupPath & "\ogr2ogr\ogr2ogr.exe"
               .StartInfo.UseShellExecute = False
               .StartInfo.CreateNoWindow = True
@@ -55,7 +55,7 @@ Module Importer_ExporterGEOJSON
 
               ' Success is judged only by the shapefile existing; the exit code is not read.
               If File.Exists(FichierGEOJSON2SHP) = True Then
-                CompteRenduCA = CompteRenduCA + 1
+                NombreConvertis = NombreConvertis + 1
                 ListeCompteRendu = ListeCompteRendu & FichierGEOJSON2SHP & vbNewLine
               End If
             End With
@@ -71,26 +71,26 @@ Module Importer_ExporterGEOJSON
 
     Next
 
-    If CompteRenduCA = 0 Then
+    If NombreConvertis = 0 Then
       MsgBox(RechercheResource("T0466") & vbNewLine & vbNewLine & RechercheResource("T0461") & vbNewLine & vbNewLine & RechercheResource("T0462") & vbNewLine & vbNewLine & RechercheResource("T0463"), MsgBoxStyle.Exclamation, "Lanlero")
     Else
-      MsgBox(RechercheResource("T0464") & vbNewLine & vbNewLine & RechercheResource("T0465") & CompteRenduCA.ToString & _
+      MsgBox(RechercheResource("T0464") & vbNewLine & vbNewLine & RechercheResource("T0465") & NombreConvertis.ToString & _
              vbNewLine & ListeCompteRendu, MsgBoxStyle.Information, "Lanlero")
     End If
 
     ' Only the first .shp found is imported; enumeration order decides which one. With no file
     ' converted there is none: nothing is imported, and the start panel is shown again.
     Dim FichiersGeojsonSHP = New DirectoryInfo(GeojsonSHP).GetFiles
-    For Each CAFichiersGeojsonSHP In FichiersGeojsonSHP
-      If UCase(Path.GetExtension(CAFichiersGeojsonSHP.name)) = ".SHP" Then
-        FichierSHP = CAFichiersGeojsonSHP.fullname
+    For Each FichierConverti In FichiersGeojsonSHP
+      If UCase(Path.GetExtension(FichierConverti.name)) = ".SHP" Then
+        FichierSHP = FichierConverti.fullname
         Exit For
       Else
         Continue For
       End If
     Next
 
-    If CompteRenduCA > 0 Then ImporterFichierSHP() Else Fform1.GroupBox7.Show()
+    If NombreConvertis > 0 Then ImporterFichierSHP() Else Fform1.GroupBox7.Show()
     Try : Directory.Delete(GeojsonSHP, True) : Catch : End Try
 
   End Sub
