@@ -112,15 +112,15 @@ Module Importer_ExporterGPKG
         ReInitialiserVarBoutons()
         ExporterSHP()
 
-        Dim page As Object
+        Dim FichiersConversion As Object
         nbcalques = 0
-        page = (New IO.DirectoryInfo(CheminMesDocumentsLanlero & "SHP2GPKG_CONVERSION")).GetFiles
+        FichiersConversion = (New IO.DirectoryInfo(CheminMesDocumentsLanlero & "SHP2GPKG_CONVERSION")).GetFiles
 
         ' Slot 0 is unused, so the upper bound equals the layer count. With 3 shapefiles the names
         ' sit in slots 1 to 3.
         Dim ListeCalquesSelectionnes(0) As Object
 
-        For Each objetshp In page
+        For Each objetshp In FichiersConversion
             If UCase(System.IO.Path.GetExtension(objetshp.name)) = ".SHP" Then
                 nbcalques += 1
                 ReDim Preserve ListeCalquesSelectionnes(nbcalques)
@@ -220,13 +220,13 @@ Module Importer_ExporterGPKG
         ReInitialiserVarBoutons()
         ExporterSHP()
 
-        Dim page As Object
+        Dim FichiersConversion As Object
         nbcalques = 0
-        page = (New IO.DirectoryInfo(CheminMesDocumentsLanlero & "SHP2GEOJSON_CONVERSION")).GetFiles
+        FichiersConversion = (New IO.DirectoryInfo(CheminMesDocumentsLanlero & "SHP2GEOJSON_CONVERSION")).GetFiles
 
         Dim ListeCalquesSelectionnes(0) As Object
 
-        For Each objetshp In page
+        For Each objetshp In FichiersConversion
             If UCase(System.IO.Path.GetExtension(objetshp.name)) = ".SHP" Then
                 nbcalques += 1
                 ReDim Preserve ListeCalquesSelectionnes(nbcalques)
@@ -236,9 +236,9 @@ Module Importer_ExporterGPKG
 
         Dim monprocess As New Process
         Dim ValeurDossierRacine As String
-        Dim ValeurDossierSortie As String
-        Dim ValeurNomCsv As String
-        Dim ValeurFichier_dest As String
+        Dim ValeurFichierSortie As String
+        Dim ValeurNomCalque As String
+        Dim ValeurFichierSource As String
         Dim ValeurCommand As String
         Dim messageinfos As String
 
@@ -258,16 +258,16 @@ Module Importer_ExporterGPKG
 
         Try
             ' One converter run per shapefile, since each GeoJSON file holds a single layer.
-            For Each objetshp In page
-                ValeurFichier_dest = objetshp.FullName
-                If UCase(System.IO.Path.GetExtension(ValeurFichier_dest)) = ".SHP" Then
-                    ValeurNomCsv = System.IO.Path.GetFileNameWithoutExtension(ValeurFichier_dest)
+            For Each objetshp In FichiersConversion
+                ValeurFichierSource = objetshp.FullName
+                If UCase(System.IO.Path.GetExtension(ValeurFichierSource)) = ".SHP" Then
+                    ValeurNomCalque = System.IO.Path.GetFileNameWithoutExtension(ValeurFichierSource)
                     ' For example, roads.shp becomes ...\Export_GeoJson\roads.geojson.
-                    ValeurDossierSortie = ValeurDossierRacine & "\" & ValeurNomCsv & ".geojson"
+                    ValeurFichierSortie = ValeurDossierRacine & "\" & ValeurNomCalque & ".geojson"
                     Dim monprocess2 As New Process
                     Try
                         With monprocess2
-                            ValeurCommand = " -f " & Chr(34) & "GEOJSON" & Chr(34) & " " & Chr(34) & ValeurDossierSortie & Chr(34) & " " & Chr(34) & ValeurFichier_dest & Chr(34)
+                            ValeurCommand = " -f " & Chr(34) & "GEOJSON" & Chr(34) & " " & Chr(34) & ValeurFichierSortie & Chr(34) & " " & Chr(34) & ValeurFichierSource & Chr(34)
                             .StartInfo.FileName = Application.StartupPath() & "\ogr2ogr\ogr2ogr.exe"
                             .StartInfo.UseShellExecute = False
                             .StartInfo.CreateNoWindow = True
@@ -276,8 +276,8 @@ Module Importer_ExporterGPKG
                             .WaitForExit()
                             .Close()
 
-                            If Not System.IO.File.Exists(ValeurDossierSortie) Then
-                                MsgBox(RechercheResource("T0287") & ControlChars.CrLf & ControlChars.CrLf & ValeurDossierSortie & ControlChars.CrLf & ControlChars.CrLf & RechercheResource("T0280"), MsgBoxStyle.Critical, "Lanlero")
+                            If Not System.IO.File.Exists(ValeurFichierSortie) Then
+                                MsgBox(RechercheResource("T0287") & ControlChars.CrLf & ControlChars.CrLf & ValeurFichierSortie & ControlChars.CrLf & ControlChars.CrLf & RechercheResource("T0280"), MsgBoxStyle.Critical, "Lanlero")
                                 End
                             End If
                         End With
