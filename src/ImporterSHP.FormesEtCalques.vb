@@ -19,8 +19,8 @@ Partial Module ImporterSHP
         ' follow are little-endian, which is what ReadInt32 reads.
         LongueurFichierSHP = BigEndian32(BinaryReaderSHP.ReadBytes(4))
         LongueurFichierSHP = LongueurFichierSHP * 2
-        Dim VersionFichierSHP As Long = CLng(BinaryReaderSHP.ReadInt32())
-        ShapeType = CLng(BinaryReaderSHP.ReadInt32())
+        Dim VersionFichierSHP As Long = BinaryReaderSHP.ReadInt32()
+        ShapeType = BinaryReaderSHP.ReadInt32()
         ' Skips the 64-byte bounding box, leaving the reader at byte 100, the first record.
         BinaryReaderSHP.ReadBytes(64)
 
