@@ -108,18 +108,18 @@ Module DbfVersShp
         ReDim Preserve LongueurVarDbf(1)
         Dim Monfichier1 As New FileInfo(FichierDbf)
         Dim Lfx As Long = Monfichier1.Length
-        Dim OF9 As New FileStream(FichierDbf, FileMode.Open, FileAccess.Read)
-        Dim BR1 As New BinaryReader(OF9)
+        Dim FluxDbf As New FileStream(FichierDbf, FileMode.Open, FileAccess.Read)
+        Dim BR1 As New BinaryReader(FluxDbf)
         ' Record count is the little-endian Int32 at offset 4; header length is the Int16 at
         ' offset 8.
         BR1.BaseStream.Seek(4, SeekOrigin.Begin)
         NombreEnregistrementsDBF = BR1.ReadInt32
         BR1.BaseStream.Seek(8, SeekOrigin.Begin)
-        Dim ByteCum As Int64 = CType(BR1.ReadInt16, Int64)
+        Dim ByteCum As Int64 = BR1.ReadInt16
         BR1.BaseStream.Seek(0, SeekOrigin.Begin)
         ReDim HeaderDBF(ByteCum)
         HeaderDBF = BR1.ReadBytes(ByteCum)
-        OF9.Close()
+        FluxDbf.Close()
         ' The Mid positions below match byte offsets only while the system ANSI code page uses one
         ' byte per character.
         Dim TexteFichierDBF As String = File.ReadAllText(FichierDbf, System.Text.Encoding.Default)
@@ -218,13 +218,13 @@ Module DbfVersShp
         Dim FichierShp As String
         Dim FichierShx As String
         Dim FichierDbfSortie As String
-        Dim DoneeX As Double
-        Dim DoneeY As Double
+        Dim DonneeX As Double
+        Dim DonneeY As Double
         Dim Xmin As Double
         Dim Ymin As Double
         Dim Xmax As Double
         Dim Ymax As Double
-        Dim TailleLig As Integer
+        Dim VersionShp As Integer
         Dim IndicaTypeShape As Integer
         Dim Lh As Int64                              'Longueur Lig au format entier donc divise par 2   
         Dim Cf1 As Int64
@@ -238,22 +238,22 @@ Module DbfVersShp
         Dim BWDbf0 As BinaryWriter
 
         Dim ChaineA As String
-        Dim ValeurAbscisse As String
+        Dim ValeurCle As String
         Dim ChaineB As String
         Dim CodeFmt As Integer
         Dim TexteX As String
         Dim LgX As Long
         Dim NbVarSHP As Long
-        Dim NomVarSHP As Long
-        Dim NbreNeuv As Long
+        Dim NumVarSHP As Long
+        Dim NombreCles As Long
         Dim Compteur As Long
         Dim NumMax As Integer
         Dim LgEnt1 As Long
         Dim Ilib As Integer
-        Dim CodeId As Long
-        Dim CodeBright As Long
+        Dim NumChampX As Long
+        Dim NumChampY As Long
         Dim nEnr As Long
-        Dim SelectionNeuvillage As Int32
+        Dim NumChampCle As Int32
         Dim Byte1 As Byte
         Dim WTbyte() As Byte = New Byte(3) {}
         Dim WTbyteShx() As Byte = New Byte(3) {}
@@ -277,8 +277,8 @@ Module DbfVersShp
             Exit Sub
         End Try
 
-        Dim OF9 As New FileStream(FichierShp, FileMode.CreateNew, FileAccess.Write)
-        BWShp0 = New BinaryWriter(OF9)
+        Dim FluxShp As New FileStream(FichierShp, FileMode.CreateNew, FileAccess.Write)
+        BWShp0 = New BinaryWriter(FluxShp)
         BWShp0.BaseStream.Seek(0, SeekOrigin.Begin)
 
         FichierShx = RepertoireSelection & Fform1.ListBox8.SelectedItem & ".shx"
@@ -290,8 +290,8 @@ Module DbfVersShp
             Exit Sub
         End Try
 
-        Dim OF18 As New FileStream(FichierShx, FileMode.CreateNew, FileAccess.Write)
-        BWShx0 = New BinaryWriter(OF18)
+        Dim FluxShx As New FileStream(FichierShx, FileMode.CreateNew, FileAccess.Write)
+        BWShx0 = New BinaryWriter(FluxShx)
         BWShx0.BaseStream.Seek(0, SeekOrigin.Begin)
         FichierDbfSortie = RepertoireSelection & Fform1.ListBox8.SelectedItem & ".dbf"
         Try
@@ -302,8 +302,8 @@ Module DbfVersShp
             BWShx0.Close()
             Exit Sub
         End Try
-        Dim OF19 As New FileStream(FichierDbfSortie, FileMode.CreateNew, FileAccess.Write)
-        BWDbf0 = New BinaryWriter(OF19)
+        Dim FluxDbfSortie As New FileStream(FichierDbfSortie, FileMode.CreateNew, FileAccess.Write)
+        BWDbf0 = New BinaryWriter(FluxDbfSortie)
         BWDbf0.BaseStream.Seek(0, SeekOrigin.Begin)
         Xmin = 1E+99
         Ymin = 1E+99
@@ -315,7 +315,7 @@ Module DbfVersShp
         ' emprise sont réécrites une fois les points écrits.
         Decalage = 50
         CodeFmt = 9994
-        TailleLig = 1000
+        VersionShp = 1000
         IndicaTypeShape = 0                                               'type Nul
 
         EcrireBigEndian32(CodeFmt, WTbyte)
@@ -340,8 +340,8 @@ Module DbfVersShp
         BWShx0.Write(WTbyte)
         ' Version 1000 and shape type 1 (Point) are little-endian, unlike the file code and
         ' length.
-        BWShp0.Write(TailleLig)
-        BWShx0.Write(TailleLig)
+        BWShp0.Write(VersionShp)
+        BWShx0.Write(VersionShp)
         FormatInt = 1
         BWShp0.Write(FormatInt)
         BWShx0.Write(FormatInt)
@@ -372,27 +372,27 @@ Module DbfVersShp
 
         BWDbf0.Write(WTbyteDbf)
         ' Index plus 1 picks the key field column in TabDbf.
-        SelectionNeuvillage = Fform1.ListBox8.SelectedIndex + 1
-        NbreNeuv = NombreEnregistrementsDBF
+        NumChampCle = Fform1.ListBox8.SelectedIndex + 1
+        NombreCles = NombreEnregistrementsDBF
         If Fform1.CheckBox7.Checked = True Then
             Fform1.ProgressBar3.Minimum = 0
             Fform1.ProgressBar3.Maximum = CType(NombreEnregistrementsDBF, Integer)
             Fform1.ProgressBar3.Visible = True
             Dim ClesComptees As New HashSet(Of String)
-            NbreNeuv = 0
+            NombreCles = 0
             For Compteur = 1 To NombreEnregistrementsDBF
                 If (Compteur / 100) = (Compteur / 100) Then
                     Fform1.ProgressBar3.Value = CType(Compteur, Integer)
                 End If
-                ValeurAbscisse = TabDbf(SelectionNeuvillage, Compteur)
+                ValeurCle = TabDbf(NumChampCle, Compteur)
                 ' Each seen value goes into a set, whose Add is False for a value already there.
-                If ClesComptees.Add(ValeurAbscisse) Then
-                    NbreNeuv = NbreNeuv + 1
+                If ClesComptees.Add(ValeurCle) Then
+                    NombreCles = NombreCles + 1
                 End If
             Next Compteur
             Fform1.ProgressBar3.Visible = False
         End If
-        NumMax = CType(NbreNeuv, Int32)
+        NumMax = CType(NombreCles, Int32)
         ' This count must equal the records written below. With CheckBox7 it is the number of
         ' distinct key values, found with the same set test used when writing.
         BWDbf0.Write(NumMax)
@@ -403,8 +403,8 @@ Module DbfVersShp
         BWDbf0.Write(Taille)
         NumMax = 0
         For Compteur = 1 To NombreEnregistrementsDBF
-            ValeurAbscisse = TabDbf(SelectionNeuvillage, Compteur)
-            LgX = Len(ValeurAbscisse)
+            ValeurCle = TabDbf(NumChampCle, Compteur)
+            LgX = Len(ValeurCle)
             NumMax = Math.Max(NumMax, LgX)
         Next Compteur
         ' Str puts a space before positive numbers, hence Mid from 2. Ilib is the digit count of
@@ -478,9 +478,9 @@ Module DbfVersShp
         BWDbf0.Write(WTbyteDbf)
 
         '... Autres variables dBaseIII
-        For NomVarSHP = 1 To NombreDeVariablesDbf
+        For NumVarSHP = 1 To NombreDeVariablesDbf
             WTbyteDbf = New Byte(10) {}
-            ChaineA = NomVarDbf(NomVarSHP)
+            ChaineA = NomVarDbf(NumVarSHP)
             LgX = Len(ChaineA)
             If LgX > 10 Then LgX = 10
             For NbVarSHP = 1 To LgX
@@ -490,29 +490,29 @@ Module DbfVersShp
             BWDbf0.Write(WTbyteDbf)
 
             ' Source fields keep their original type letter and width.
-            Byte1 = CType(Asc(CType(TypeVarDbf(NomVarSHP), String)), Byte)
+            Byte1 = CType(Asc(TypeVarDbf(NumVarSHP)), Byte)
             BWDbf0.Write(Byte1)
 
             WTbyteDbf = New Byte(3) {}
             BWDbf0.Write(WTbyteDbf)
 
-            Byte1 = CType(LongueurVarDbf(NomVarSHP), Byte)
+            Byte1 = CType(LongueurVarDbf(NumVarSHP), Byte)
             BWDbf0.Write(Byte1)
 
             WTbyteDbf = New Byte(14) {}
             BWDbf0.Write(WTbyteDbf)
 
-        Next NomVarSHP
+        Next NumVarSHP
 
         ' 13 ends the field descriptors.
         Byte1 = CType(13, Byte)
         BWDbf0.Write(Byte1)
 
         '... Choix des variables incluses dans le fichier SHP
-        '... Neuvillage et des coordonnees pour le fichier shp et dbf
-        SelectionNeuvillage = Fform1.ListBox8.SelectedIndex + 1
-        CodeId = Fform1.ListBox9.SelectedIndex + 1
-        CodeBright = Fform1.ListBox10.SelectedIndex + 1
+        '... Champ clé et des coordonnees pour le fichier shp et dbf
+        NumChampCle = Fform1.ListBox8.SelectedIndex + 1
+        NumChampX = Fform1.ListBox9.SelectedIndex + 1
+        NumChampY = Fform1.ListBox10.SelectedIndex + 1
 
         Lh = 50
         Offset = 0
@@ -525,10 +525,10 @@ Module DbfVersShp
                 Fform1.ProgressBar3.Value = CType(Compteur, Integer)
             End If
 
-            ValeurAbscisse = TabDbf(SelectionNeuvillage, Compteur)
+            ValeurCle = TabDbf(NumChampCle, Compteur)
             ' Only when CheckBox7 is set, later records whose key was already written are skipped;
             ' the first one is kept.
-            If Fform1.CheckBox7.Checked = True AndAlso Not ClesEcrites.Add(ValeurAbscisse) Then Continue For
+            If Fform1.CheckBox7.Checked = True AndAlso Not ClesEcrites.Add(ValeurCle) Then Continue For
             ' Offset is the 1-based record number and also the final count shown to the user.
             Offset = Offset + 1
             WTbyte = New Byte(3) {}
@@ -549,14 +549,14 @@ Module DbfVersShp
             BWShp0.Write(IndicaTypeShape)
             ' Val returns 0 for non-numeric text and reads "." as decimal separator whatever the
             ' culture.
-            DoneeX = Val(TabDbf(CodeId, Compteur))
-            DoneeY = Val(TabDbf(CodeBright, Compteur))
-            BWShp0.Write(DoneeX)
-            BWShp0.Write(DoneeY)
-            Xmin = Math.Min(Xmin, DoneeX)
-            Ymin = Math.Min(Ymin, DoneeY)
-            Xmax = Math.Max(Xmax, DoneeX)
-            Ymax = Math.Max(Ymax, DoneeY)
+            DonneeX = Val(TabDbf(NumChampX, Compteur))
+            DonneeY = Val(TabDbf(NumChampY, Compteur))
+            BWShp0.Write(DonneeX)
+            BWShp0.Write(DonneeY)
+            Xmin = Math.Min(Xmin, DonneeX)
+            Ymin = Math.Min(Ymin, DonneeY)
+            Xmax = Math.Max(Xmax, DonneeX)
+            Ymax = Math.Max(Ymax, DonneeY)
             WTbyteShx = New Byte(3) {}
             EcrireBigEndian32(Lh, WTbyteShx)
 
@@ -574,8 +574,8 @@ Module DbfVersShp
             Texte3 = ""
             Texte4 = ""
             '... Ecriture du fichier dbf
-            ValeurAbscisse = TabDbf(SelectionNeuvillage, Compteur)
-            Texte1 = ValeurAbscisse
+            ValeurCle = TabDbf(NumChampCle, Compteur)
+            Texte1 = ValeurCle
             LgX = Len(Texte1)
             For NbVarSHP = 1 To NumMax - LgX
                 Texte1 = Texte1 & " "
@@ -587,14 +587,14 @@ Module DbfVersShp
             For NbVarSHP = 1 To Ilib - LgX
                 Texte2 = Texte2 & " "
             Next NbVarSHP
-            For NomVarSHP = 1 To NombreDeVariablesDbf
-                Texte3 = TabDbf(NomVarSHP, Compteur)
+            For NumVarSHP = 1 To NombreDeVariablesDbf
+                Texte3 = TabDbf(NumVarSHP, Compteur)
                 LgX = Len(Texte3)
-                For nEnr = 1 To LongueurVarDbf(NomVarSHP) - LgX
+                For nEnr = 1 To LongueurVarDbf(NumVarSHP) - LgX
                     Texte3 = Texte3 & " "
                 Next nEnr
                 Texte4 = Texte4 & Texte3
-            Next NomVarSHP
+            Next NumVarSHP
             ' The leading space is the not-deleted flag.
             TexteX = " " & Texte1 & Texte2 & Texte4
             LgX = Len(TexteX)
@@ -621,8 +621,8 @@ Module DbfVersShp
         '... Clotures du fichier shp et shx
         BWShp0.Close()
         BWShx0.Close()
-        OF19.Close()
-        OF19.Dispose()
+        FluxDbfSortie.Close()
+        FluxDbfSortie.Dispose()
 
         BWDbf0.Close()
         Fform1.ProgressBar3.Visible = False
