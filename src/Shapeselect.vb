@@ -48,7 +48,7 @@ Module Shapeselect
         End If
         ' on teste l'existence du répertoire et on vide les fichiers éventuels qu'il contient
         If IO.Directory.Exists(RepertoireSelection) Then
-            RepCoursDbfArray = CObj(New IO.DirectoryInfo(RepertoireSelection)).GetFiles()
+            RepCoursDbfArray = (New IO.DirectoryInfo(RepertoireSelection)).GetFiles()
             Cpt = 0
             For Each Fichier As Object In RepCoursDbfArray
                 Cpt = Cpt + 1
@@ -92,7 +92,7 @@ Module Shapeselect
                 NomFichierDbf = RepCours & "\" & NomFile & "." & "dbf"
                 NomFichierShx = RepCours & "\" & NomFile & "." & "shx"
                 ' on vérifie que le fichier dbf existe
-                If CObj(New IO.FileInfo(NomFichierDbf)).Exists = False Then
+                If New IO.FileInfo(NomFichierDbf).Exists = False Then
                     Msg = GestionAffichage.RechercheResource("Rdigit184")
                     MsgTabModal = GestionAffichage.RechercheResource("Rdigit185")
                     MsgTitre = GestionAffichage.RechercheResource("Rdigit186")
@@ -174,21 +174,21 @@ Module Shapeselect
         NombreEnregistrementsDBF = FluxTexte.ReadInt32()
 
         FluxTexte.BaseStream.Seek(8, IO.SeekOrigin.Begin)
-        Dim IndexHeaderDBF As Long = FluxTexte.ReadInt16()
+        Dim LongueurHeaderDBF As Long = FluxTexte.ReadInt16()
 
         FluxTexte.BaseStream.Seek(0, IO.SeekOrigin.Begin)
 
         ' HeaderDBF keeps the raw header bytes, field descriptors and terminator included, so
         ' ExtraireSHP_DBF can write the same layout. Its record count is patched at the end of the
         ' extraction.
-        ReDim HeaderDBF(IndexHeaderDBF)
-        HeaderDBF = FluxTexte.ReadBytes(IndexHeaderDBF)
+        ReDim HeaderDBF(LongueurHeaderDBF)
+        HeaderDBF = FluxTexte.ReadBytes(LongueurHeaderDBF)
 
         FluxLesOctets.Close()
 
         ' The file is read again as text so Mid can address it. Positions equal byte offsets only
         ' while Encoding.Default decodes each byte to exactly one character.
-        Dim DBaseType5 As String = IO.File.ReadAllText(FichierDbf, System.Text.Encoding.Default)
+        Dim TexteFichierDBF As String = IO.File.ReadAllText(FichierDbf, System.Text.Encoding.Default)
 
         Dim NombreAOctetsLus, TypeNombre, LongueurVar, Cpt, Cpt1, Nombre, Longueur As Long
         ' Mid is 1-based, so position 33 is byte offset 32, where the first 32-byte field
@@ -198,7 +198,7 @@ Module Shapeselect
         Longueur = 0 ' on va déterminer la longueur cumulée de toutes les variables décrites dans ce DBF
 
         Do
-            DbfRecord = Mid(DBaseType5, NombreAOctetsLus, 16) 'chaque record ou fiche de description dans le titre fait 32 octets de long. On lit les 16 premières positions
+            DbfRecord = Mid(TexteFichierDBF, NombreAOctetsLus, 16) 'chaque record ou fiche de description dans le titre fait 32 octets de long. On lit les 16 premières positions
             NombreAOctetsLus = NombreAOctetsLus + 16 'on cumule 16 au nombre d'octets lus
             TypeNombre = Asc(Mid(DbfRecord, 1, 1))
 
@@ -221,7 +221,7 @@ Module Shapeselect
 
             ' The position now points at offset 16 of the descriptor, which holds the field
             ' length. The second + 16 lands on the next descriptor, 32 bytes after this one.
-            DbfRecord = Mid(DBaseType5, NombreAOctetsLus, 1)
+            DbfRecord = Mid(TexteFichierDBF, NombreAOctetsLus, 1)
             NombreAOctetsLus = NombreAOctetsLus + 16
             LongueurVar = Asc(Mid(DbfRecord, 1, 1))
             LongueurVarDbf(NombreDeVariablesDbf) = LongueurVar
@@ -239,8 +239,8 @@ Module Shapeselect
         ' Caps the announced count to the whole records present after the header. Example: a
         ' 1,000-byte file with a 98-byte header and 16-byte records holds at most (1000 - 98) \ 16
         ' = 56 records. A zero record length leaves the count at 0.
-        If Longueur > 0 AndAlso LgFichier > IndexHeaderDBF Then
-            NombreMaxEnregistrements = (LgFichier - IndexHeaderDBF) \ Longueur
+        If Longueur > 0 AndAlso LgFichier > LongueurHeaderDBF Then
+            NombreMaxEnregistrements = (LgFichier - LongueurHeaderDBF) \ Longueur
         End If
         If NombreEnregistrementsDBF < 0 Then
             NombreEnregistrementsDBF = 0
@@ -265,7 +265,7 @@ Module Shapeselect
         ' ici on avance dans l'enregistrement de données
         For Cpt = 1 To NombreEnregistrementsDBF
             ' on passe à la lecture du fichier de données (record)
-            EnregistrementDbf = Mid(DBaseType5, NombreAOctetsLus, Longueur)  ' on a calculé au dessus la longueur cumulée de toutes les variables. On lit cette longueur pour chaque record, ce qui nous fait avancer au record suivant
+            EnregistrementDbf = Mid(TexteFichierDBF, NombreAOctetsLus, Longueur)  ' on a calculé au dessus la longueur cumulée de toutes les variables. On lit cette longueur pour chaque record, ce qui nous fait avancer au record suivant
             NombreAOctetsLus = NombreAOctetsLus + Longueur
 
             'on commence ici l'extraction de chaque variable dans le record lu
@@ -400,7 +400,6 @@ Module Shapeselect
     ''' length in the headers is known only after all records are written.
     ''' </summary>
     Private Sub ExtraireSHP_DBF(ByVal NomFichierDbf As String, ByVal NomFichierShp As String, ByVal NomFichierShx As String, ByVal RepertoireDestination As String)
-        Dim SelectionReussie As Boolean = True
         Dim TabModal1() As String, Select1 As Object, Compteur, Compteur1, Compteur2, NbEnregistrementsRetenus As Long
         Dim FichierSelection As Object, NomRacineFichier, NomFichierSelectionDbf, NomFichierSelectionShp, NomFichierSelectionShx, NomFichierTempShp, NomFichierTempShx As String
         Dim NVariablesSelection, kList1 As Long, Nom_message As String
@@ -410,9 +409,8 @@ Module Shapeselect
         Dim ValeurEntete, ValeurVarSHP, ValeurVarSHX, ValeurFinEnteteShx, LectureValeurShx0, LectureValeurShp0, LectureLongueurShp0 As Object
         Dim ValeurTailleShp0, ValeurTailleShp1, RangSHP0, RangSHP1, TaillesHx1 As Long
         Dim Valeur0(), LecturePlageShpBinOctets(), ValeurTailleNumericRecord0() As Byte
-        Dim Shp_Dbf_Libre As Boolean
         Dim ValeurVarDbf0, ValeurVarDbf1, VariableTrop_longue, TypeVariable0 As String
-        Dim NModaSel, LongueurValeur, ComptageVarNonVides As Long
+        Dim NModaSel, LongueurValeur, NombreEspaces As Long
         Dim NbLines As Integer
 
         ' on récupère le dossier de travail et la racine du nom de fichier SHP à créer. C'est à partir de là que vont se constituer les noms des fichiers DBF, SHP et SHX extraits
@@ -530,20 +528,18 @@ Module Shapeselect
             Valeur0 = LecturePlageShpBin.ReadBytes(TaillesHx1) ' on vient lire la géométrie à écrire sur la ligne shp en cours d'ecriture
 
             '  on teste s'il faut retenir la ligne (enregistrement en cours)
-            Shp_Dbf_Libre = False
             ' The local kList1, which is 1, lands in the callee's last parameter. The count of
             ' ticked values is what bounds the match loop.
-            Shp_Dbf_Libre = RetenirEnregistrement(TabModal1, NVariablesSelection, Compteur1, kList1)
-            If Shp_Dbf_Libre = SelectionReussie Then ' l'enregistrement est retenu
+            If RetenirEnregistrement(TabModal1, NVariablesSelection, Compteur1, kList1) Then ' l'enregistrement est retenu
                 ' The leading space is the deletion flag, marking the record as not deleted.
                 ValeurVarDbf1 = " "
                 For NModaSel = 1 To NombreDeVariablesDbf
                     ValeurVarDbf0 = RTrim(TabDbf(NModaSel, Compteur1))
                     ValeurVarDbf0 = LTrim(ValeurVarDbf0)
                     LongueurValeur = Len(ValeurVarDbf0)
-                    ComptageVarNonVides = LongueurVarDbf(NModaSel) - LongueurValeur
+                    NombreEspaces = LongueurVarDbf(NModaSel) - LongueurValeur
                     VariableTrop_longue = GestionAffichage.RechercheResource("Rdigit569")
-                    If ComptageVarNonVides < 0 Then
+                    If NombreEspaces < 0 Then
                         MsgBox(VariableTrop_longue + Str(NModaSel))
                     End If
                     TypeVariable0 = TypeVarDbf(NModaSel)
@@ -552,11 +548,11 @@ Module Shapeselect
                     ' no padding is added.
                     Select Case TypeVariable0
                         Case "N"
-                            For Compteur2 = 1 To ComptageVarNonVides
+                            For Compteur2 = 1 To NombreEspaces
                                 ValeurVarDbf0 = " " + ValeurVarDbf0
                             Next Compteur2
                         Case Else
-                            For Compteur2 = 1 To ComptageVarNonVides
+                            For Compteur2 = 1 To NombreEspaces
                                 ValeurVarDbf0 = ValeurVarDbf0 + " "
                             Next Compteur2
                     End Select
@@ -706,16 +702,16 @@ Module Shapeselect
         End If
         Dim FluxLecture As System.IO.Stream = System.IO.File.OpenRead(NFichierCode)
         Dim FlotLecture As IO.StreamReader = New System.IO.StreamReader(FluxLecture, System.Text.Encoding.Default)
-        Dim Lignecode, Lignecode1 As String, Taille As Long
+        Dim Lignecode, Lignecode1 As String, PositionTab As Long
         Dim Cpt1 As Long
         Cpt1 = 0
         Do
             Lignecode = FlotLecture.ReadLine()
             Cpt1 = Cpt1 + 1
             ReDim Preserve ListeCodes(Cpt1)
-            Taille = InStr(1, Lignecode, vbTab)
-            If Taille > 0 Then
-                Lignecode1 = Mid(Lignecode, 1, (Taille - 1))
+            PositionTab = InStr(1, Lignecode, vbTab)
+            If PositionTab > 0 Then
+                Lignecode1 = Mid(Lignecode, 1, (PositionTab - 1))
             Else
                 Lignecode1 = Lignecode
             End If
@@ -999,24 +995,24 @@ Module Shapeselect
     Public Function NommerFichierShapefileImporter() As String
         ' on trouve le fichier SHP de départ à partir d'un dialogue du système d'exploitation
         Dim FDialog As New OpenFileDialog
-        Dim Message, FichierCHP, Titre, NoFichierCHP As String
+        Dim Message, FichierShpChoisi, Titre, NoFichierSHP As String
         Message = ""
         Titre = ""
-        NoFichierCHP = ""
+        NoFichierSHP = ""
 
         Titre = GestionAffichage.RechercheResource("Rdigit562")
         Message = GestionAffichage.RechercheResource("Rdigit157")
-        NoFichierCHP = GestionAffichage.RechercheResource("Rdigit158")
+        NoFichierSHP = GestionAffichage.RechercheResource("Rdigit158")
         FDialog.FileName = ""
         FDialog.Title = Titre
         FDialog.Filter = ("SHP/DBF (*.shp)|*.shp")
         If FDialog.ShowDialog = DialogResult.OK Then
-            FichierCHP = FDialog.FileName
+            FichierShpChoisi = FDialog.FileName
         Else
-            MsgBox(Message + vbCrLf + NoFichierCHP, vbCritical)
+            MsgBox(Message + vbCrLf + NoFichierSHP, vbCritical)
             End
         End If
-        NommerFichierShapefileImporter = FichierCHP
+        NommerFichierShapefileImporter = FichierShpChoisi
 
     End Function
 End Module
