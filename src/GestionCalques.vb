@@ -1109,7 +1109,7 @@ CreerCalqueCentroidesFin:
     ''' type is "", so only layers whose name has no dot match.
     ''' </summary>
     Public Sub ListerCalquesAFusionner()
-        Dim ITI As Long
+        Dim NombreCalques As Long
         Dim IndexCalque As Long
         Dim NomCalque As String
         Dim TypeDeCalque As String
@@ -1125,8 +1125,8 @@ CreerCalqueCentroidesFin:
             TypeDeCalque = ".P"
         End If
 
-        ITI = FN_NbCalquesTotal()
-        For i = 1 To ITI
+        NombreCalques = FN_NbCalquesTotal()
+        For i = 1 To NombreCalques
             IndexCalque = i - 1
             CalqueEnCours = TabCalques(IndexCalque)
             If FN_TypeCalqueSelectionne(IndexCalque) = TypeDeCalque Then
@@ -1150,7 +1150,7 @@ CreerCalqueCentroidesFin:
         Dim Rs1 As String
         Dim Rs2 As String
         Dim Rs3 As String
-        Dim ITITI As Long
+        Dim NombreCalquesSelectionnes As Long
         Dim CITEM As Object
         Dim IndexCalque As Long
         Dim IndexAddition As Long
@@ -1202,7 +1202,7 @@ CreerCalqueCentroidesFin:
         Fform1.ListBox1.SetSelected(nCalques - 1, True)
         Fform1.CheckedListBox2.SetItemChecked(nCalques - 1, True)
 
-        ITITI = Fform1.ListBox5.SelectedItems.Count
+        NombreCalquesSelectionnes = Fform1.ListBox5.SelectedItems.Count
         IndexAddition = 0
 
         PolygoneFusionne = TabCalques(nCalques - 1)
@@ -1257,32 +1257,32 @@ CreerCalqueCentroidesFin:
         Rs2 = RechercheResource("T0151")
         Rs3 = RechercheResource("T0152")
 
-        Dim Preblablabla1 As String
-        Dim Preblablabla2 As String
-        Dim Preblablabla3 As String
+        Dim TexteCalquesOrigine As String
+        Dim TexteSuppression As String
+        Dim TexteFusionSurfaces As String
 
-        Preblablabla1 = RechercheResource("T0153")
-        Preblablabla2 = RechercheResource("T0154")
-        Preblablabla3 = RechercheResource("T0155")
-        Dim Reponse As String = RechercheResource("T0156")
+        TexteCalquesOrigine = RechercheResource("T0153")
+        TexteSuppression = RechercheResource("T0154")
+        TexteFusionSurfaces = RechercheResource("T0155")
+        Dim TexteCopieSurfaces As String = RechercheResource("T0156")
 
 
         ' Only ".P" and ".S" merges show a message; ".L" merges end silently.
         If Fform1.RadioButton26.Checked = True Then
 
             Rs1 += vbCrLf : Rs2 += vbCrLf : Rs3 += vbCrLf & vbCrLf
-            Preblablabla1 += vbCrLf
-            Preblablabla2 += ""
-            MsgBox(Rs1 & Rs2 & Rs3 & Preblablabla1 & Preblablabla2, MsgBoxStyle.Information, "Lanlero")
+            TexteCalquesOrigine += vbCrLf
+            TexteSuppression += ""
+            MsgBox(Rs1 & Rs2 & Rs3 & TexteCalquesOrigine & TexteSuppression, MsgBoxStyle.Information, "Lanlero")
         End If
 
         If Fform1.RadioButton24.Checked = True Then
-            Rs1 = Preblablabla3 & vbCrLf
-            Rs2 = Reponse & vbCrLf
+            Rs1 = TexteFusionSurfaces & vbCrLf
+            Rs2 = TexteCopieSurfaces & vbCrLf
             Rs3 += vbCrLf & vbCrLf
-            Preblablabla1 += vbCrLf
-            Preblablabla2 += ""
-            MsgBox(Rs1 & Rs2 & Rs3 & Preblablabla1 & Preblablabla2, MsgBoxStyle.Information, "Lanlero")
+            TexteCalquesOrigine += vbCrLf
+            TexteSuppression += ""
+            MsgBox(Rs1 & Rs2 & Rs3 & TexteCalquesOrigine & TexteSuppression, MsgBoxStyle.Information, "Lanlero")
         End If
 
         Fform1.GroupBox4.Show()
