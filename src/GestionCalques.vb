@@ -628,7 +628,6 @@ CreerCalqueCentroidesFin:
         Dim K As Long
         Dim Nom As String
         Dim i As Long
-        Dim Result As Long
 
         s1 = ""
         s2 = ""
@@ -894,7 +893,6 @@ CreerCalqueCentroidesFin:
         Dim Checked1 As Object
         Dim Checked2 As Object
         Dim COuleur1 As Object
-        Dim Couleur2 As Object
 
         IndexCalqueSelectionne = Fform1.ListBox1.SelectedIndex
 
@@ -1078,7 +1076,6 @@ CreerCalqueCentroidesFin:
     Private Sub CompterCalquesParType()
 
         Dim IndexCalque As Long
-        Dim Iend As Long
         Dim Calc As String
 
         nCalquesP = 0
@@ -1142,7 +1139,6 @@ CreerCalqueCentroidesFin:
     ''' appends to it copies of every polygon of the layers selected in ListBox5.
     ''' </summary>
     Public Sub FusionnerCalques()
-        Dim i As Long
         Dim RadicalCalque As String
         Dim SuffixeCalque As String
         Dim NomCalque As String
@@ -1312,7 +1308,6 @@ CreerCalqueCentroidesFin:
         ' sélectionné dans la listbox1
         Dim IndexCalque As Long
         Dim NombrePointsTotal As Long
-        Dim SommetsCalque As Long
         Dim PolygonesCalque As Long
         Dim s0 As String
         Dim s As String
