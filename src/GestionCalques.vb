@@ -1076,7 +1076,7 @@ CreerCalqueCentroidesFin:
     Private Sub CompterCalquesParType()
 
         Dim IndexCalque As Long
-        Dim Calc As String
+        Dim TypeCalque As String
 
         nCalquesP = 0
         nCalquesL = 0
@@ -1087,9 +1087,9 @@ CreerCalqueCentroidesFin:
             ' Leaves CalqueEnCours on the last layer. GererBoutonsCalques resets it afterwards
             ' only when a layer is selected.
             CalqueEnCours = TabCalques(IndexCalque)
-            Calc = CStr(FN_TypeCalqueSelectionne(IndexCalque))
+            TypeCalque = FN_TypeCalqueSelectionne(IndexCalque)
             ' Suffixes other than ".P", ".L" and ".S" are not counted.
-            Select Case Calc
+            Select Case TypeCalque
                 Case ".P"
                     nCalquesP = nCalquesP + 1
                 Case ".L"
@@ -1346,9 +1346,9 @@ CreerCalqueCentroidesFin:
         s = s & vbCrLf & RechercheResource("T0375") & " " & s1 & RechercheResource("T0374")
 
         If PolygonesCalque > 0 Then
-            x = CDbl(CDbl(NombrePointsTotal) / CDbl(PolygonesCalque))
+            x = NombrePointsTotal / PolygonesCalque
         Else
-            x = CDbl(0) ' pas de calcul nécessaire
+            x = 0 ' pas de calcul nécessaire
         End If
 
         ' Math.Round defaults to rounding half to even: 10 points over 4 polygons is 2.5 and shows
