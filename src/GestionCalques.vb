@@ -305,9 +305,9 @@ SupprimerCalqueSortie:
     Public Sub AjouterCalqueCentroide()
         Dim IndexCalque As Long
         Dim NomCalque As String
-        Dim IndexPointVirgule As Long
+        Dim IndexSuffixe As Long
         Dim NomCalqueGenere As String
-        Dim CalqueCentroides As Calque
+        Dim CalquePolygones As Calque
 
         Dim NombrePolygonesCalquePolygone As Long
         Dim Compteur As Long
@@ -319,11 +319,11 @@ SupprimerCalqueSortie:
         NomCalque = TabCalques(IndexCalque).NomCalque
         ' Only a name containing ".S" is accepted. The radical is the text before its first
         ' occurrence.
-        IndexPointVirgule = InStr(1, NomCalque, ".S")
-        If IndexPointVirgule = 0 Then GoTo CreerCalqueCentroidesFin
+        IndexSuffixe = InStr(1, NomCalque, ".S")
+        If IndexSuffixe = 0 Then GoTo CreerCalqueCentroidesFin
 
-        IndexPointVirgule = InStr(1, NomCalque, ".S")
-        NomCalqueGenere = Mid(NomCalque, 1, IndexPointVirgule - 1) & ".P"
+        IndexSuffixe = InStr(1, NomCalque, ".S")
+        NomCalqueGenere = Mid(NomCalque, 1, IndexSuffixe - 1) & ".P"
 
         ' Beeps and stops if the ".P" layer for this radical already exists.
         For i = 1 To TabCalques.Length
@@ -340,7 +340,7 @@ SupprimerCalqueSortie:
         If NomCalqueGenere = "" Then Beep() : GoTo CreerCalqueCentroidesFin
 
         ' création du calque de centroïdes.   lire et garder l'adresse du calque de lignes
-        CalqueCentroides = TabCalques(FN_NumCalqueSelectionne())
+        CalquePolygones = TabCalques(FN_NumCalqueSelectionne())
 
         ' rajout du calque de polygones généré et vierge
         nCalques = Fform1.ListBox1.Items.Count + 1
@@ -371,8 +371,8 @@ SupprimerCalqueSortie:
         ' définir CalquePolygone comme le calque en cours
         CalqueEnCours = TabCalques(FN_NumCalqueSelectionne())
 
-        NombrePolygonesCalquePolygone = CalqueCentroides.nPolygones
-        Compteur = FN_CentroidesParCle(CalqueCentroides, CalqueEnCours)
+        NombrePolygonesCalquePolygone = CalquePolygones.nPolygones
+        Compteur = FN_CentroidesParCle(CalquePolygones, CalqueEnCours)
 
         ' Compteur equals the number of distinct keys. Example: 10 source polygons under 7 keys
         ' give Compteur 7, and the first message then starts with 3.
@@ -402,12 +402,12 @@ CreerCalqueCentroidesFin:
 
     ''' <summary>
     ''' Button22's rule: into CalqueEnCours, from its slot 1, one centroid per identifier key of
-    ''' CalqueCentroides (the surface layer), that of the key's largest polygon. Returns their number.
+    ''' CalquePolygones (the surface layer), that of the key's largest polygon. Returns their number.
     ''' </summary>
-    Private Function FN_CentroidesParCle(ByVal CalqueCentroides As Calque, ByRef CalqueEnCours As Calque) As Long
+    Private Function FN_CentroidesParCle(ByVal CalquePolygones As Calque, ByRef CalqueEnCours As Calque) As Long
         Dim NombrePolygonesCalquePolygone As Long
         Dim Compteur As Long
-        Dim IndexPointVirgule As Long
+        Dim IndexTiret As Long
         Dim IdenCourant As String
         Dim IdenCentroide As String
         Dim TailleCourante As Double
@@ -421,7 +421,7 @@ CreerCalqueCentroidesFin:
 
         ' déterminer le nombre de polygone par identifiant
         ' ajouter au calque de polygones le polygone de + grande taille par identifiant
-        NombrePolygonesCalquePolygone = CalqueCentroides.nPolygones
+        NombrePolygonesCalquePolygone = CalquePolygones.nPolygones
         ' The lists are 1-based and sized for the worst case of one key per polygon, then trimmed
         ' to the number of keys found.
         ReDim ListeIdens(NombrePolygonesCalquePolygone)
@@ -429,13 +429,13 @@ CreerCalqueCentroidesFin:
         ReDim ListeTailles(NombrePolygonesCalquePolygone)
         NombreIdensUniques = 0
         For i = 1 To NombrePolygonesCalquePolygone
-            TailleCourante = FN_PolygonArea(CalqueCentroides.FondPolygone(i))
-            IdenCourant = CalqueCentroides.FondPolygone(i).Iden
+            TailleCourante = FN_PolygonArea(CalquePolygones.FondPolygone(i))
+            IdenCourant = CalquePolygones.FondPolygone(i).Iden
             ' The identifier key is the text before the first "-", unless the dash comes first:
             ' "12-3" and "12-7" share the key "12", while "-5" stays "-5".
-            IndexPointVirgule = InStr(1, IdenCourant, "-")
-            If IndexPointVirgule > 1 Then
-                IdenCentroide = Mid(IdenCourant, 1, IndexPointVirgule - 1)
+            IndexTiret = InStr(1, IdenCourant, "-")
+            If IndexTiret > 1 Then
+                IdenCentroide = Mid(IdenCourant, 1, IndexTiret - 1)
             Else
                 IdenCentroide = IdenCourant
             End If
@@ -468,10 +468,10 @@ CreerCalqueCentroidesFin:
 
         Compteur = 0
         For i = 1 To NombrePolygonesCalquePolygone
-            IdenCourant = CalqueCentroides.FondPolygone(i).Iden
-            IndexPointVirgule = InStr(1, IdenCourant, "-")
-            If IndexPointVirgule > 1 Then
-                IdenCentroide = Mid(IdenCourant, 1, IndexPointVirgule - 1)
+            IdenCourant = CalquePolygones.FondPolygone(i).Iden
+            IndexTiret = InStr(1, IdenCourant, "-")
+            If IndexTiret > 1 Then
+                IdenCentroide = Mid(IdenCourant, 1, IndexTiret - 1)
             Else
                 IdenCentroide = IdenCourant
             End If
@@ -484,8 +484,8 @@ CreerCalqueCentroidesFin:
             ' Polygons are visited in source order, so centroids come out in the order in which
             ' each winning polygon appears, not in key order.
             If i = IndexPolygonePlusGrand Then
-                AjouterCentroides(Compteur, CalqueCentroides, CalqueEnCours, i)
-                If CalqueCentroides.FondPolygone(i).Inactif = True Then
+                AjouterCentroides(Compteur, CalquePolygones, CalqueEnCours, i)
+                If CalquePolygones.FondPolygone(i).Inactif = True Then
                     CalqueEnCours.FondPolygone(Compteur).Inactif = True
                 End If
             End If
@@ -1038,14 +1038,14 @@ CreerCalqueCentroidesFin:
         Dim s As String
         Dim Len1 As Long
         Dim Asc1 As Long
-        Dim IndexPointVirgule As Long
+        Dim IndexBarreInverse As Long
 
         ' A first backslash followed by three digits is removed with them: "Roads\012.S" gives
         ' "Roads.S".
-        IndexPointVirgule = InStr(1, NomCalque, "\")
-        If IndexPointVirgule > 0 Then
-            If Mid(NomCalque, IndexPointVirgule + 1, 3) Like "###" Then
-                NomCalque = Mid(NomCalque, 1, IndexPointVirgule - 1) & Mid(NomCalque, IndexPointVirgule + 4)
+        IndexBarreInverse = InStr(1, NomCalque, "\")
+        If IndexBarreInverse > 0 Then
+            If Mid(NomCalque, IndexBarreInverse + 1, 3) Like "###" Then
+                NomCalque = Mid(NomCalque, 1, IndexBarreInverse - 1) & Mid(NomCalque, IndexBarreInverse + 4)
             End If
         End If
 
