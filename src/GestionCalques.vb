@@ -79,9 +79,9 @@ Module GestionCalques
         Dim IndexAssocie As Long
         Dim Calq As Calque
         Dim Rep As String
-        Dim Y As String
-        Dim y1 As String
-        Dim y2 As String
+        Dim Message As String
+        Dim TexteAvantNom As String
+        Dim TexteApresNom As String
         Dim j As Long
         Dim CItem As Object
         Dim JS As Long
@@ -106,11 +106,11 @@ Module GestionCalques
         ' manual mode.
         If InStr(1, NomCalque, " Gen[") = 0 And InStr(1, NomCalque, RechercheResource("T0104")) = 0 Then
             If Mode = "Manuel" Then
-                y1 = RechercheResource("T0140")
-                y2 = RechercheResource("T0141")
-                Y = RechercheResource("T0142")
-                Y = y1 & NomCalque & y2 & vbCrLf & Y
-                Rep = MsgBox(Y, vbOKCancel + vbQuestion, "Lanlero")
+                TexteAvantNom = RechercheResource("T0140")
+                TexteApresNom = RechercheResource("T0141")
+                Message = RechercheResource("T0142")
+                Message = TexteAvantNom & NomCalque & TexteApresNom & vbCrLf & Message
+                Rep = MsgBox(Message, vbOKCancel + vbQuestion, "Lanlero")
                 Fform1.PictureBox1.Refresh()
                 ' MsgBox returns a MsgBoxResult. Converted to String, Cancel becomes "2", so this
                 ' line exits on Cancel. ReInitialiserVarBoutons has already run by then.
@@ -813,7 +813,7 @@ CreerCalqueCentroidesFin:
         Dim SuffixeCalqueSelectionne As String
         Dim NomAssocie As String
         Dim IAssocie As Long
-        Dim a As String
+        Dim NomAssocieNouveau As String
         Dim Calq As Calque = New Calque
 
         Result = Fform1.TextBox5.Text
@@ -856,11 +856,11 @@ CreerCalqueCentroidesFin:
                 RadicalSuffixeCalque(NomAssocie, sNewRad, sNewSuff)
                 ' The associated layer keeps its own suffix and takes the new radical. The two
                 ' layers then name each other in NomCalqueAssocie.
-                a = Result & sNewSuff
+                NomAssocieNouveau = Result & sNewSuff
                 IAssocie = FN_NumCalqueAssocie(NomAssocie)
-                Fform1.ListBox1.Items(IAssocie) = a
+                Fform1.ListBox1.Items(IAssocie) = NomAssocieNouveau
                 Calq = TabCalques(IAssocie)
-                Calq.NomCalque = a
+                Calq.NomCalque = NomAssocieNouveau
                 Calq.NomCalqueAssocie = NouveauNom
                 TabCalques(IAssocie) = Calq
             Catch ex As Exception
@@ -872,7 +872,7 @@ CreerCalqueCentroidesFin:
             Fform1.ListBox1.Items(IndexCalque) = NouveauNom
             Calq = TabCalques(IndexCalque)
             Calq.NomCalque = NouveauNom
-            Calq.NomCalqueAssocie = a
+            Calq.NomCalqueAssocie = NomAssocieNouveau
             TabCalques(IndexCalque) = Calq
             EnregistrerDigitalisation()
         Catch ex As Exception
@@ -892,7 +892,7 @@ CreerCalqueCentroidesFin:
         Dim CalqueEchange As Calque
         Dim Checked1 As Object
         Dim Checked2 As Object
-        Dim COuleur1 As Object
+        Dim CouleurEchange As Object
 
         IndexCalqueSelectionne = Fform1.ListBox1.SelectedIndex
 
@@ -957,9 +957,9 @@ CreerCalqueCentroidesFin:
         CalqueEchange = TabCalques(IndexCalqueSelectionne)
         TabCalques(IndexCalqueSelectionne) = TabCalques(IndexCalqueDestination)
         TabCalques(IndexCalqueDestination) = CalqueEchange
-        COuleur1 = TabCalquesCouleur(IndexCalqueSelectionne)
+        CouleurEchange = TabCalquesCouleur(IndexCalqueSelectionne)
         TabCalquesCouleur(IndexCalqueSelectionne) = TabCalquesCouleur(IndexCalqueDestination)
-        TabCalquesCouleur(IndexCalqueDestination) = CType(COuleur1, Color)
+        TabCalquesCouleur(IndexCalqueDestination) = CType(CouleurEchange, Color)
 
         YaDeplacementCalqueEnCours = 0
 
@@ -1417,7 +1417,7 @@ CreerCalqueCentroidesFin:
         Dim CouleurLibre(31) As Boolean
         Dim Couleurs(31) As Color
         Dim CouleurTabCalque As String
-        Dim Couleurdsk As String
+        Dim CouleurPalette As String
 
         For i = 1 To 31
             Couleurs(i) = Color.FromName(CouleursCalques(i))
@@ -1430,10 +1430,10 @@ CreerCalqueCentroidesFin:
         For j = 0 To UBound(TabCalquesCouleur) - 1
             CouleurTabCalque = TabCalquesCouleur(j).Name
             For i = 1 To 31
-                Couleurdsk = CouleursCalques(i)
+                CouleurPalette = CouleursCalques(i)
                 ' No Exit For: a name that appears twice in the palette marks both of its slots as
                 ' taken.
-                If Couleurdsk = CouleurTabCalque Then
+                If CouleurPalette = CouleurTabCalque Then
                     CouleurLibre(i) = True
                 End If
             Next i
