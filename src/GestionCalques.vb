@@ -530,7 +530,6 @@ CreerCalqueCentroidesFin:
     ''' </summary>
     Private Sub AjouterCentroides(ByRef nCentroides As Long, ByVal CalquePolygones As Calque, ByRef CalqueEnCours As Calque, ByVal PolygoneEnCours As Long)
         ' ajouter un centroide au calque de centroides
-        Dim Vrep
 
         nCentroides = nCentroides + 1
 
@@ -538,8 +537,7 @@ CreerCalqueCentroidesFin:
         ReDim Preserve CalqueEnCours.FondPolygone(nCentroides).Coord(1)
         With CalqueEnCours.FondPolygone(nCentroides)
             .nPointsPoly = 1
-            Vrep = CalculerCentroide(CalquePolygones, PolygoneEnCours)
-            .Coord(1) = Vrep
+            .Coord(1) = CalculerCentroide(CalquePolygones, PolygoneEnCours)
             ' PointHorsPolygone is read right after CalculerCentroide, so it reflects that call.
             .CentreHorsPolygone = PointHorsPolygone
         End With
