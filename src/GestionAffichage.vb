@@ -122,16 +122,14 @@ Partial Module GestionAffichage
         strMess1 = RechercheResource("T0235")
         strMess2 = RechercheResource("T0236")
         strMess3 = RechercheResource("T0237")
-        ' The translated text must use the dialog's "description|*.ext" pairs, or setting Filter
-        ' throws.
-        Dim strFilter As String = FiltresTypeImages
         ' Joined without a separator, so AppPath must end with one. The same holds for
         ' PathFichierAI below.
         Dim strInitialDir As String = Divers.AppPath() & "DataTest"
-        Dim strFilename As String = ""
         fd.InitialDirectory = strInitialDir
-        fd.FileName = strFilename
-        fd.Filter = strFilter
+        fd.FileName = ""
+        ' The translated text must use the dialog's "description|*.ext" pairs, or setting Filter
+        ' throws.
+        fd.Filter = FiltresTypeImages
         fd.Title = strTitleFenetre
         ' NomFichierBitmap changes only on OK.
         If fd.ShowDialog = DialogResult.OK Then
@@ -180,10 +178,10 @@ Partial Module GestionAffichage
     End Sub
     '**************************************************************************
     '**************************************************************************
-    Public Sub DessinerPolygone(ByVal PolygoneADessiner As Long, ByVal NumCalquDuPolygone As Long)
+    Public Sub DessinerPolygone(ByVal PolygoneADessiner As Long, ByVal NumCalqueDuPolygone As Long)
         Dim Affichage As Object = Fform1.PictureBox1.CreateGraphics()
-        ''Dessin des polygones sur le Calque Numéro-->"NumCalquDuPolygone"
-        CalqueEnCours = TabCalques(NumCalquDuPolygone)
+        ''Dessin des polygones sur le Calque Numéro-->"NumCalqueDuPolygone"
+        CalqueEnCours = TabCalques(NumCalqueDuPolygone)
         ''Dessine le polygone
         Dim xPoints As Long
         xPoints = CalqueEnCours.FondPolygone(PolygoneADessiner).nPointsPoly
@@ -197,7 +195,7 @@ Partial Module GestionAffichage
             PointsPolygones(n - 1).X = (CalqueEnCours.FondPolygone(PolygoneADessiner).Coord(n).X * FacteurGrossissement) - 1
             PointsPolygones(n - 1).Y = (CalqueEnCours.FondPolygone(PolygoneADessiner).Coord(n).Y * FacteurGrossissement) - 1
         Next
-        ' Fill or open line follows the type of the selected layer, not of NumCalquDuPolygone.
+        ' Fill or open line follows the type of the selected layer, not of NumCalqueDuPolygone.
         If FN_TypeCalqueSelectionne(FN_NumCalqueSelectionne) = ".S" Then
             ''Ajuster le Poly au Points parfait + Diff0
             PointsPolygones(xPoints) = PointsPolygones(0)
@@ -699,7 +697,7 @@ Partial Module GestionAffichage
         If RessourceCherchee = "" Then
             ' Cancel (2) ends the whole process. OK returns "" and the caller carries on with
             ' empty text.
-            If MsgBox("Erreur sur la ressource " & NomResource, vbOKCancel, "Lanlero") = 2 Then
+            If MsgBox("Erreur sur la ressource " & NomResource, vbOKCancel, "Lanlero") = MsgBoxResult.Cancel Then
                 End
             End If
         End If
