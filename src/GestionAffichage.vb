@@ -240,15 +240,11 @@ Partial Module GestionAffichage
         ''Init
         Dim ColorMatrice As ColorMatrix
         Dim Attributes As ImageAttributes
-        Dim Poid As Object = Nothing
-        Dim MoinsClair As Object = Nothing
 
         ColorMatrice = New ColorMatrix
         DefinirColorMatrixTransparente(ColorMatrice)
         Attributes = New ImageAttributes()
-        ' Poid and MoinsClair are Nothing, which converts to 0: ColorMatrixFlag.Default and
-        ' ColorAdjustType.Default.
-        Attributes.SetColorMatrix(ColorMatrice, Poid, MoinsClair)
+        Attributes.SetColorMatrix(ColorMatrice, ColorMatrixFlag.Default, ColorAdjustType.Default)
         ''Traduire les Messages erreurs 
         strTitleMess = RechercheResource("T0238")
         strMess1 = RechercheResource("T0239")
