@@ -1148,8 +1148,8 @@ CreerCalqueCentroidesFin:
         Dim CITEM As Object
         Dim IndexCalque As Long
         Dim IndexAddition As Long
-        Dim PolygoneAFusionner As Calque = New Calque
-        Dim PolygoneFusionne As Calque = New Calque
+        Dim CalqueAFusionner As Calque = New Calque
+        Dim CalqueFusionne As Calque = New Calque
 
         NomCalque = Fform1.TextBox9.Text
         NomCalque = VerifNomCalque(NomCalque)
@@ -1199,10 +1199,10 @@ CreerCalqueCentroidesFin:
         NombreCalquesSelectionnes = Fform1.ListBox5.SelectedItems.Count
         IndexAddition = 0
 
-        PolygoneFusionne = TabCalques(nCalques - 1)
-        PolygoneAFusionner.nPolygones = 0
+        CalqueFusionne = TabCalques(nCalques - 1)
+        CalqueAFusionner.nPolygones = 0
 
-        With PolygoneFusionne
+        With CalqueFusionne
 
             For Each CITEM In Fform1.ListBox5.SelectedItems
                 NomCalque = CStr(CITEM)
@@ -1213,31 +1213,31 @@ CreerCalqueCentroidesFin:
                     End If
                 Next j
 
-                PolygoneAFusionner = TabCalques(IndexCalque)
+                CalqueAFusionner = TabCalques(IndexCalque)
 
                 ' recopier le contenu du polygone originel vers le nouveau
-                Dim BasePointPolygoneFusionne As Long
-                Dim SommetsPolygoneFusionne As Long
-                Dim SommetsPolygoneAFusionner As Long
+                Dim DecalagePolygones As Long
+                Dim NombrePolygonesFusionnes As Long
+                Dim NombrePolygonesAFusionner As Long
 
                 ' Each layer is appended after the polygons already merged: layers of 3 and 5
                 ' polygons fill slots 1-3 and then 4-8.
-                BasePointPolygoneFusionne = PolygoneFusionne.nPolygones
+                DecalagePolygones = CalqueFusionne.nPolygones
 
-                SommetsPolygoneFusionne = PolygoneFusionne.nPolygones
-                SommetsPolygoneAFusionner = PolygoneAFusionner.nPolygones
-                PolygoneFusionne.nPolygones = SommetsPolygoneFusionne + SommetsPolygoneAFusionner
+                NombrePolygonesFusionnes = CalqueFusionne.nPolygones
+                NombrePolygonesAFusionner = CalqueAFusionner.nPolygones
+                CalqueFusionne.nPolygones = NombrePolygonesFusionnes + NombrePolygonesAFusionner
 
-                ReDim Preserve PolygoneFusionne.FondPolygone(SommetsPolygoneFusionne + SommetsPolygoneAFusionner)
-                For SPA As Long = 1 To SommetsPolygoneAFusionner
-                    PolygoneFusionne.FondPolygone(SPA + BasePointPolygoneFusionne).Iden = PolygoneAFusionner.FondPolygone(SPA).Iden
-                    PolygoneFusionne.FondPolygone(SPA + BasePointPolygoneFusionne).Inactif = PolygoneAFusionner.FondPolygone(SPA).Inactif
-                    PolygoneFusionne.FondPolygone(SPA + BasePointPolygoneFusionne).nPointsPoly = PolygoneAFusionner.FondPolygone(SPA).nPointsPoly
-                    Dim NombreDePointsSurPolygoneFusionne As Long = UBound(PolygoneAFusionner.FondPolygone(SPA).Coord)
-                    ReDim PolygoneFusionne.FondPolygone(SPA + BasePointPolygoneFusionne).Coord(NombreDePointsSurPolygoneFusionne)
+                ReDim Preserve CalqueFusionne.FondPolygone(NombrePolygonesFusionnes + NombrePolygonesAFusionner)
+                For SPA As Long = 1 To NombrePolygonesAFusionner
+                    CalqueFusionne.FondPolygone(SPA + DecalagePolygones).Iden = CalqueAFusionner.FondPolygone(SPA).Iden
+                    CalqueFusionne.FondPolygone(SPA + DecalagePolygones).Inactif = CalqueAFusionner.FondPolygone(SPA).Inactif
+                    CalqueFusionne.FondPolygone(SPA + DecalagePolygones).nPointsPoly = CalqueAFusionner.FondPolygone(SPA).nPointsPoly
+                    Dim NombreDePointsSurPolygoneFusionne As Long = UBound(CalqueAFusionner.FondPolygone(SPA).Coord)
+                    ReDim CalqueFusionne.FondPolygone(SPA + DecalagePolygones).Coord(NombreDePointsSurPolygoneFusionne)
                     For NDP As Long = 1 To NombreDePointsSurPolygoneFusionne
-                        PolygoneFusionne.FondPolygone(SPA + BasePointPolygoneFusionne).Coord(NDP).X = PolygoneAFusionner.FondPolygone(SPA).Coord(NDP).X
-                        PolygoneFusionne.FondPolygone(SPA + BasePointPolygoneFusionne).Coord(NDP).Y = PolygoneAFusionner.FondPolygone(SPA).Coord(NDP).Y
+                        CalqueFusionne.FondPolygone(SPA + DecalagePolygones).Coord(NDP).X = CalqueAFusionner.FondPolygone(SPA).Coord(NDP).X
+                        CalqueFusionne.FondPolygone(SPA + DecalagePolygones).Coord(NDP).Y = CalqueAFusionner.FondPolygone(SPA).Coord(NDP).Y
                     Next NDP
                 Next SPA
 
@@ -1245,7 +1245,7 @@ CreerCalqueCentroidesFin:
         End With
 
         ' The merged layer is written back into the last slot of TabCalques.
-        TabCalques(nCalques - 1) = PolygoneFusionne
+        TabCalques(nCalques - 1) = CalqueFusionne
 
         Rs1 = RechercheResource("T0150")
         Rs2 = RechercheResource("T0151")
