@@ -84,7 +84,7 @@ Module GestionCalques
         Dim TexteApresNom As String
         Dim j As Long
         Dim CItem As Object
-        Dim JS As Long
+        Dim IndexCoche As Long
 
         IndexCalque = FN_NumCalqueSelectionne()
 
@@ -174,8 +174,8 @@ Module GestionCalques
             CItem = -1
             ' Leaves the last checked index in IndexCalque. When no item is checked, CItem stays
             ' -1 and nothing is selected.
-            For Each JS In Fform1.CheckedListBox2.CheckedIndices
-                CItem = JS
+            For Each IndexCoche In Fform1.CheckedListBox2.CheckedIndices
+                CItem = IndexCoche
                 IndexCalque = CType(CItem, Long)
             Next
             If CItem >= 0 Then
