@@ -79,12 +79,12 @@ Module GestionCalques
         Dim IndexAssocie As Long
         Dim Calq As Calque
         Dim Rep As String
-        Dim Y As String
-        Dim y1 As String
-        Dim y2 As String
+        Dim Message As String
+        Dim TexteAvantNom As String
+        Dim TexteApresNom As String
         Dim j As Long
         Dim CItem As Object
-        Dim JS As Long
+        Dim IndexCoche As Long
 
         IndexCalque = FN_NumCalqueSelectionne()
 
@@ -106,11 +106,11 @@ Module GestionCalques
         ' manual mode.
         If InStr(1, NomCalque, " Gen[") = 0 And InStr(1, NomCalque, RechercheResource("T0104")) = 0 Then
             If Mode = "Manuel" Then
-                y1 = RechercheResource("T0140")
-                y2 = RechercheResource("T0141")
-                Y = RechercheResource("T0142")
-                Y = y1 & NomCalque & y2 & vbCrLf & Y
-                Rep = MsgBox(Y, vbOKCancel + vbQuestion, "Lanlero")
+                TexteAvantNom = RechercheResource("T0140")
+                TexteApresNom = RechercheResource("T0141")
+                Message = RechercheResource("T0142")
+                Message = TexteAvantNom & NomCalque & TexteApresNom & vbCrLf & Message
+                Rep = MsgBox(Message, vbOKCancel + vbQuestion, "Lanlero")
                 Fform1.PictureBox1.Refresh()
                 ' MsgBox returns a MsgBoxResult. Converted to String, Cancel becomes "2", so this
                 ' line exits on Cancel. ReInitialiserVarBoutons has already run by then.
@@ -174,8 +174,8 @@ Module GestionCalques
             CItem = -1
             ' Leaves the last checked index in IndexCalque. When no item is checked, CItem stays
             ' -1 and nothing is selected.
-            For Each JS In Fform1.CheckedListBox2.CheckedIndices
-                CItem = JS
+            For Each IndexCoche In Fform1.CheckedListBox2.CheckedIndices
+                CItem = IndexCoche
                 IndexCalque = CType(CItem, Long)
             Next
             If CItem >= 0 Then
@@ -305,9 +305,9 @@ SupprimerCalqueSortie:
     Public Sub AjouterCalqueCentroide()
         Dim IndexCalque As Long
         Dim NomCalque As String
-        Dim IndexPointVirgule As Long
+        Dim IndexSuffixe As Long
         Dim NomCalqueGenere As String
-        Dim CalqueCentroides As Calque
+        Dim CalquePolygones As Calque
 
         Dim NombrePolygonesCalquePolygone As Long
         Dim Compteur As Long
@@ -319,11 +319,11 @@ SupprimerCalqueSortie:
         NomCalque = TabCalques(IndexCalque).NomCalque
         ' Only a name containing ".S" is accepted. The radical is the text before its first
         ' occurrence.
-        IndexPointVirgule = InStr(1, NomCalque, ".S")
-        If IndexPointVirgule = 0 Then GoTo CreerCalqueCentroidesFin
+        IndexSuffixe = InStr(1, NomCalque, ".S")
+        If IndexSuffixe = 0 Then GoTo CreerCalqueCentroidesFin
 
-        IndexPointVirgule = InStr(1, NomCalque, ".S")
-        NomCalqueGenere = Mid(NomCalque, 1, IndexPointVirgule - 1) & ".P"
+        IndexSuffixe = InStr(1, NomCalque, ".S")
+        NomCalqueGenere = Mid(NomCalque, 1, IndexSuffixe - 1) & ".P"
 
         ' Beeps and stops if the ".P" layer for this radical already exists.
         For i = 1 To TabCalques.Length
@@ -340,7 +340,7 @@ SupprimerCalqueSortie:
         If NomCalqueGenere = "" Then Beep() : GoTo CreerCalqueCentroidesFin
 
         ' création du calque de centroïdes.   lire et garder l'adresse du calque de lignes
-        CalqueCentroides = TabCalques(FN_NumCalqueSelectionne())
+        CalquePolygones = TabCalques(FN_NumCalqueSelectionne())
 
         ' rajout du calque de polygones généré et vierge
         nCalques = Fform1.ListBox1.Items.Count + 1
@@ -371,8 +371,8 @@ SupprimerCalqueSortie:
         ' définir CalquePolygone comme le calque en cours
         CalqueEnCours = TabCalques(FN_NumCalqueSelectionne())
 
-        NombrePolygonesCalquePolygone = CalqueCentroides.nPolygones
-        Compteur = FN_CentroidesParCle(CalqueCentroides, CalqueEnCours)
+        NombrePolygonesCalquePolygone = CalquePolygones.nPolygones
+        Compteur = FN_CentroidesParCle(CalquePolygones, CalqueEnCours)
 
         ' Compteur equals the number of distinct keys. Example: 10 source polygons under 7 keys
         ' give Compteur 7, and the first message then starts with 3.
@@ -402,12 +402,12 @@ CreerCalqueCentroidesFin:
 
     ''' <summary>
     ''' Button22's rule: into CalqueEnCours, from its slot 1, one centroid per identifier key of
-    ''' CalqueCentroides (the surface layer), that of the key's largest polygon. Returns their number.
+    ''' CalquePolygones (the surface layer), that of the key's largest polygon. Returns their number.
     ''' </summary>
-    Private Function FN_CentroidesParCle(ByVal CalqueCentroides As Calque, ByRef CalqueEnCours As Calque) As Long
+    Private Function FN_CentroidesParCle(ByVal CalquePolygones As Calque, ByRef CalqueEnCours As Calque) As Long
         Dim NombrePolygonesCalquePolygone As Long
         Dim Compteur As Long
-        Dim IndexPointVirgule As Long
+        Dim IndexTiret As Long
         Dim IdenCourant As String
         Dim IdenCentroide As String
         Dim TailleCourante As Double
@@ -421,7 +421,7 @@ CreerCalqueCentroidesFin:
 
         ' déterminer le nombre de polygone par identifiant
         ' ajouter au calque de polygones le polygone de + grande taille par identifiant
-        NombrePolygonesCalquePolygone = CalqueCentroides.nPolygones
+        NombrePolygonesCalquePolygone = CalquePolygones.nPolygones
         ' The lists are 1-based and sized for the worst case of one key per polygon, then trimmed
         ' to the number of keys found.
         ReDim ListeIdens(NombrePolygonesCalquePolygone)
@@ -429,13 +429,13 @@ CreerCalqueCentroidesFin:
         ReDim ListeTailles(NombrePolygonesCalquePolygone)
         NombreIdensUniques = 0
         For i = 1 To NombrePolygonesCalquePolygone
-            TailleCourante = FN_PolygonArea(CalqueCentroides.FondPolygone(i))
-            IdenCourant = CalqueCentroides.FondPolygone(i).Iden
+            TailleCourante = FN_PolygonArea(CalquePolygones.FondPolygone(i))
+            IdenCourant = CalquePolygones.FondPolygone(i).Iden
             ' The identifier key is the text before the first "-", unless the dash comes first:
             ' "12-3" and "12-7" share the key "12", while "-5" stays "-5".
-            IndexPointVirgule = InStr(1, IdenCourant, "-")
-            If IndexPointVirgule > 1 Then
-                IdenCentroide = Mid(IdenCourant, 1, IndexPointVirgule - 1)
+            IndexTiret = InStr(1, IdenCourant, "-")
+            If IndexTiret > 1 Then
+                IdenCentroide = Mid(IdenCourant, 1, IndexTiret - 1)
             Else
                 IdenCentroide = IdenCourant
             End If
@@ -468,10 +468,10 @@ CreerCalqueCentroidesFin:
 
         Compteur = 0
         For i = 1 To NombrePolygonesCalquePolygone
-            IdenCourant = CalqueCentroides.FondPolygone(i).Iden
-            IndexPointVirgule = InStr(1, IdenCourant, "-")
-            If IndexPointVirgule > 1 Then
-                IdenCentroide = Mid(IdenCourant, 1, IndexPointVirgule - 1)
+            IdenCourant = CalquePolygones.FondPolygone(i).Iden
+            IndexTiret = InStr(1, IdenCourant, "-")
+            If IndexTiret > 1 Then
+                IdenCentroide = Mid(IdenCourant, 1, IndexTiret - 1)
             Else
                 IdenCentroide = IdenCourant
             End If
@@ -484,8 +484,8 @@ CreerCalqueCentroidesFin:
             ' Polygons are visited in source order, so centroids come out in the order in which
             ' each winning polygon appears, not in key order.
             If i = IndexPolygonePlusGrand Then
-                AjouterCentroides(Compteur, CalqueCentroides, CalqueEnCours, i)
-                If CalqueCentroides.FondPolygone(i).Inactif = True Then
+                AjouterCentroides(Compteur, CalquePolygones, CalqueEnCours, i)
+                If CalquePolygones.FondPolygone(i).Inactif = True Then
                     CalqueEnCours.FondPolygone(Compteur).Inactif = True
                 End If
             End If
@@ -530,7 +530,6 @@ CreerCalqueCentroidesFin:
     ''' </summary>
     Private Sub AjouterCentroides(ByRef nCentroides As Long, ByVal CalquePolygones As Calque, ByRef CalqueEnCours As Calque, ByVal PolygoneEnCours As Long)
         ' ajouter un centroide au calque de centroides
-        Dim Vrep
 
         nCentroides = nCentroides + 1
 
@@ -538,8 +537,7 @@ CreerCalqueCentroidesFin:
         ReDim Preserve CalqueEnCours.FondPolygone(nCentroides).Coord(1)
         With CalqueEnCours.FondPolygone(nCentroides)
             .nPointsPoly = 1
-            Vrep = CalculerCentroide(CalquePolygones, PolygoneEnCours)
-            .Coord(1) = Vrep
+            .Coord(1) = CalculerCentroide(CalquePolygones, PolygoneEnCours)
             ' PointHorsPolygone is read right after CalculerCentroide, so it reflects that call.
             .CentreHorsPolygone = PointHorsPolygone
         End With
@@ -628,7 +626,6 @@ CreerCalqueCentroidesFin:
         Dim K As Long
         Dim Nom As String
         Dim i As Long
-        Dim Result As Long
 
         s1 = ""
         s2 = ""
@@ -814,7 +811,7 @@ CreerCalqueCentroidesFin:
         Dim SuffixeCalqueSelectionne As String
         Dim NomAssocie As String
         Dim IAssocie As Long
-        Dim a As String
+        Dim NomAssocieNouveau As String
         Dim Calq As Calque = New Calque
 
         Result = Fform1.TextBox5.Text
@@ -857,11 +854,11 @@ CreerCalqueCentroidesFin:
                 RadicalSuffixeCalque(NomAssocie, sNewRad, sNewSuff)
                 ' The associated layer keeps its own suffix and takes the new radical. The two
                 ' layers then name each other in NomCalqueAssocie.
-                a = Result & sNewSuff
+                NomAssocieNouveau = Result & sNewSuff
                 IAssocie = FN_NumCalqueAssocie(NomAssocie)
-                Fform1.ListBox1.Items(IAssocie) = a
+                Fform1.ListBox1.Items(IAssocie) = NomAssocieNouveau
                 Calq = TabCalques(IAssocie)
-                Calq.NomCalque = a
+                Calq.NomCalque = NomAssocieNouveau
                 Calq.NomCalqueAssocie = NouveauNom
                 TabCalques(IAssocie) = Calq
             Catch ex As Exception
@@ -873,7 +870,7 @@ CreerCalqueCentroidesFin:
             Fform1.ListBox1.Items(IndexCalque) = NouveauNom
             Calq = TabCalques(IndexCalque)
             Calq.NomCalque = NouveauNom
-            Calq.NomCalqueAssocie = a
+            Calq.NomCalqueAssocie = NomAssocieNouveau
             TabCalques(IndexCalque) = Calq
             EnregistrerDigitalisation()
         Catch ex As Exception
@@ -893,8 +890,7 @@ CreerCalqueCentroidesFin:
         Dim CalqueEchange As Calque
         Dim Checked1 As Object
         Dim Checked2 As Object
-        Dim COuleur1 As Object
-        Dim Couleur2 As Object
+        Dim CouleurEchange As Object
 
         IndexCalqueSelectionne = Fform1.ListBox1.SelectedIndex
 
@@ -959,9 +955,9 @@ CreerCalqueCentroidesFin:
         CalqueEchange = TabCalques(IndexCalqueSelectionne)
         TabCalques(IndexCalqueSelectionne) = TabCalques(IndexCalqueDestination)
         TabCalques(IndexCalqueDestination) = CalqueEchange
-        COuleur1 = TabCalquesCouleur(IndexCalqueSelectionne)
+        CouleurEchange = TabCalquesCouleur(IndexCalqueSelectionne)
         TabCalquesCouleur(IndexCalqueSelectionne) = TabCalquesCouleur(IndexCalqueDestination)
-        TabCalquesCouleur(IndexCalqueDestination) = CType(COuleur1, Color)
+        TabCalquesCouleur(IndexCalqueDestination) = CType(CouleurEchange, Color)
 
         YaDeplacementCalqueEnCours = 0
 
@@ -1040,14 +1036,14 @@ CreerCalqueCentroidesFin:
         Dim s As String
         Dim Len1 As Long
         Dim Asc1 As Long
-        Dim IndexPointVirgule As Long
+        Dim IndexBarreInverse As Long
 
         ' A first backslash followed by three digits is removed with them: "Roads\012.S" gives
         ' "Roads.S".
-        IndexPointVirgule = InStr(1, NomCalque, "\")
-        If IndexPointVirgule > 0 Then
-            If Mid(NomCalque, IndexPointVirgule + 1, 3) Like "###" Then
-                NomCalque = Mid(NomCalque, 1, IndexPointVirgule - 1) & Mid(NomCalque, IndexPointVirgule + 4)
+        IndexBarreInverse = InStr(1, NomCalque, "\")
+        If IndexBarreInverse > 0 Then
+            If Mid(NomCalque, IndexBarreInverse + 1, 3) Like "###" Then
+                NomCalque = Mid(NomCalque, 1, IndexBarreInverse - 1) & Mid(NomCalque, IndexBarreInverse + 4)
             End If
         End If
 
@@ -1078,8 +1074,7 @@ CreerCalqueCentroidesFin:
     Private Sub CompterCalquesParType()
 
         Dim IndexCalque As Long
-        Dim Iend As Long
-        Dim Calc As String
+        Dim TypeCalque As String
 
         nCalquesP = 0
         nCalquesL = 0
@@ -1090,9 +1085,9 @@ CreerCalqueCentroidesFin:
             ' Leaves CalqueEnCours on the last layer. GererBoutonsCalques resets it afterwards
             ' only when a layer is selected.
             CalqueEnCours = TabCalques(IndexCalque)
-            Calc = CStr(FN_TypeCalqueSelectionne(IndexCalque))
+            TypeCalque = FN_TypeCalqueSelectionne(IndexCalque)
             ' Suffixes other than ".P", ".L" and ".S" are not counted.
-            Select Case Calc
+            Select Case TypeCalque
                 Case ".P"
                     nCalquesP = nCalquesP + 1
                 Case ".L"
@@ -1109,7 +1104,7 @@ CreerCalqueCentroidesFin:
     ''' type is "", so only layers whose name has no dot match.
     ''' </summary>
     Public Sub ListerCalquesAFusionner()
-        Dim ITI As Long
+        Dim NombreCalques As Long
         Dim IndexCalque As Long
         Dim NomCalque As String
         Dim TypeDeCalque As String
@@ -1125,8 +1120,8 @@ CreerCalqueCentroidesFin:
             TypeDeCalque = ".P"
         End If
 
-        ITI = FN_NbCalquesTotal()
-        For i = 1 To ITI
+        NombreCalques = FN_NbCalquesTotal()
+        For i = 1 To NombreCalques
             IndexCalque = i - 1
             CalqueEnCours = TabCalques(IndexCalque)
             If FN_TypeCalqueSelectionne(IndexCalque) = TypeDeCalque Then
@@ -1142,7 +1137,6 @@ CreerCalqueCentroidesFin:
     ''' appends to it copies of every polygon of the layers selected in ListBox5.
     ''' </summary>
     Public Sub FusionnerCalques()
-        Dim i As Long
         Dim RadicalCalque As String
         Dim SuffixeCalque As String
         Dim NomCalque As String
@@ -1150,12 +1144,12 @@ CreerCalqueCentroidesFin:
         Dim Rs1 As String
         Dim Rs2 As String
         Dim Rs3 As String
-        Dim ITITI As Long
+        Dim NombreCalquesSelectionnes As Long
         Dim CITEM As Object
         Dim IndexCalque As Long
         Dim IndexAddition As Long
-        Dim PolygoneAFusionner As Calque = New Calque
-        Dim PolygoneFusionne As Calque = New Calque
+        Dim CalqueAFusionner As Calque = New Calque
+        Dim CalqueFusionne As Calque = New Calque
 
         NomCalque = Fform1.TextBox9.Text
         NomCalque = VerifNomCalque(NomCalque)
@@ -1202,13 +1196,13 @@ CreerCalqueCentroidesFin:
         Fform1.ListBox1.SetSelected(nCalques - 1, True)
         Fform1.CheckedListBox2.SetItemChecked(nCalques - 1, True)
 
-        ITITI = Fform1.ListBox5.SelectedItems.Count
+        NombreCalquesSelectionnes = Fform1.ListBox5.SelectedItems.Count
         IndexAddition = 0
 
-        PolygoneFusionne = TabCalques(nCalques - 1)
-        PolygoneAFusionner.nPolygones = 0
+        CalqueFusionne = TabCalques(nCalques - 1)
+        CalqueAFusionner.nPolygones = 0
 
-        With PolygoneFusionne
+        With CalqueFusionne
 
             For Each CITEM In Fform1.ListBox5.SelectedItems
                 NomCalque = CStr(CITEM)
@@ -1219,31 +1213,31 @@ CreerCalqueCentroidesFin:
                     End If
                 Next j
 
-                PolygoneAFusionner = TabCalques(IndexCalque)
+                CalqueAFusionner = TabCalques(IndexCalque)
 
                 ' recopier le contenu du polygone originel vers le nouveau
-                Dim BasePointPolygoneFusionne As Long
-                Dim SommetsPolygoneFusionne As Long
-                Dim SommetsPolygoneAFusionner As Long
+                Dim DecalagePolygones As Long
+                Dim NombrePolygonesFusionnes As Long
+                Dim NombrePolygonesAFusionner As Long
 
                 ' Each layer is appended after the polygons already merged: layers of 3 and 5
                 ' polygons fill slots 1-3 and then 4-8.
-                BasePointPolygoneFusionne = PolygoneFusionne.nPolygones
+                DecalagePolygones = CalqueFusionne.nPolygones
 
-                SommetsPolygoneFusionne = PolygoneFusionne.nPolygones
-                SommetsPolygoneAFusionner = PolygoneAFusionner.nPolygones
-                PolygoneFusionne.nPolygones = SommetsPolygoneFusionne + SommetsPolygoneAFusionner
+                NombrePolygonesFusionnes = CalqueFusionne.nPolygones
+                NombrePolygonesAFusionner = CalqueAFusionner.nPolygones
+                CalqueFusionne.nPolygones = NombrePolygonesFusionnes + NombrePolygonesAFusionner
 
-                ReDim Preserve PolygoneFusionne.FondPolygone(SommetsPolygoneFusionne + SommetsPolygoneAFusionner)
-                For SPA As Long = 1 To SommetsPolygoneAFusionner
-                    PolygoneFusionne.FondPolygone(SPA + BasePointPolygoneFusionne).Iden = PolygoneAFusionner.FondPolygone(SPA).Iden
-                    PolygoneFusionne.FondPolygone(SPA + BasePointPolygoneFusionne).Inactif = PolygoneAFusionner.FondPolygone(SPA).Inactif
-                    PolygoneFusionne.FondPolygone(SPA + BasePointPolygoneFusionne).nPointsPoly = PolygoneAFusionner.FondPolygone(SPA).nPointsPoly
-                    Dim NombreDePointsSurPolygoneFusionne As Long = UBound(PolygoneAFusionner.FondPolygone(SPA).Coord)
-                    ReDim PolygoneFusionne.FondPolygone(SPA + BasePointPolygoneFusionne).Coord(NombreDePointsSurPolygoneFusionne)
+                ReDim Preserve CalqueFusionne.FondPolygone(NombrePolygonesFusionnes + NombrePolygonesAFusionner)
+                For SPA As Long = 1 To NombrePolygonesAFusionner
+                    CalqueFusionne.FondPolygone(SPA + DecalagePolygones).Iden = CalqueAFusionner.FondPolygone(SPA).Iden
+                    CalqueFusionne.FondPolygone(SPA + DecalagePolygones).Inactif = CalqueAFusionner.FondPolygone(SPA).Inactif
+                    CalqueFusionne.FondPolygone(SPA + DecalagePolygones).nPointsPoly = CalqueAFusionner.FondPolygone(SPA).nPointsPoly
+                    Dim NombreDePointsSurPolygoneFusionne As Long = UBound(CalqueAFusionner.FondPolygone(SPA).Coord)
+                    ReDim CalqueFusionne.FondPolygone(SPA + DecalagePolygones).Coord(NombreDePointsSurPolygoneFusionne)
                     For NDP As Long = 1 To NombreDePointsSurPolygoneFusionne
-                        PolygoneFusionne.FondPolygone(SPA + BasePointPolygoneFusionne).Coord(NDP).X = PolygoneAFusionner.FondPolygone(SPA).Coord(NDP).X
-                        PolygoneFusionne.FondPolygone(SPA + BasePointPolygoneFusionne).Coord(NDP).Y = PolygoneAFusionner.FondPolygone(SPA).Coord(NDP).Y
+                        CalqueFusionne.FondPolygone(SPA + DecalagePolygones).Coord(NDP).X = CalqueAFusionner.FondPolygone(SPA).Coord(NDP).X
+                        CalqueFusionne.FondPolygone(SPA + DecalagePolygones).Coord(NDP).Y = CalqueAFusionner.FondPolygone(SPA).Coord(NDP).Y
                     Next NDP
                 Next SPA
 
@@ -1251,38 +1245,38 @@ CreerCalqueCentroidesFin:
         End With
 
         ' The merged layer is written back into the last slot of TabCalques.
-        TabCalques(nCalques - 1) = PolygoneFusionne
+        TabCalques(nCalques - 1) = CalqueFusionne
 
         Rs1 = RechercheResource("T0150")
         Rs2 = RechercheResource("T0151")
         Rs3 = RechercheResource("T0152")
 
-        Dim Preblablabla1 As String
-        Dim Preblablabla2 As String
-        Dim Preblablabla3 As String
+        Dim TexteCalquesOrigine As String
+        Dim TexteSuppression As String
+        Dim TexteFusionSurfaces As String
 
-        Preblablabla1 = RechercheResource("T0153")
-        Preblablabla2 = RechercheResource("T0154")
-        Preblablabla3 = RechercheResource("T0155")
-        Dim Reponse As String = RechercheResource("T0156")
+        TexteCalquesOrigine = RechercheResource("T0153")
+        TexteSuppression = RechercheResource("T0154")
+        TexteFusionSurfaces = RechercheResource("T0155")
+        Dim TexteCopieSurfaces As String = RechercheResource("T0156")
 
 
         ' Only ".P" and ".S" merges show a message; ".L" merges end silently.
         If Fform1.RadioButton26.Checked = True Then
 
             Rs1 += vbCrLf : Rs2 += vbCrLf : Rs3 += vbCrLf & vbCrLf
-            Preblablabla1 += vbCrLf
-            Preblablabla2 += ""
-            MsgBox(Rs1 & Rs2 & Rs3 & Preblablabla1 & Preblablabla2, MsgBoxStyle.Information, "Lanlero")
+            TexteCalquesOrigine += vbCrLf
+            TexteSuppression += ""
+            MsgBox(Rs1 & Rs2 & Rs3 & TexteCalquesOrigine & TexteSuppression, MsgBoxStyle.Information, "Lanlero")
         End If
 
         If Fform1.RadioButton24.Checked = True Then
-            Rs1 = Preblablabla3 & vbCrLf
-            Rs2 = Reponse & vbCrLf
+            Rs1 = TexteFusionSurfaces & vbCrLf
+            Rs2 = TexteCopieSurfaces & vbCrLf
             Rs3 += vbCrLf & vbCrLf
-            Preblablabla1 += vbCrLf
-            Preblablabla2 += ""
-            MsgBox(Rs1 & Rs2 & Rs3 & Preblablabla1 & Preblablabla2, MsgBoxStyle.Information, "Lanlero")
+            TexteCalquesOrigine += vbCrLf
+            TexteSuppression += ""
+            MsgBox(Rs1 & Rs2 & Rs3 & TexteCalquesOrigine & TexteSuppression, MsgBoxStyle.Information, "Lanlero")
         End If
 
         Fform1.GroupBox4.Show()
@@ -1312,7 +1306,6 @@ CreerCalqueCentroidesFin:
         ' sélectionné dans la listbox1
         Dim IndexCalque As Long
         Dim NombrePointsTotal As Long
-        Dim SommetsCalque As Long
         Dim PolygonesCalque As Long
         Dim s0 As String
         Dim s As String
@@ -1351,9 +1344,9 @@ CreerCalqueCentroidesFin:
         s = s & vbCrLf & RechercheResource("T0375") & " " & s1 & RechercheResource("T0374")
 
         If PolygonesCalque > 0 Then
-            x = CDbl(CDbl(NombrePointsTotal) / CDbl(PolygonesCalque))
+            x = NombrePointsTotal / PolygonesCalque
         Else
-            x = CDbl(0) ' pas de calcul nécessaire
+            x = 0 ' pas de calcul nécessaire
         End If
 
         ' Math.Round defaults to rounding half to even: 10 points over 4 polygons is 2.5 and shows
@@ -1422,7 +1415,7 @@ CreerCalqueCentroidesFin:
         Dim CouleurLibre(31) As Boolean
         Dim Couleurs(31) As Color
         Dim CouleurTabCalque As String
-        Dim Couleurdsk As String
+        Dim CouleurPalette As String
 
         For i = 1 To 31
             Couleurs(i) = Color.FromName(CouleursCalques(i))
@@ -1435,10 +1428,10 @@ CreerCalqueCentroidesFin:
         For j = 0 To UBound(TabCalquesCouleur) - 1
             CouleurTabCalque = TabCalquesCouleur(j).Name
             For i = 1 To 31
-                Couleurdsk = CouleursCalques(i)
+                CouleurPalette = CouleursCalques(i)
                 ' No Exit For: a name that appears twice in the palette marks both of its slots as
                 ' taken.
-                If Couleurdsk = CouleurTabCalque Then
+                If CouleurPalette = CouleurTabCalque Then
                     CouleurLibre(i) = True
                 End If
             Next i
