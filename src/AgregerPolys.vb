@@ -30,8 +30,6 @@ Module AgregerPolys
         Dim nPtsPoly As Long
         Dim v1 As String
         Dim k1 As Long
-        Dim t3, t5, t7, t8, t9 As Boolean
-        Dim True0 As Boolean = True
 
         Titre = RechercheResource("T0036")
 
@@ -71,7 +69,7 @@ Module AgregerPolys
                     If .Inactif Then GoTo 2
                     If nPtsPoly <= 0 Then GoTo 2
                     If (nPtsPoly > 2) Then
-                        If YaRegroupement = True0 Then
+                        If YaRegroupement = True Then
 
                             txt = TabloModalitesRegroupement(nClassesListées)
 
@@ -80,17 +78,14 @@ Module AgregerPolys
                             ' written by this routine have the form class-number, so they reduce
                             ' to the same key.
                             idPoly = InStr(1, v1, "-")
-                            t9 = idPoly > 0
-                            If t9 Then v1 = Mid(v1, 1, idPoly - 1)
+                            If idPoly > 0 Then v1 = Mid(v1, 1, idPoly - 1)
                             ' A polygon is kept in this pass only if some row of the grouping file
                             ' pairs its key with the class currently processed; otherwise it is
                             ' skipped.
                             For k1 = 1 To NumLignesFichierRegroupement
-                                t3 = v1 = TabloStatRegroupements(k1, 1)
-                                If t3 Then
+                                If v1 = TabloStatRegroupements(k1, 1) Then
                                     jLig = TabloStatRegroupements(k1, 2)
-                                    t7 = txt = jLig
-                                    If t7 Then GoTo 441
+                                    If txt = jLig Then GoTo 441
                                 End If
                             Next
                             GoTo 2
@@ -105,7 +100,7 @@ Module AgregerPolys
                             ' decimals so that vertices of adjacent polygons that almost match
                             ' become equal and their shared edges are found. With Nbdec = 2,
                             ' 10.004 and 10.001 both become 10.00.
-                            If Fform1.RadioButton22.Checked = True0 Then
+                            If Fform1.RadioButton22.Checked = True Then
                                 X1 = .Coord(iPts).X
                                 Y1 = .Coord(iPts).Y
                             Else
@@ -178,28 +173,23 @@ Module AgregerPolys
                     ' stays on; an edge shared by two polygons gives 2, so both copies are dropped
                     ' as interior and only outer-boundary edges survive.
                     Bouff = 0
-                    t5 = TabloSeNonExternes(ii).valide = False
-                    If t5 Then GoTo 80
+                    If TabloSeNonExternes(ii).valide = False Then GoTo 80
                     SeCourant = TabloSeNonExternes(ii)
                     For jj = 1 To nSe0
-                        t5 = TabloSeNonExternes(jj).valide = False
-                        If t5 Then GoTo 81
+                        If TabloSeNonExternes(jj).valide = False Then GoTo 81
                         SeTest = TabloSeNonExternes(jj)
-                        t7 = SeCourant.ptDepart = SeTest.ptDepart And SeCourant.ptArrivee = SeTest.ptArrivee
-                        If t7 Then
+                        If SeCourant.ptDepart = SeTest.ptDepart And SeCourant.ptArrivee = SeTest.ptArrivee Then
                             TabloSeNonExternes(jj).valide = False
                             Bouff = Bouff + 1
                         Else
-                            t8 = SeCourant.ptArrivee = SeTest.ptDepart And SeCourant.ptDepart = SeTest.ptArrivee
-                            If t8 Then
+                            If SeCourant.ptArrivee = SeTest.ptDepart And SeCourant.ptDepart = SeTest.ptArrivee Then
                                 TabloSeNonExternes(jj).valide = False
                                 Bouff = Bouff + 1
                             End If
                         End If
 81:
                     Next jj
-                    t9 = Bouff > 1
-                    If t9 Then
+                    If Bouff > 1 Then
                         TabloSeNonExternes(ii).valide = False
                     Else
                         TabloSeNonExternes(ii).valide = True
@@ -346,7 +336,7 @@ Module AgregerPolys
 
 2999:
             ' With grouping, jumps back to process the next class from TabloModalitesRegroupement.
-            If YaRegroupement = True0 Then
+            If YaRegroupement = True Then
                 If nClassesListées < NumModalitesRegroupement Then
                     GoTo 1
                 End If
@@ -376,17 +366,14 @@ Module AgregerPolys
 
     Private Sub AjouterCalqueContoursExterieurs()
         Dim NouvelleCouche As String
-        Dim True0 As Boolean = True
         Dim num As Long
-        Dim t9 As Boolean
 
-        t9 = YaRegroupement = False
-        If t9 Then
+        If YaRegroupement = False Then
             num = FN_NumCalqueSelectionne()
             If num < 0 Then GoTo 99
 
             NouvelleCouche = FN_NomCalqueContoursExterieurs(TabCalques(num).NomCalque)
-        ElseIf (YaRegroupement = True0) Then
+        ElseIf (YaRegroupement = True) Then
             ' The layer name comes from the column chosen last in
             ' AfficherListeVariablesIdentification.
             NouvelleCouche = NomVariableRegroupement & ".S"
@@ -419,8 +406,6 @@ Module AgregerPolys
     Private Function FN_NomCalqueContoursExterieurs(NomCalque As String) As String
         Dim Ext, TexteCalque, Texte As String
 
-        Const True0 As Integer = 1
-
         Ext = ""
         TexteCalque = NomCalque
         ' The loop does not stop at the first match, so the last assignment comes from the
@@ -438,7 +423,6 @@ Module AgregerPolys
 
     Public Sub LireDonneesAgregation()
         Dim TitreFenetre, FiltreFichier, ExtensionTexte As String
-        Const True0 As Integer = 1
 
         If Fform1.RadioButton27.Checked = True Then
             YaNouveauFichierRegroupement = False
@@ -540,13 +524,11 @@ Module AgregerPolys
     ''' </summary>
     Private Sub ModalitesRegroupement()
         Dim txt As String
-        Dim t3 As Boolean
         NumModalitesRegroupement = 0
         For i = 1 To NumLignesFichierRegroupement
             txt = TabloStatRegroupements(i, 2)
             For j = 1 To NumModalitesRegroupement
-                t3 = TabloModalitesRegroupement(j) = txt
-                If t3 Then GoTo 10
+                If TabloModalitesRegroupement(j) = txt Then GoTo 10
             Next
             NumModalitesRegroupement = NumModalitesRegroupement + 1
             ReDim Preserve TabloModalitesRegroupement(NumModalitesRegroupement)
