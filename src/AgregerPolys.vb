@@ -2,7 +2,7 @@ Module AgregerPolys
     Public Sub DefinirRegionAgregation()
         Dim iNumPoly As Long
         Dim ii As Long
-        Dim Bouff As Long
+        Dim nCopiesSegment As Long
         Dim jLig As String
         Dim NumPolyAnte As Long
         Dim NouvelIden As Long
@@ -28,7 +28,7 @@ Module AgregerPolys
         Dim nSeExt As Long
         Dim Titre As String
         Dim nPtsPoly As Long
-        Dim v1 As String
+        Dim CleClasse As String
         Dim k1 As Long
 
         Titre = RechercheResource("T0036")
@@ -73,17 +73,17 @@ Module AgregerPolys
 
                             txt = TabloModalitesRegroupement(nClassesListées)
 
-                            v1 = .Iden
+                            CleClasse = .Iden
                             ' The class key is the identifier up to the first "-". Identifiers
                             ' written by this routine have the form class-number, so they reduce
                             ' to the same key.
-                            idPoly = InStr(1, v1, "-")
-                            If idPoly > 0 Then v1 = Mid(v1, 1, idPoly - 1)
+                            idPoly = InStr(1, CleClasse, "-")
+                            If idPoly > 0 Then CleClasse = Mid(CleClasse, 1, idPoly - 1)
                             ' A polygon is kept in this pass only if some row of the grouping file
                             ' pairs its key with the class currently processed; otherwise it is
                             ' skipped.
                             For k1 = 1 To NumLignesFichierRegroupement
-                                If v1 = TabloStatRegroupements(k1, 1) Then
+                                If CleClasse = TabloStatRegroupements(k1, 1) Then
                                     jLig = TabloStatRegroupements(k1, 2)
                                     If txt = jLig Then GoTo 441
                                 End If
@@ -168,11 +168,11 @@ Module AgregerPolys
 
                 'Initialisation : invalider les séquences non unies
                 For ii = 1 To nSe0
-                    ' Bouff counts every live copy of this segment in either direction, itself
+                    ' nCopiesSegment counts every live copy of this segment in either direction, itself
                     ' included, and each copy is switched off. An edge drawn once gives 1 and
                     ' stays on; an edge shared by two polygons gives 2, so both copies are dropped
                     ' as interior and only outer-boundary edges survive.
-                    Bouff = 0
+                    nCopiesSegment = 0
                     If TabloSeNonExternes(ii).valide = False Then GoTo 80
                     SeCourant = TabloSeNonExternes(ii)
                     For jj = 1 To nSe0
@@ -180,16 +180,16 @@ Module AgregerPolys
                         SeTest = TabloSeNonExternes(jj)
                         If SeCourant.ptDepart = SeTest.ptDepart And SeCourant.ptArrivee = SeTest.ptArrivee Then
                             TabloSeNonExternes(jj).valide = False
-                            Bouff = Bouff + 1
+                            nCopiesSegment = nCopiesSegment + 1
                         Else
                             If SeCourant.ptArrivee = SeTest.ptDepart And SeCourant.ptDepart = SeTest.ptArrivee Then
                                 TabloSeNonExternes(jj).valide = False
-                                Bouff = Bouff + 1
+                                nCopiesSegment = nCopiesSegment + 1
                             End If
                         End If
 81:
                     Next jj
-                    If Bouff > 1 Then
+                    If nCopiesSegment > 1 Then
                         TabloSeNonExternes(ii).valide = False
                     Else
                         TabloSeNonExternes(ii).valide = True
@@ -422,7 +422,7 @@ Module AgregerPolys
     End Function
 
     Public Sub LireDonneesAgregation()
-        Dim TitreFenetre, FiltreFichier, ExtensionTexte As String
+        Dim TitreFenetre, FiltreFichier As String
 
         If Fform1.RadioButton27.Checked = True Then
             YaNouveauFichierRegroupement = False
@@ -542,7 +542,7 @@ Module AgregerPolys
 
         Dim kPos As Long
         Dim PosTabul(0) As Integer
-        Dim Champ, Champs(0) As String
+        Dim Champs(0) As String
         Dim NumChamp As Integer
 
         StatRechercheTabulations(txt, kPos, PosTabul)
@@ -566,7 +566,7 @@ Module AgregerPolys
 
         Dim kPos As Long
         Dim PosTabul(0) As Integer
-        Dim Champ, Champs(0) As String
+        Dim Champs(0) As String
         Dim NumChamp As Integer
 
         StatRechercheTabulations(txt, kPos, PosTabul)
@@ -632,7 +632,6 @@ Module AgregerPolys
 
     Private Sub AfficherListeVariablesIdentification(Texte As String, ByRef NumVarSelect As Long,
                                                      TypeVar As Long)
-        Dim Texte9 As String
 
         Fform1.GroupBox4.Hide()
         Fform1.GroupBox5.Hide()
