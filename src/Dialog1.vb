@@ -495,7 +495,7 @@ ErreurColler:
             Application.DoEvents()
 
             Threading.Thread.Sleep(2000)
-            Call EnregisterFondKML()
+            Call EnregistrerFondKML()
 
             Me.Cursor = Nothing
             Application.DoEvents()

@@ -1,6 +1,6 @@
 Imports System.IO
 Module KML
-    Public Sub EnregisterFondKML()
+    Public Sub EnregistrerFondKML()
         Dim nfich As Long = 0
         Dim ext As String
         Dim TexteErreur As Object

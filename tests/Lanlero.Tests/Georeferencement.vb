@@ -97,7 +97,7 @@ Public Class Georeferencer
         Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("fr-FR")
         Try
-            EnregisterFondKML()
+            EnregistrerFondKML()
         Finally
             Threading.Thread.CurrentThread.CurrentCulture = culture
         End Try
