@@ -924,21 +924,20 @@ fin:
             StrMsg0 = StrMsg0 & "[" & RechercheResource("T0344") & ResoGenA.ToString & "]" & vbCrLf & vbCrLf
 
             'Calque original modifie
-            Dim ff As Long = kPremierCalque
-            Dim CalqueGeneralise As Calque = TabCalques(ff)
-            StrMsg0 = StrMsg0 & RechercheResource("T0357") & CalqueGeneralise.NomCalque & vbCrLf
-            StrMsg0 = StrMsg0 & RechercheResource("T0273") & FN_CompterElementsCalques(CalqueGeneralise).ToString & vbCrLf & vbCrLf
+            Dim CalqueInitial As Calque = TabCalques(kPremierCalque)
+            StrMsg0 = StrMsg0 & RechercheResource("T0357") & CalqueInitial.NomCalque & vbCrLf
+            StrMsg0 = StrMsg0 & RechercheResource("T0273") & FN_CompterElementsCalques(CalqueInitial).ToString & vbCrLf & vbCrLf
 
             'Calque modifié
-            Dim CalqueAfterDivision As Calque = TabCalques(CalquesGeneralises(num1))
-            StrMsg0 = StrMsg0 & RechercheResource("T0272") & CalqueAfterDivision.NomCalque & vbCrLf
-            StrMsg0 = StrMsg0 & RechercheResource("T0274") & FN_CompterElementsCalques(CalqueAfterDivision).ToString & vbCrLf & vbCrLf
+            Dim CalqueGeneralise As Calque = TabCalques(CalquesGeneralises(num1))
+            StrMsg0 = StrMsg0 & RechercheResource("T0272") & CalqueGeneralise.NomCalque & vbCrLf
+            StrMsg0 = StrMsg0 & RechercheResource("T0274") & FN_CompterElementsCalques(CalqueGeneralise).ToString & vbCrLf & vbCrLf
 
             'Calcul de la difference de points
             Dim RetirerPoints As Long
             Dim taux As Double
-            RetirerPoints = FN_CompterElementsCalques(CalqueGeneralise) - FN_CompterElementsCalques(CalqueAfterDivision)
-            taux = Math.Round(RetirerPoints / FN_CompterElementsCalques(CalqueGeneralise) * 100, 2)
+            RetirerPoints = FN_CompterElementsCalques(CalqueInitial) - FN_CompterElementsCalques(CalqueGeneralise)
+            taux = Math.Round(RetirerPoints / FN_CompterElementsCalques(CalqueInitial) * 100, 2)
             StrMsg0 = StrMsg0 & RechercheResource("T0275") & RetirerPoints.ToString & vbCrLf
             StrMsg0 = StrMsg0 & RechercheResource("T0276") & taux.ToString & vbCrLf
             Form2.RichTextBox1.Text = Form2.RichTextBox1.Text & vbCrLf & StrMsg0 & vbCrLf
