@@ -199,8 +199,8 @@ Module Generalisation
 
                         'enlèvement des points des contours exterieurs 
 
-                        Dim FN_TypeCalqueSelectionne As String = GestionCalques.FN_TypeCalqueSelectionne(GestionCalques.FN_NumCalqueSelectionne)
-                        If FN_TypeCalqueSelectionne = ".S" Then 'ne pas oter les points des contours exterieurs pour les calque type .S
+                        Dim TypeCalqueSelectionne As String = GestionCalques.FN_TypeCalqueSelectionne(GestionCalques.FN_NumCalqueSelectionne)
+                        If TypeCalqueSelectionne = ".S" Then 'ne pas oter les points des contours exterieurs pour les calque type .S
                             IndexPointDuCalque = -1
                             ' An empty contour list leaves the index at -1, so no point is
                             ' protected by it.
@@ -234,7 +234,7 @@ Module Generalisation
                     spoint = PointsSupprimesDP(npointsSupprimes)
 
                     'a partir des points supprimés uniques
-                    Pj = ListeNPointsASupprimerUnique.FindIndex(Function(person) person.pointAS = spoint)
+                    Pj = ListeNPointsASupprimerUnique.FindIndex(Function(Frequence) Frequence.pointAS = spoint)
 
                     If Pj = -1 Then
                         'ajoute le point si pas trouvé
@@ -328,7 +328,7 @@ Module Generalisation
 
         ' Traitement
         Dim idxmax As Integer
-        Dim distmax As Integer
+        Dim IndexPointAjoute As Integer
         Dim realtargetValue As Boolean
 
         Dim maxloop As Long
@@ -343,7 +343,7 @@ Module Generalisation
         ' full pass finds no such point.
         Do While realtargetValue = True
 
-            distmax = 0
+            IndexPointAjoute = 0
             'Iterate each segment
             For Index As Long = 0 To indexList.Count - 2
                 idxmax = IterationDPT(points, indexList(Index), indexList(Index + 1), tolerance)
@@ -359,17 +359,17 @@ Module Generalisation
                     GoTo fin
                 End If
                 ' Add that index to indexList if its index bigger than the highest value
-                If idxmax > distmax Then
-                    ' distmax holds a point index, not a distance, and 0 means no split. Index 0
+                If idxmax > IndexPointAjoute Then
+                    ' IndexPointAjoute holds a point index, and 0 means no split. Index 0
                     ' can never come back as a split, because it only appears as a segment start,
                     ' whose height is 0.
-                    distmax = idxmax
+                    IndexPointAjoute = idxmax
                     Exit For
                 End If
             Next
-            realtargetValue = (distmax > 0)
+            realtargetValue = (IndexPointAjoute > 0)
             If realtargetValue = True Then
-                indexList.Add(distmax)
+                indexList.Add(IndexPointAjoute)
                 indexList.Sort()
             End If
         Loop
@@ -569,7 +569,7 @@ fin:
         Dim i1 As Long
         Dim oldLineRef As Long
         Dim NInfoPointASupprimer As NPointsASupprimer
-        Dim pointtam1 As PointF
+        Dim PointCourant As PointF
         Dim ListePointsTraite As New List(Of PointF)
 
         Dim LimitAffich As Long = 100
@@ -608,15 +608,15 @@ fin:
                     Application.DoEvents()
                 End If
 
-                pointtam1 = ListePointTotal(iPointSupprimer)
+                PointCourant = ListePointTotal(iPointSupprimer)
                 ' ListePointsTraite is kept parallel to FrequencesPointsSupprimes, so the index
                 ' found here is also the entry to update. Each lookup is a linear search, which
                 ' makes the count quadratic in the number of points.
-                oldLineRef = ListePointsTraite.IndexOf(pointtam1)
+                oldLineRef = ListePointsTraite.IndexOf(PointCourant)
 
                 If oldLineRef = -1 Then ' new polygon
 
-                    NInfoPointASupprimer.pointAS = pointtam1
+                    NInfoPointASupprimer.pointAS = PointCourant
                     NInfoPointASupprimer.nOccur = 1
                     FrequencesPointsSupprimes.Add(NInfoPointASupprimer)
                     ListePointsTraite.Add(NInfoPointASupprimer.pointAS)
@@ -624,7 +624,7 @@ fin:
                 Else    'previous polygon
 
                     'Verifier le nombre de fois que le point est utilisé
-                    NInfoPointASupprimer.pointAS = pointtam1
+                    NInfoPointASupprimer.pointAS = PointCourant
                     NInfoPointASupprimer.nOccur = FrequencesPointsSupprimes(oldLineRef).nOccur + 1
                     ' As a Structure, the list element comes back as a copy, and its nOccur cannot
                     ' be changed in place. The whole value is written back at the same index
@@ -1085,7 +1085,7 @@ fin:
             If Distance > 0.0 Then
                 Distance = CDbl(Math.Sqrt(Distance))
             Else
-                Distance = CDbl(0.0)
+                Distance = 0.0
             End If
 
             If Distance > tolerance Then
@@ -1193,7 +1193,7 @@ fin:
 
         ' Index i1 in AffichageCalqueColl maps to TabCalques(i1 - 1); index 0 is unused.
         Dim AffichageCalqueColl(NbCalquesTotal) As Object
-        Dim pi As String
+        Dim TexteRapport As String
 
 
         'Calcul des elements supérieurs à 32000
@@ -1229,7 +1229,7 @@ fin:
                         If .Inactif = False Then
                             If .nPointsPoly > 0 Then
                                 nbPointsPolygone = .nPointsPoly
-                                pi = pi & nbPointsPolygone.ToString & "  "
+                                TexteRapport = TexteRapport & nbPointsPolygone.ToString & "  "
 
                                 ' Ajout si depasse 32000 points
                                 If TypeCalque <> ".P" Then
@@ -1251,45 +1251,45 @@ fin:
         ' 2eme partie
         'ajout des informations si depassement du nbre de points total
 
-        Dim test1 As Boolean = False
+        Dim YaElementsTropDePoints As Boolean = False
 
         For i = 1 To NbCalquesTotal
             ' A qualifying layer's list starts with a blank line and a header line, so more than 2
             ' entries means at least one element above 32000 points. Layers that do not qualify
             ' still get an empty list, so this count always exists.
-            If AffichageCalqueColl(i).count > 2 Then test1 = True
+            If AffichageCalqueColl(i).count > 2 Then YaElementsTropDePoints = True
         Next
 
-        If test1 = True Then
+        If YaElementsTropDePoints = True Then
 
-            pi = StrDup(63, "=") & vbCrLf
-            pi = pi & vbCrLf & RechercheResource("T0451") & vbCrLf & vbCrLf
-            pi = pi & RechercheResource("T0452") & vbCrLf & vbCrLf
-            pi = pi & RechercheResource("T0453") & vbCrLf & vbCrLf
-            pi = pi & RechercheResource("T0454") & vbCrLf & vbCrLf
-            pi = pi & RechercheResource("T0455") & vbCrLf & vbCrLf
-            pi = pi & RechercheResource("T0457")
+            TexteRapport = StrDup(63, "=") & vbCrLf
+            TexteRapport = TexteRapport & vbCrLf & RechercheResource("T0451") & vbCrLf & vbCrLf
+            TexteRapport = TexteRapport & RechercheResource("T0452") & vbCrLf & vbCrLf
+            TexteRapport = TexteRapport & RechercheResource("T0453") & vbCrLf & vbCrLf
+            TexteRapport = TexteRapport & RechercheResource("T0454") & vbCrLf & vbCrLf
+            TexteRapport = TexteRapport & RechercheResource("T0455") & vbCrLf & vbCrLf
+            TexteRapport = TexteRapport & RechercheResource("T0457")
 
             For i = 1 To NbCalquesTotal
 
                 If AffichageCalqueColl(i).count > 2 Then
                     For Each item In AffichageCalqueColl(i)
-                        pi = pi + item + vbCrLf
+                        TexteRapport = TexteRapport + item + vbCrLf
                     Next
 
                 End If
 
             Next
 
-            Form2.RichTextBox1.Text += pi
+            Form2.RichTextBox1.Text += TexteRapport
 
         End If
 
 
         'seconde partie
-        pi = StrDup(63, "=") & vbCrLf & RechercheResource("T0329") & Now.ToString("HH:mm:ss") & vbCrLf & StrDup(63, "=") & vbCrLf
+        TexteRapport = StrDup(63, "=") & vbCrLf & RechercheResource("T0329") & Now.ToString("HH:mm:ss") & vbCrLf & StrDup(63, "=") & vbCrLf
 
-        Form2.RichTextBox1.Text += vbCrLf & vbCrLf & pi
+        Form2.RichTextBox1.Text += vbCrLf & vbCrLf & TexteRapport
 
 
     End Sub
