@@ -20,9 +20,9 @@ Module Georeferencement
             Dim nbco As Long
             nbco = nGeoRefCoord - 1
 
-            Dim CoordX(nbco), CoordY(nbco), Coord_R1z(nbco) As Single
-            Dim CoordX2(nbco), CoordY2(nbco), CoordXY(nbco), ReelProbable(nbco) As Single
-            Dim z_prev(nbco) As Single, z_prev_Calc(nbco) As Double
+            Dim CoordX(nbco), CoordY(nbco), CoordXReel(nbco) As Single
+            Dim CoordX2(nbco), CoordY2(nbco), CoordXY(nbco), CoordYReel(nbco) As Single
+            Dim TermeConstant(nbco) As Single, z_prev_Calc(nbco) As Double
             Dim texte As String
             Dim i As Long
             Dim y As Long
@@ -40,10 +40,10 @@ Module Georeferencement
                 CoordX2(i) = GeoRefCoord(1, y + 1) * GeoRefCoord(1, y + 1)
                 CoordY2(i) = GeoRefCoord(2, y + 1) * GeoRefCoord(2, y + 1)
                 CoordXY(i) = GeoRefCoord(1, y + 1) * GeoRefCoord(2, y + 1)
-                Coord_R1z(i) = GeoRefCoord(3, y + 1)
-                ReelProbable(i) = GeoRefCoord(4, y + 1)
+                CoordXReel(i) = GeoRefCoord(3, y + 1)
+                CoordYReel(i) = GeoRefCoord(4, y + 1)
                 ' This constant 1 is the intercept column, since QR adds no intercept of its own.
-                z_prev(i) = 1
+                TermeConstant(i) = 1
             Next y
             nbco = i
             Dialog1.Label14.Text = RechercheResource("T0494") & (i + 1).ToString
@@ -51,7 +51,7 @@ Module Georeferencement
             ' Every array is trimmed to the rows actually kept, so the matrix and the predicted
             ' values have the same length.
             ReDim Preserve CoordX(nbco), CoordY(nbco), CoordX2(nbco), CoordY2(nbco), CoordXY(nbco)
-            ReDim Preserve Coord_R1z(nbco), ReelProbable(nbco), z_prev(nbco), z_prev_Calc(nbco)
+            ReDim Preserve CoordXReel(nbco), CoordYReel(nbco), TermeConstant(nbco), z_prev_Calc(nbco)
 
             Dim OurData As MathNet.Numerics.LinearAlgebra.Single.DenseMatrix
             Dim OurResponse As MathNet.Numerics.LinearAlgebra.Single.DenseVector
@@ -62,13 +62,13 @@ Module Georeferencement
 
             'équation pour X
             For i = 0 To nbco
-                OurData(i, 0) = z_prev(i)
+                OurData(i, 0) = TermeConstant(i)
                 OurData(i, 1) = CoordX(i)
                 OurData(i, 2) = CoordX2(i)
                 OurData(i, 3) = CoordXY(i)
                 OurData(i, 4) = CoordY(i)
                 OurData(i, 5) = CoordY2(i)
-                OurResponse(i) = Coord_R1z(i)
+                OurResponse(i) = CoordXReel(i)
             Next i
             Dim EquaX As MathNet.Numerics.LinearAlgebra.Vector(Of Single)
             ' This is a least-squares fit by QR decomposition, in single precision.
@@ -79,8 +79,8 @@ Module Georeferencement
 
             Dim z_prev_Exist(nbco) As Double
             For i = 0 To nbco
-                z_prev_Calc(i) = X_CoefficientsRegressionPolynomiale(0) * z_prev(i) + X_CoefficientsRegressionPolynomiale(1) * CoordX(i) + X_CoefficientsRegressionPolynomiale(2) * CoordX2(i) + X_CoefficientsRegressionPolynomiale(3) * CoordXY(i) + X_CoefficientsRegressionPolynomiale(4) * CoordY(i) + X_CoefficientsRegressionPolynomiale(5) * CoordY2(i)
-                z_prev_Exist(i) = Coord_R1z(i)
+                z_prev_Calc(i) = X_CoefficientsRegressionPolynomiale(0) * TermeConstant(i) + X_CoefficientsRegressionPolynomiale(1) * CoordX(i) + X_CoefficientsRegressionPolynomiale(2) * CoordX2(i) + X_CoefficientsRegressionPolynomiale(3) * CoordXY(i) + X_CoefficientsRegressionPolynomiale(4) * CoordY(i) + X_CoefficientsRegressionPolynomiale(5) * CoordY2(i)
+                z_prev_Exist(i) = CoordXReel(i)
             Next
             ' Predicted values come first and observed second, so R² compares the fitted surface
             ' with the real X values.
@@ -91,13 +91,13 @@ Module Georeferencement
             OurResponse = New MathNet.Numerics.LinearAlgebra.Single.DenseVector(nbco + 1)
 
             For i = 0 To nbco
-                OurData(i, 0) = z_prev(i)
+                OurData(i, 0) = TermeConstant(i)
                 OurData(i, 1) = CoordX(i)
                 OurData(i, 2) = CoordX2(i)
                 OurData(i, 3) = CoordXY(i)
                 OurData(i, 4) = CoordY(i)
                 OurData(i, 5) = CoordY2(i)
-                OurResponse(i) = ReelProbable(i)
+                OurResponse(i) = CoordYReel(i)
             Next i
             Dim EquaY As MathNet.Numerics.LinearAlgebra.Vector(Of Single)
             EquaY = MathNet.Numerics.LinearRegression.MultipleRegression.QR(OurData, OurResponse)
@@ -107,8 +107,8 @@ Module Georeferencement
             ' This clears the array; every element is rewritten below for the Y fit.
             ReDim z_prev_Exist(nbco)
             For i = 0 To nbco
-                z_prev_Calc(i) = Y_CoefficientsRegressionPolynomiale(0) * z_prev(i) + Y_CoefficientsRegressionPolynomiale(1) * CoordX(i) + Y_CoefficientsRegressionPolynomiale(2) * CoordX2(i) + Y_CoefficientsRegressionPolynomiale(3) * CoordXY(i) + Y_CoefficientsRegressionPolynomiale(4) * CoordY(i) + Y_CoefficientsRegressionPolynomiale(5) * CoordY2(i)
-                z_prev_Exist(i) = ReelProbable(i)
+                z_prev_Calc(i) = Y_CoefficientsRegressionPolynomiale(0) * TermeConstant(i) + Y_CoefficientsRegressionPolynomiale(1) * CoordX(i) + Y_CoefficientsRegressionPolynomiale(2) * CoordX2(i) + Y_CoefficientsRegressionPolynomiale(3) * CoordXY(i) + Y_CoefficientsRegressionPolynomiale(4) * CoordY(i) + Y_CoefficientsRegressionPolynomiale(5) * CoordY2(i)
+                z_prev_Exist(i) = CoordYReel(i)
             Next
             Y_R2Polynomial = MathNet.Numerics.GoodnessOfFit.CoefficientOfDetermination(z_prev_Calc, z_prev_Exist)
 
@@ -323,20 +323,20 @@ Module Georeferencement
         End Using
 
         Dim m As Long
-        Dim tableautest(4, 1) As Object, IdenIsolement(1) As String
+        Dim CoordUniques(4, 1) As Object, IdenUniques(1) As String
 
         Try
             ' With no data row, index 1 does not exist and this throws. That leads to the error
             ' message below and leaves the temporary file as read.
-            tableautest(1, 1) = GeoRefCoord(1, 1)
-            tableautest(2, 1) = GeoRefCoord(2, 1)
-            tableautest(3, 1) = GeoRefCoord(3, 1)
-            tableautest(4, 1) = GeoRefCoord(4, 1)
-            IdenIsolement(1) = GeoRefIden(1)
+            CoordUniques(1, 1) = GeoRefCoord(1, 1)
+            CoordUniques(2, 1) = GeoRefCoord(2, 1)
+            CoordUniques(3, 1) = GeoRefCoord(3, 1)
+            CoordUniques(4, 1) = GeoRefCoord(4, 1)
+            IdenUniques(1) = GeoRefIden(1)
 
             'ici, on regarde tous les semis de points s'il y avait des doublons.
 
-            m = CLng(0)
+            m = 0
             ' A row is kept only if no later row has the same digitized X and Y, so the last
             ' occurrence of a duplicate wins. Rows A(1,2), B(3,4), C(1,2) leave B then C, and m
             ' ends at 2.
@@ -346,24 +346,24 @@ Module Georeferencement
                 Next j
                 m = m + 1
 
-                ReDim Preserve tableautest(4, m), IdenIsolement(m)
+                ReDim Preserve CoordUniques(4, m), IdenUniques(m)
 
-                tableautest(1, m) = GeoRefCoord(1, i)
-                tableautest(2, m) = GeoRefCoord(2, i)
-                tableautest(3, m) = GeoRefCoord(3, i)
-                tableautest(4, m) = GeoRefCoord(4, i)
-                IdenIsolement(m) = GeoRefIden(i)
+                CoordUniques(1, m) = GeoRefCoord(1, i)
+                CoordUniques(2, m) = GeoRefCoord(2, i)
+                CoordUniques(3, m) = GeoRefCoord(3, i)
+                CoordUniques(4, m) = GeoRefCoord(4, i)
+                IdenUniques(m) = GeoRefIden(i)
 suite:
             Next i
 
-            ' The kept rows are written back into the first m slots. tableautest is a separate
+            ' The kept rows are written back into the first m slots. CoordUniques is a separate
             ' copy, so no row is overwritten before it is read.
             For i = 1 To m
-                GeoRefCoord(1, i) = CType(tableautest(1, i), Double)
-                GeoRefCoord(2, i) = CType(tableautest(2, i), Double)
-                GeoRefCoord(3, i) = CType(tableautest(3, i), Double)
-                GeoRefCoord(4, i) = CType(tableautest(4, i), Double)
-                GeoRefIden(i) = IdenIsolement(i)
+                GeoRefCoord(1, i) = CType(CoordUniques(1, i), Double)
+                GeoRefCoord(2, i) = CType(CoordUniques(2, i), Double)
+                GeoRefCoord(3, i) = CType(CoordUniques(3, i), Double)
+                GeoRefCoord(4, i) = CType(CoordUniques(4, i), Double)
+                GeoRefIden(i) = IdenUniques(i)
             Next
 
             nGeoRefCoord = m
@@ -534,22 +534,22 @@ suite:
 
                 n = n + 1
                 ReDim Preserve GeoIdent(2, n), IdenLonLat(n)
-                Dim strix, stristep As Long
+                Dim ColonneIden, ColonneXReel As Long
                 ' ListBox2 gives the identifier column, ListBox3 the real X and ListBox4 the real
                 ' Y. With no selection the index is -1, so every row fails below and is dropped.
-                strix = Dialog1.ListBox2.SelectedIndex
-                stristep = Dialog1.ListBox3.SelectedIndex
-                Dim stristepy As Long
-                stristepy = Dialog1.ListBox4.SelectedIndex
+                ColonneIden = Dialog1.ListBox2.SelectedIndex
+                ColonneXReel = Dialog1.ListBox3.SelectedIndex
+                Dim ColonneYReel As Long
+                ColonneYReel = Dialog1.ListBox4.SelectedIndex
 
                 ' A line with too few fields throws here, and the row just added is removed.
                 Try
-                    IdenLonLat(n) = textsplit(strix)
+                    IdenLonLat(n) = textsplit(ColonneIden)
                     Dim mystring As String
-                    mystring = textsplit(stristep)
+                    mystring = textsplit(ColonneXReel)
                     mystring = Replace(mystring, ",", ".")
                     GeoIdent(1, n) = Val(mystring)
-                    mystring = textsplit(stristepy)
+                    mystring = textsplit(ColonneYReel)
                     mystring = Replace(mystring, ",", ".")
                     GeoIdent(2, n) = Val(mystring)
                 Catch
@@ -758,11 +758,11 @@ suite:
         ' The flag is reset at the start and set True again below only around the Ouvrir_Button
         ' click.
         YaTexteOuExcel = False
-        Dim strix, stristep As Long
-        strix = Dialog1.ListBox2.SelectedIndex
-        stristep = Dialog1.ListBox3.SelectedIndex
-        Dim stristepy As Long
-        stristepy = Dialog1.ListBox4.SelectedIndex
+        Dim ColonneIden, ColonneXReel As Long
+        ColonneIden = Dialog1.ListBox2.SelectedIndex
+        ColonneXReel = Dialog1.ListBox3.SelectedIndex
+        Dim ColonneYReel As Long
+        ColonneYReel = Dialog1.ListBox4.SelectedIndex
 
         Dim Xls As Object = New SpreadsheetLight.SLDocument(FichierIdenLonLat)
         With Xls
@@ -787,12 +787,12 @@ suite:
 
                 ' An index of -1 from an empty selection throws and drops the row.
                 Try
-                    IdenLonLat(n) = TableauChaine(strix)
+                    IdenLonLat(n) = TableauChaine(ColonneIden)
                     Dim mystring As String
-                    mystring = TableauChaine(stristep)
+                    mystring = TableauChaine(ColonneXReel)
                     mystring = Replace(mystring, ",", ".")
                     GeoIdent(1, n) = Val(mystring)
-                    mystring = TableauChaine(stristepy)
+                    mystring = TableauChaine(ColonneYReel)
                     mystring = Replace(mystring, ",", ".")
                     GeoIdent(2, n) = Val(mystring)
                 Catch
