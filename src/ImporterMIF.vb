@@ -32,14 +32,14 @@ Module ImporterMIF
         ''--------------------------------------------------------------------------------------------------
         'Vérification de la présence ou non du nom d'un dossier dans le chemin de recherche
         Dim PositionBackSlash As Long = 0
-        Dim DossierEnCours As String, CheminDossier As String
+        Dim CaractereEnCours As String, CheminDossier As String
         Dim NomDossier As String
         CheminDossier = DossierDuFichierMif
         ' Keeps the position of the last backslash, so C:\Data\Roads gives the folder name Roads.
-        For LoopVar As Long = 1 To Len(CheminDossier)
-            DossierEnCours = Mid(CheminDossier, LoopVar, 1)
-            If DossierEnCours = "\" Then
-                PositionBackSlash = LoopVar
+        For i As Long = 1 To Len(CheminDossier)
+            CaractereEnCours = Mid(CheminDossier, i, 1)
+            If CaractereEnCours = "\" Then
+                PositionBackSlash = i
             End If
         Next
         If PositionBackSlash > 0 Then
@@ -70,17 +70,17 @@ Module ImporterMIF
         'Liste des prochains fichiers MID
         Dim ProchainNumeroFichier As Integer = 0
         Dim ProchainNumeroFichierSegments As Integer = 0
-        Dim ExpressionFichierRecherche As String
-        Dim Seek_Driver As Object, Seek_ExpressionFichierRecherche As String
-        Dim NomFichierMid, NomFichierMif, Objet_Segment_Mif As String
+        Dim NomFichierTrouve As String
+        Dim FichierDuDossier As Object, ExtensionFichier As String
+        Dim NomFichierMid, NomFichierMif, NomBaseMif As String
 
         Dim LesCalques() As Calque
-        For Each Seek_Driver In TabFichiers
-            Seek_ExpressionFichierRecherche = UCase(Path.GetExtension(Seek_Driver.name))
-            If Seek_ExpressionFichierRecherche = ".MIF" Then
+        For Each FichierDuDossier In TabFichiers
+            ExtensionFichier = UCase(Path.GetExtension(FichierDuDossier.name))
+            If ExtensionFichier = ".MIF" Then
                 ' The .mid beside it, named as it is read below: a missing one goes on to the
                 ' message of the missing file.
-                FichierMID = DossierDuFichierMif & "\" & Path.GetFileNameWithoutExtension(Seek_Driver.name) & ".mid"
+                FichierMID = DossierDuFichierMif & "\" & Path.GetFileNameWithoutExtension(FichierDuDossier.name) & ".mid"
 
                     If File.Exists(FichierMID) = True AndAlso New FileInfo(FichierMID).Length = 0 Then
                         ' The progress box is hidden and the form repainted before the modal
@@ -90,12 +90,12 @@ Module ImporterMIF
                         MsgBox(GestionAffichage.RechercheResource("T0306") & vbCrLf & FichierMID & vbCrLf & vbCrLf & GestionAffichage.RechercheResource("T0307"), MsgBoxStyle.Exclamation, "Lanlero")
                     Else
 
-                        ExpressionFichierRecherche = Seek_Driver.Name
+                        NomFichierTrouve = FichierDuDossier.Name
 
                         ' Position just before the extension: roads.mif gives 5, so NomPartiel is
                         ' roads.
-                        Dim PositionDansLeNom As Long = InStr(1, UCase(ExpressionFichierRecherche), Seek_ExpressionFichierRecherche) - 1
-                        Dim NomPartiel As String = Mid(ExpressionFichierRecherche, 1, PositionDansLeNom)
+                        Dim PositionDansLeNom As Long = InStr(1, UCase(NomFichierTrouve), ExtensionFichier) - 1
+                        Dim NomPartiel As String = Mid(NomFichierTrouve, 1, PositionDansLeNom)
                         NomFichierMif = DossierDuFichierMif & "\" & NomPartiel & ".mif"
                         NomFichierMid = DossierDuFichierMif & "\" & NomPartiel & ".mid"
 
@@ -132,16 +132,16 @@ Module ImporterMIF
 
                                 ' The base name is taken from the original file name with its case
                                 ' kept: Roads.mif gives Roads[Data].txt in DataImport.
-                                Objet_Segment_Mif = Seek_Driver.name
-                                Seek_ExpressionFichierRecherche = Path.GetExtension(Seek_Driver.name)
-                                PositionDansLeNom = InStr(1, Objet_Segment_Mif, Seek_ExpressionFichierRecherche)
-                                Objet_Segment_Mif = Mid(Objet_Segment_Mif, 1, (PositionDansLeNom - 1))
-                                EnregistrerDbfTexte(DossierDuFichierMif & "\DataImport\" & Objet_Segment_Mif & "[Data].txt")
+                                NomBaseMif = FichierDuDossier.name
+                                ExtensionFichier = Path.GetExtension(FichierDuDossier.name)
+                                PositionDansLeNom = InStr(1, NomBaseMif, ExtensionFichier)
+                                NomBaseMif = Mid(NomBaseMif, 1, (PositionDansLeNom - 1))
+                                EnregistrerDbfTexte(DossierDuFichierMif & "\DataImport\" & NomBaseMif & "[Data].txt")
                                 ' The array grows to the current value of
                                 ' ProchainNumeroFichierSegments and this file's [NbPolygones].txt
                                 ' path goes in its last slot.
                                 ReDim Preserve TabNomFichiersSegments(ProchainNumeroFichierSegments)
-                                TabNomFichiersSegments(ProchainNumeroFichierSegments) = DossierDuFichierMif & "\DataImport\" & Objet_Segment_Mif & "[NbPolygones].txt"
+                                TabNomFichiersSegments(ProchainNumeroFichierSegments) = DossierDuFichierMif & "\DataImport\" & NomBaseMif & "[NbPolygones].txt"
                             End If
                         End If
                     End If
