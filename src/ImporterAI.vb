@@ -176,7 +176,7 @@ Module ImporterAI
 
         'variable d'enregistrement
         Dim z As String
-        Dim Xp4c As Double, Yp4c As Double, cX As Double, cY As Double
+        Dim cX As Double, cY As Double
         Dim X0 As Double, Y0 As Double
         Dim LigneAI As String
         Dim Resultat As String
@@ -301,11 +301,10 @@ Module ImporterAI
                     Select Case CoordonneesgeometriquesAI(2)
                         Case "m", "M", "l", "L"
 
-                            'Réportage xp4 , yp4
-                            Xp4c = Val(CoordonneesgeometriquesAI(0))
-                            Yp4c = Val(CoordonneesgeometriquesAI(1))
+                            'Réportage cX , cY
+                            cX = Val(CoordonneesgeometriquesAI(0))
+                            cY = Val(CoordonneesgeometriquesAI(1))
 
-                            cX = Xp4c : cY = Yp4c
                             ProjeterPoint(z, X0, Y0, cX, cY, Xg, Yg)
 
 
