@@ -47,7 +47,7 @@ Module Enregistrer
     ''' <summary>
     ''' Every writer of the format calls this first. It sets the writer's line end to CRLF, which
     ''' LireLigneAI needs after every line (under Mono the default is LF). The Creator line is one
-    ''' that AInumeroVersion accepts; no line looks like a path ("x y m") or a "%bitmap:" line.
+    ''' that VersionAIReconnue accepts; no line looks like a path ("x y m") or a "%bitmap:" line.
     ''' </summary>
     Public Sub EcrirePrologue(writer As StreamWriter, mode As String)
         writer.NewLine = vbCrLf

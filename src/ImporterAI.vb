@@ -123,7 +123,7 @@ Module ImporterAI
     ''' Only indexes 10 to 35 are filled and searched. The result stays False unless the CS3 marker
     ''' or one of those creator strings occurs anywhere in the file.
     ''' </summary>
-    Private Function AInumeroVersion(ByVal FondCarteAI As String) As Boolean
+    Private Function VersionAIReconnue(ByVal FondCarteAI As String) As Boolean
         'Version permettant de contenir les données dans un tableau de chaines
         Dim i As Long
         Dim VAI() As String
@@ -159,11 +159,11 @@ Module ImporterAI
 
         If InStr(1, FondCarteAI, "Creator(Adobe Illustrator CS3)") > 0 Then
             'version antérieure crée -------------------------->> ILLUSTRATOR 8 
-            AInumeroVersion = True
+            VersionAIReconnue = True
         Else
             For i = 10 To 35
                 If InStr(1, FondCarteAI, VAI(i)) > 0 Then
-                    AInumeroVersion = True
+                    VersionAIReconnue = True
                     Exit For
                 End If
             Next i
@@ -175,7 +175,7 @@ Module ImporterAI
         'procedure de projection des coordonnées des objets contenus dans un fichier Illustrator
 
         'variable d'enregistrement
-        Dim z As String
+        Dim Projection As String
         Dim cX As Double, cY As Double
         Dim X0 As Double, Y0 As Double
         Dim LigneAI As String
@@ -198,17 +198,17 @@ Module ImporterAI
         Dim CentreYAI As Double
         Dim Xg As Double
         Dim Yg As Double
-        Dim LongueurLigne As Long
+        Dim LongueurFichier As Long
 
         'vraies coordonnées AI
         NumLigneAIEnCours = 1 : NumLigneAIFin = 0 : Resultat = ""
-        LongueurLigne = Len(FondCarteAI)
+        LongueurFichier = Len(FondCarteAI)
         ' These extreme starting values let the first point set all four bounds. With no point
         ' found, the centre works out to 0.
         XminAI = 1.0E99 : YminAI = 1.0E99 : XmaxAI = -1.0E99 : YmaxAI = -1.0E99
 
         'calcul des coordonnees réelles---------------------------
-        Do While NumLigneAIFin <= LongueurLigne
+        Do While NumLigneAIFin <= LongueurFichier
             LigneAI = LireLigneAI(NumLigneAIEnCours, NumLigneAIFin, FondCarteAI)
 
             If LigneAI = "" Then
@@ -265,15 +265,15 @@ Module ImporterAI
         CentreXAI = XminAI + LongueurAI / 2
         CentreYAI = YminAI + HauteurAI / 2
 
-        z = ChoisirProjection(CentreXAI, CentreYAI, X0, Y0)
+        Projection = ChoisirProjection(CentreXAI, CentreYAI, X0, Y0)
 
         ' The second pass rebuilds the whole file text from scratch. Blank lines are not carried
         ' into the result.
         NumLigneAIEnCours = 1 : NumLigneAIFin = 0 : Resultat = ""
-        LongueurLigne = Len(FondCarteAI)
+        LongueurFichier = Len(FondCarteAI)
 
         'calcul et remplacement des vraies coordonnées AI
-        Do While NumLigneAIFin <= LongueurLigne
+        Do While NumLigneAIFin <= LongueurFichier
             LigneAI = LireLigneAI(NumLigneAIEnCours, NumLigneAIFin, FondCarteAI)
 
             If LigneAI = "" Then
@@ -305,7 +305,7 @@ Module ImporterAI
                             cX = Val(CoordonneesgeometriquesAI(0))
                             cY = Val(CoordonneesgeometriquesAI(1))
 
-                            ProjeterPoint(z, X0, Y0, cX, cY, Xg, Yg)
+                            ProjeterPoint(Projection, X0, Y0, cX, cY, Xg, Yg)
 
 
                             'sauvegarde des données--------------------------------------------------
@@ -345,7 +345,7 @@ Module ImporterAI
     ''' its centre X0, Y0 in radians.
     ''' </summary>
     Private Function ChoisirProjection(CentreXAI As Double, CentreYAI As Double, ByRef X0 As Double, ByRef Y0 As Double) As String
-        Dim z As String
+        Dim Projection As String
         Dim KchoixProj As Long
         Dim CentreX As Double, CentreY As Double
 
@@ -388,14 +388,14 @@ Module ImporterAI
 
             Select Case KchoixProj
                 Case 0
-                    z = "Sans"
+                    Projection = "Sans"
                 Case 1
-                    z = "Gnomonique"
+                    Projection = "Gnomonique"
                 Case 2
-                    z = "Mercator"
+                    Projection = "Mercator"
             End Select
 
-            If z = "Gnomonique" Then
+            If Projection = "Gnomonique" Then
                 ''vérification des coordonnées si coordonnées géographiques
                 X0 = Val(Fform1.TextBox7.Text) : Y0 = Val(Fform1.TextBox8.Text)
                 ' KchoixProj is reused as an out-of-range flag once the projection name is known.
@@ -424,20 +424,20 @@ Module ImporterAI
         ' gnomonic case reads X0 and Y0.
         X0 /= 57.295779
         Y0 /= 57.295779
-        Return z
+        Return Projection
     End Function
 
     ''' <summary>
-    ''' Projects the point (cX, cY) to (Xg, Yg) by the projection z of ChoisirProjection, which takes
+    ''' Projects the point (cX, cY) to (Xg, Yg) by the projection named Projection (from ChoisirProjection), which takes
     ''' degrees for the gnomonic and Mercator ones.
     ''' </summary>
-    Private Sub ProjeterPoint(z As String, X0 As Double, Y0 As Double, cX As Double, cY As Double, ByRef Xg As Double, ByRef Yg As Double)
-        If z = "Gnomonique" Then
+    Private Sub ProjeterPoint(Projection As String, X0 As Double, Y0 As Double, cX As Double, cY As Double, ByRef Xg As Double, ByRef Yg As Double)
+        If Projection = "Gnomonique" Then
             ' Only the gnomonic case converts points to radians. Mercator
             ' receives the raw values.
             cX /= 57.295779 : cY /= 57.295779
         End If
-        Select Case z
+        Select Case Projection
             Case "Sans"
                 Xg = cX : Yg = cY
             Case "Gnomonique"
@@ -456,14 +456,14 @@ Module ImporterAI
     ''' </summary>
     Public Sub Projeter(count As Integer, layers() As Calque)
         Dim X0 As Double, Y0 As Double, Xg As Double, Yg As Double
-        Dim z As String = ChoisirProjection((XminTousCalques + XmaxTousCalques) / 2, (YminTousCalques + YmaxTousCalques) / 2, X0, Y0)
+        Dim Projection As String = ChoisirProjection((XminTousCalques + XmaxTousCalques) / 2, (YminTousCalques + YmaxTousCalques) / 2, X0, Y0)
 
         InitialiserMinMaxTousCalques()
         For k As Long = 1 To count
             For p As Long = 1 To layers(k).nPolygones
                 With layers(k).FondPolygone(p)
                     For i As Long = 1 To .nPointsPoly
-                        ProjeterPoint(z, X0, Y0, .Coord(i).X, .Coord(i).Y, Xg, Yg)
+                        ProjeterPoint(Projection, X0, Y0, .Coord(i).X, .Coord(i).Y, Xg, Yg)
                         .Coord(i) = New PointF(Xg, Yg)
                         ElargirMinMaxTousCalques(.Coord(i))
                     Next
@@ -473,7 +473,7 @@ Module ImporterAI
     End Sub
 
     ''' <summary>
-    ''' Imports the Illustrator file Fichier: a version that AInumeroVersion rejects ends Lanlero
+    ''' Imports the Illustrator file Fichier: a version that VersionAIReconnue rejects ends Lanlero
     ''' with the messages of AlerteIllustZeroCalque; the drawing is projected by ProjeterAI, then
     ''' each "%AI5_BeginLayer" opens a layer named by its "(name) Ln" line, each "x y m" an element
     ''' named by the last "%AI3_Note:", each "x y l" adds a vertex. A layer whose name does not end
@@ -486,7 +486,7 @@ Module ImporterAI
         ' the file.
         FondCarteAI = Replace(Replace(Replace(FondCarteAI, vbCrLf, vbLf), vbCr, vbLf), vbLf, vbCrLf)
         If Right(FondCarteAI, 2) <> vbCrLf Then FondCarteAI = FondCarteAI & vbCrLf
-        If Not AInumeroVersion(FondCarteAI) Then AlerteIllustZeroCalque()
+        If Not VersionAIReconnue(FondCarteAI) Then AlerteIllustZeroCalque()
         ProjeterAI(FondCarteAI)
 
         InitialiserMinMaxTousCalques()
