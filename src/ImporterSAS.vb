@@ -14,7 +14,7 @@ Module ImporterSAS
             Dim di As New IO.DirectoryInfo(Rep)
             ' The segment file paths built below point into DataImport, so the import stops
             ' altogether if it cannot be created.
-            Dim Repertoire As IO.DirectoryInfo = di.CreateSubdirectory("DataImport")
+            di.CreateSubdirectory("DataImport")
         Catch ex As Exception
             MsgBox(RechercheResource("T0296") & vbCrLf _
                    & vbCrLf & RechercheResource("T0297") & vbCrLf & ex.Message & vbCrLf & vbCrLf & RechercheResource("T0298"), MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, "Lanlero")
@@ -24,7 +24,6 @@ Module ImporterSAS
         InitialiserMinMaxTousCalques()
 
         Dim NumCalquesAI As Integer = 0
-        Dim NF As Integer = 0
         Dim NomFic1 As String
         Dim NomFic As String
         Dim Taille As Long
@@ -61,7 +60,6 @@ Module ImporterSAS
                         Taille = InStr(1, UCase(Lig), ".TXT") - 1
                         Dim NomB As String = Mid$(Lig, 1, Taille)
 
-                        NF += 1
                         LireSAS(FondAI, NumCalquesAI, Rep & "\" & Lig)
                         ' Each file decides for its own layer: without segment numbers its elements
                         ' are numbered by identifier, in place, through a one-layer copy that holds
