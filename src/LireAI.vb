@@ -2,7 +2,7 @@ Imports System.IO
 Module LireAI
     Private Function NommerFichierIllustrationEntree() As String
         Dim fich As New OpenFileDialog
-        Dim snomfich As String
+        Dim sFinLanlero As String
         Dim sTypefich As String
         Dim sFileTitle As String
         Dim sChoix As String
@@ -14,8 +14,8 @@ Module LireAI
         RechercheResource("T0181")
         RechercheResource("T0182")
         sChoix = RechercheResource("T0145")
-        snomfich = RechercheResource("T0146")
-        Dim snomfich2 As String = RechercheResource("T0183")
+        sFinLanlero = RechercheResource("T0146")
+        Dim sNomSauvegarde As String = RechercheResource("T0183")
         RechercheResource("T0184")
         fich.FileName = ""
         fich.Filter = sTypefich
@@ -27,7 +27,7 @@ Module LireAI
             ' The backup path is the chosen file's folder plus the T0183 text. The chosen file is
             ' refused when it is that path, whichever separator each uses (T0183 begins with "\",
             ' the folder given under Mono has "/").
-            Sauvegarde = System.IO.Path.GetDirectoryName(NomFichierIllustrationEntree) & snomfich2
+            Sauvegarde = System.IO.Path.GetDirectoryName(NomFichierIllustrationEntree) & sNomSauvegarde
             If Replace(NomFichierIllustrationEntree, "\", "/") = Replace(Sauvegarde, "\", "/") Then
                 MsgBox(NomFichierIllustrationEntree & vbNewLine _
                     & "est un fichier de sauvegarde !" & vbNewLine & vbNewLine _
@@ -37,7 +37,7 @@ Module LireAI
                 End
             End If
         Else
-            MsgBox(sChoix & vbNewLine & snomfich, MsgBoxStyle.Critical, "Lanlero")
+            MsgBox(sChoix & vbNewLine & sFinLanlero, MsgBoxStyle.Critical, "Lanlero")
             End
         End If
     End Function
