@@ -175,13 +175,13 @@ Module ImporterMIF
         Dim EncodageMid As String
         EncodageDBF = Nothing
         'Lecture du fichier MIF, suppression des lignes vierges, reformattage puis écriture dans un fichier temporaire
-        Dim FlecheurMif As TextReader = New StreamReader(FichierMif, System.Text.Encoding.Default)
-        Dim ContenantMif As String = FlecheurMif.ReadToEnd
+        Dim LecteurMif As TextReader = New StreamReader(FichierMif, System.Text.Encoding.Default)
+        Dim ContenantMif As String = LecteurMif.ReadToEnd
         ' Upper case makes the CHARSET search case-insensitive and matches the upper-case labels
         ' in RechercherEncodageMID.
         ContenantMif = UCase(ContenantMif)
-        FlecheurMif.Close()
-        FlecheurMif.Dispose()
+        LecteurMif.Close()
+        LecteurMif.Dispose()
 
         Dim Wcharset, Wendcharset As Long
         Wcharset = InStr(1, ContenantMif, "CHARSET")
@@ -199,10 +199,10 @@ Module ImporterMIF
         EncodageMid = RechercherEncodageMID(EncodageMif)
         ' Read again because the first copy was upper-cased; the rewritten file keeps the original
         ' case.
-        FlecheurMif = New StreamReader(FichierMif, System.Text.Encoding.Default)
-        ContenantMif = FlecheurMif.ReadToEnd
-        FlecheurMif.Close()
-        FlecheurMif.Dispose()
+        LecteurMif = New StreamReader(FichierMif, System.Text.Encoding.Default)
+        ContenantMif = LecteurMif.ReadToEnd
+        LecteurMif.Close()
+        LecteurMif.Dispose()
         Dim Longueur, LongueurPrecedente As Long
 
         ' Replace makes a single pass without overlap, so it is repeated until the length stops
@@ -231,12 +231,12 @@ Module ImporterMIF
         EcrivainMif.Write(ContenantMif)
         EcrivainMif.Close()
 
-        FlecheurMif = New StreamReader(FichierMif, System.Text.Encoding.Default)
+        LecteurMif = New StreamReader(FichierMif, System.Text.Encoding.Default)
 
         'Lecture du fichier MID, suppression des lignes vierges, reformattage puis écriture dans un fichier temporaire
-        Dim FlecheurMid As TextReader = New StreamReader(FichierMid, System.Text.Encoding.GetEncoding(EncodageMid))
-        Dim ContenantMid As String = FlecheurMid.ReadToEnd
-        FlecheurMid.Close()
+        Dim LecteurMid As TextReader = New StreamReader(FichierMid, System.Text.Encoding.GetEncoding(EncodageMid))
+        Dim ContenantMid As String = LecteurMid.ReadToEnd
+        LecteurMid.Close()
 
         Do
             LongueurPrecedente = Len(ContenantMid)
@@ -260,7 +260,7 @@ Module ImporterMIF
         EcrivainMid.WriteLine(ContenantMid)
         EcrivainMid.Close()
 
-        FlecheurMid = New StreamReader(FichierMid, System.Text.Encoding.GetEncoding("UTF-8"))
+        LecteurMid = New StreamReader(FichierMid, System.Text.Encoding.GetEncoding("UTF-8"))
 
         Dim objInfo As New System.IO.FileInfo(FichierMid)
         Dim FileSize As Long = objInfo.Length
@@ -275,7 +275,7 @@ Module ImporterMIF
         Do While ColonneEnCours <> "" AndAlso InStr(1, UCase(ColonneEnCours), "COLUMNS") = 0
             ' Delimiter, when given, comes before Columns in the header; without it the loop stops
             ' on the Columns line, which the search below then keeps.
-            ColonneEnCours = FlecheurMif.ReadLine
+            ColonneEnCours = LecteurMif.ReadLine
             Position = InStr(1, UCase(ColonneEnCours), "DELIMITER")
             If Position > 0 Then
                 ' Skips the 9 letters of DELIMITER plus the space and the opening quote: for
@@ -288,7 +288,7 @@ Module ImporterMIF
 
         'Défilement jusqu'à la ligne "Columns x"
         Do While InStr(1, UCase(ColonneEnCours), "COLUMNS") = 0
-            ColonneEnCours = FlecheurMif.ReadLine
+            ColonneEnCours = LecteurMif.ReadLine
         Loop
 
         ColonneEnCours = LTrim(ColonneEnCours)
@@ -301,7 +301,7 @@ Module ImporterMIF
         ' TabDbf.
         ReDim Preserve TabNomsColonnes(NombreDeVariablesDbf)
         For i = 1 To NombreDeVariablesDbf
-            ColonneEnCours = FlecheurMif.ReadLine
+            ColonneEnCours = LecteurMif.ReadLine
             ColonneEnCours = Replace(ColonneEnCours, Chr(32) & Chr(32), Chr(32))
             ColonneEnCours = LTrim(ColonneEnCours)
             Position = InStr(1, ColonneEnCours, Chr(32))
@@ -333,7 +333,7 @@ Module ImporterMIF
         ' the blank lines between records were removed above.
         Try
             Do While ColonneEnCours <> ""
-                ColonneEnCours = FlecheurMid.ReadLine
+                ColonneEnCours = LecteurMid.ReadLine
                 NumeroEnregistrement = NumeroEnregistrement + 1
                 ' With a comma delimiter, a comma followed by a space is not taken as a separator;
                 ' the value keeps "_" in its place.
@@ -418,8 +418,8 @@ Module ImporterMIF
             TabDbf(NombreDeVariablesDbf, i) = Prefixe & TabDbf(NombreDeVariablesDbf - 1, i)
         Next
 
-        FlecheurMid.Close()
-        FlecheurMif.Close()
+        LecteurMid.Close()
+        LecteurMif.Close()
 
     End Sub
     ''' <summary>
