@@ -187,7 +187,7 @@ Module ImporterAI
 
 
         Dim CoordonneesgeometriquesAI() As String 'coordonnées géométriques x et y complexes et paramètre m M l L
-        Dim LongueurVAI As Long
+        Dim NombreElementsAI As Long
         Dim XminAI As Double
         Dim XmaxAI As Double
         Dim YmaxAI As Double
@@ -224,10 +224,10 @@ Module ImporterAI
                 'recherche du nombre de points par la recherche d'espaces repères (entre coordonnées et :m: ou :l:,...)
 
                 CoordonneesgeometriquesAI = LigneAI.Split(" ")
-                LongueurVAI = UBound(CoordonneesgeometriquesAI) + 1    'nombre d'éléments du tableau décomposé
+                NombreElementsAI = UBound(CoordonneesgeometriquesAI) + 1    'nombre d'éléments du tableau décomposé
 
                 'if gestion: seul les séparations de type " :m: x y " ou " :l: : x y" sont concernés par le travail qui suit
-                If LongueurVAI = 3 Then
+                If NombreElementsAI = 3 Then
 
                     Select Case CoordonneesgeometriquesAI(2)
                         Case "m", "M", "l", "L"
@@ -289,10 +289,10 @@ Module ImporterAI
                 'recherche du nombre de points par la recherche d'espaces repères (entre coordonnées et :m: ou :l:,...)
 
                 CoordonneesgeometriquesAI = LigneAI.Split(" ")
-                LongueurVAI = UBound(CoordonneesgeometriquesAI) + 1    'nombre d'éléments du tableau décomposé
+                NombreElementsAI = UBound(CoordonneesgeometriquesAI) + 1    'nombre d'éléments du tableau décomposé
 
                 'if gestion: seul les séparations de type " :m: x y " ou " :l: : x y" sont concernés par le travail qui suit
-                If LongueurVAI = 3 Then
+                If NombreElementsAI = 3 Then
 
                     'criblage des virgules eventuelles--------------------
                     CoordonneesgeometriquesAI(0) = Replace(CoordonneesgeometriquesAI(0), ",", ".") 'l'ancien séparateur des décimales pouvait être la virgule
