@@ -32,14 +32,14 @@ Module ImporterMIF
         ''--------------------------------------------------------------------------------------------------
         'Vérification de la présence ou non du nom d'un dossier dans le chemin de recherche
         Dim PositionBackSlash As Long = 0
-        Dim DossierEnCours As String, CheminDossier As String
+        Dim CaractereEnCours As String, CheminDossier As String
         Dim NomDossier As String
         CheminDossier = DossierDuFichierMif
         ' Keeps the position of the last backslash, so C:\Data\Roads gives the folder name Roads.
-        For LoopVar As Long = 1 To Len(CheminDossier)
-            DossierEnCours = Mid(CheminDossier, LoopVar, 1)
-            If DossierEnCours = "\" Then
-                PositionBackSlash = LoopVar
+        For i As Long = 1 To Len(CheminDossier)
+            CaractereEnCours = Mid(CheminDossier, i, 1)
+            If CaractereEnCours = "\" Then
+                PositionBackSlash = i
             End If
         Next
         If PositionBackSlash > 0 Then
@@ -70,17 +70,17 @@ Module ImporterMIF
         'Liste des prochains fichiers MID
         Dim ProchainNumeroFichier As Integer = 0
         Dim ProchainNumeroFichierSegments As Integer = 0
-        Dim ExpressionFichierRecherche As String
-        Dim Seek_Driver As Object, Seek_ExpressionFichierRecherche As String
-        Dim NomFichierMid, NomFichierMif, Objet_Segment_Mif As String
+        Dim NomFichierTrouve As String
+        Dim FichierDuDossier As Object, ExtensionFichier As String
+        Dim NomFichierMid, NomFichierMif, NomBaseMif As String
 
         Dim LesCalques() As Calque
-        For Each Seek_Driver In TabFichiers
-            Seek_ExpressionFichierRecherche = UCase(Path.GetExtension(Seek_Driver.name))
-            If Seek_ExpressionFichierRecherche = ".MIF" Then
+        For Each FichierDuDossier In TabFichiers
+            ExtensionFichier = UCase(Path.GetExtension(FichierDuDossier.name))
+            If ExtensionFichier = ".MIF" Then
                 ' The .mid beside it, named as it is read below: a missing one goes on to the
                 ' message of the missing file.
-                FichierMID = DossierDuFichierMif & "\" & Path.GetFileNameWithoutExtension(Seek_Driver.name) & ".mid"
+                FichierMID = DossierDuFichierMif & "\" & Path.GetFileNameWithoutExtension(FichierDuDossier.name) & ".mid"
 
                     If File.Exists(FichierMID) = True AndAlso New FileInfo(FichierMID).Length = 0 Then
                         ' The progress box is hidden and the form repainted before the modal
@@ -90,12 +90,12 @@ Module ImporterMIF
                         MsgBox(GestionAffichage.RechercheResource("T0306") & vbCrLf & FichierMID & vbCrLf & vbCrLf & GestionAffichage.RechercheResource("T0307"), MsgBoxStyle.Exclamation, "Lanlero")
                     Else
 
-                        ExpressionFichierRecherche = Seek_Driver.Name
+                        NomFichierTrouve = FichierDuDossier.Name
 
                         ' Position just before the extension: roads.mif gives 5, so NomPartiel is
                         ' roads.
-                        Dim PositionDansLeNom As Long = InStr(1, UCase(ExpressionFichierRecherche), Seek_ExpressionFichierRecherche) - 1
-                        Dim NomPartiel As String = Mid(ExpressionFichierRecherche, 1, PositionDansLeNom)
+                        Dim PositionDansLeNom As Long = InStr(1, UCase(NomFichierTrouve), ExtensionFichier) - 1
+                        Dim NomPartiel As String = Mid(NomFichierTrouve, 1, PositionDansLeNom)
                         NomFichierMif = DossierDuFichierMif & "\" & NomPartiel & ".mif"
                         NomFichierMid = DossierDuFichierMif & "\" & NomPartiel & ".mid"
 
@@ -132,16 +132,16 @@ Module ImporterMIF
 
                                 ' The base name is taken from the original file name with its case
                                 ' kept: Roads.mif gives Roads[Data].txt in DataImport.
-                                Objet_Segment_Mif = Seek_Driver.name
-                                Seek_ExpressionFichierRecherche = Path.GetExtension(Seek_Driver.name)
-                                PositionDansLeNom = InStr(1, Objet_Segment_Mif, Seek_ExpressionFichierRecherche)
-                                Objet_Segment_Mif = Mid(Objet_Segment_Mif, 1, (PositionDansLeNom - 1))
-                                EnregistrerDbfTexte(DossierDuFichierMif & "\DataImport\" & Objet_Segment_Mif & "[Data].txt")
+                                NomBaseMif = FichierDuDossier.name
+                                ExtensionFichier = Path.GetExtension(FichierDuDossier.name)
+                                PositionDansLeNom = InStr(1, NomBaseMif, ExtensionFichier)
+                                NomBaseMif = Mid(NomBaseMif, 1, (PositionDansLeNom - 1))
+                                EnregistrerDbfTexte(DossierDuFichierMif & "\DataImport\" & NomBaseMif & "[Data].txt")
                                 ' The array grows to the current value of
                                 ' ProchainNumeroFichierSegments and this file's [NbPolygones].txt
                                 ' path goes in its last slot.
                                 ReDim Preserve TabNomFichiersSegments(ProchainNumeroFichierSegments)
-                                TabNomFichiersSegments(ProchainNumeroFichierSegments) = DossierDuFichierMif & "\DataImport\" & Objet_Segment_Mif & "[NbPolygones].txt"
+                                TabNomFichiersSegments(ProchainNumeroFichierSegments) = DossierDuFichierMif & "\DataImport\" & NomBaseMif & "[NbPolygones].txt"
                             End If
                         End If
                     End If
@@ -175,13 +175,13 @@ Module ImporterMIF
         Dim EncodageMid As String
         EncodageDBF = Nothing
         'Lecture du fichier MIF, suppression des lignes vierges, reformattage puis écriture dans un fichier temporaire
-        Dim FlecheurMif As TextReader = New StreamReader(FichierMif, System.Text.Encoding.Default)
-        Dim ContenantMif As String = FlecheurMif.ReadToEnd
+        Dim LecteurMif As TextReader = New StreamReader(FichierMif, System.Text.Encoding.Default)
+        Dim ContenantMif As String = LecteurMif.ReadToEnd
         ' Upper case makes the CHARSET search case-insensitive and matches the upper-case labels
         ' in RechercherEncodageMID.
         ContenantMif = UCase(ContenantMif)
-        FlecheurMif.Close()
-        FlecheurMif.Dispose()
+        LecteurMif.Close()
+        LecteurMif.Dispose()
 
         Dim Wcharset, Wendcharset As Long
         Wcharset = InStr(1, ContenantMif, "CHARSET")
@@ -199,10 +199,10 @@ Module ImporterMIF
         EncodageMid = RechercherEncodageMID(EncodageMif)
         ' Read again because the first copy was upper-cased; the rewritten file keeps the original
         ' case.
-        FlecheurMif = New StreamReader(FichierMif, System.Text.Encoding.Default)
-        ContenantMif = FlecheurMif.ReadToEnd
-        FlecheurMif.Close()
-        FlecheurMif.Dispose()
+        LecteurMif = New StreamReader(FichierMif, System.Text.Encoding.Default)
+        ContenantMif = LecteurMif.ReadToEnd
+        LecteurMif.Close()
+        LecteurMif.Dispose()
         Dim Longueur, LongueurPrecedente As Long
 
         ' Replace makes a single pass without overlap, so it is repeated until the length stops
@@ -231,12 +231,12 @@ Module ImporterMIF
         EcrivainMif.Write(ContenantMif)
         EcrivainMif.Close()
 
-        FlecheurMif = New StreamReader(FichierMif, System.Text.Encoding.Default)
+        LecteurMif = New StreamReader(FichierMif, System.Text.Encoding.Default)
 
         'Lecture du fichier MID, suppression des lignes vierges, reformattage puis écriture dans un fichier temporaire
-        Dim FlecheurMid As TextReader = New StreamReader(FichierMid, System.Text.Encoding.GetEncoding(EncodageMid))
-        Dim ContenantMid As String = FlecheurMid.ReadToEnd
-        FlecheurMid.Close()
+        Dim LecteurMid As TextReader = New StreamReader(FichierMid, System.Text.Encoding.GetEncoding(EncodageMid))
+        Dim ContenantMid As String = LecteurMid.ReadToEnd
+        LecteurMid.Close()
 
         Do
             LongueurPrecedente = Len(ContenantMid)
@@ -260,7 +260,7 @@ Module ImporterMIF
         EcrivainMid.WriteLine(ContenantMid)
         EcrivainMid.Close()
 
-        FlecheurMid = New StreamReader(FichierMid, System.Text.Encoding.GetEncoding("UTF-8"))
+        LecteurMid = New StreamReader(FichierMid, System.Text.Encoding.GetEncoding("UTF-8"))
 
         Dim objInfo As New System.IO.FileInfo(FichierMid)
         Dim FileSize As Long = objInfo.Length
@@ -275,7 +275,7 @@ Module ImporterMIF
         Do While ColonneEnCours <> "" AndAlso InStr(1, UCase(ColonneEnCours), "COLUMNS") = 0
             ' Delimiter, when given, comes before Columns in the header; without it the loop stops
             ' on the Columns line, which the search below then keeps.
-            ColonneEnCours = FlecheurMif.ReadLine
+            ColonneEnCours = LecteurMif.ReadLine
             Position = InStr(1, UCase(ColonneEnCours), "DELIMITER")
             If Position > 0 Then
                 ' Skips the 9 letters of DELIMITER plus the space and the opening quote: for
@@ -288,7 +288,7 @@ Module ImporterMIF
 
         'Défilement jusqu'à la ligne "Columns x"
         Do While InStr(1, UCase(ColonneEnCours), "COLUMNS") = 0
-            ColonneEnCours = FlecheurMif.ReadLine
+            ColonneEnCours = LecteurMif.ReadLine
         Loop
 
         ColonneEnCours = LTrim(ColonneEnCours)
@@ -301,7 +301,7 @@ Module ImporterMIF
         ' TabDbf.
         ReDim Preserve TabNomsColonnes(NombreDeVariablesDbf)
         For i = 1 To NombreDeVariablesDbf
-            ColonneEnCours = FlecheurMif.ReadLine
+            ColonneEnCours = LecteurMif.ReadLine
             ColonneEnCours = Replace(ColonneEnCours, Chr(32) & Chr(32), Chr(32))
             ColonneEnCours = LTrim(ColonneEnCours)
             Position = InStr(1, ColonneEnCours, Chr(32))
@@ -333,7 +333,7 @@ Module ImporterMIF
         ' the blank lines between records were removed above.
         Try
             Do While ColonneEnCours <> ""
-                ColonneEnCours = FlecheurMid.ReadLine
+                ColonneEnCours = LecteurMid.ReadLine
                 NumeroEnregistrement = NumeroEnregistrement + 1
                 ' With a comma delimiter, a comma followed by a space is not taken as a separator;
                 ' the value keeps "_" in its place.
@@ -418,8 +418,8 @@ Module ImporterMIF
             TabDbf(NombreDeVariablesDbf, i) = Prefixe & TabDbf(NombreDeVariablesDbf - 1, i)
         Next
 
-        FlecheurMid.Close()
-        FlecheurMif.Close()
+        LecteurMid.Close()
+        LecteurMif.Close()
 
     End Sub
     ''' <summary>
