@@ -43,11 +43,7 @@ Public Class Form2
 
     Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
         ' Copier le au presse-papier
-        Dim DefaultText As Object
-        Dim sRtf As String
-        sRtf = RichTextBox1.Text
-        ' DefaultText is never set, so it converts to 0, which is TextDataFormat.Text.
-        Clipboard.SetText(sRtf, DefaultText)
+        Clipboard.SetText(RichTextBox1.Text, TextDataFormat.Text)
         Application.DoEvents
     End Sub
 End Class
