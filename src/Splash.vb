@@ -7,10 +7,7 @@ Public Class Splash
 
     Private Sub Splash_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 		Dim pStr As String, pValue As Integer
-		Dim Mesdocuments As Boolean
 		Dim I As Long
-
-		Mesdocuments = True
 
 		' Loaded before the saved language is applied, so the box is not empty when no button gets
 		' checked.
@@ -34,9 +31,7 @@ Public Class Splash
 		' default.
 		Select Case ExisteMesDocumentsLanlero
 			Case True
-				If Mesdocuments = True Then
-					Langue = LireLangue()
-				End If
+				Langue = LireLangue()
 			Case False
 				Directory.CreateDirectory(CheminMesDocumentsLanlero)
 				ExisteMesDocumentsLanlero = True
