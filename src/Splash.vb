@@ -225,7 +225,7 @@ Public Class Splash
         End
     End Sub
 
-    Private Sub Button7_Click(sender As Object, e As EventArgs) Handles Button4.Click
+    Private Sub Button4_Click(sender As Object, e As EventArgs) Handles Button4.Click
         Dim URL As String
         URL = Application.StartupPath & "\CVS\PW_CV_2017.pdf"
         AfficherURL(URL)
@@ -441,19 +441,19 @@ Public Class Splash
 
 	End Sub
 
-	Private Sub PictureBox27_Click(sender As Object, e As EventArgs) Handles PictureBox12.Click
+	Private Sub PictureBox12_Click(sender As Object, e As EventArgs) Handles PictureBox12.Click
 		AfficherURL("http://cartography.example/")
 	End Sub
 
-	Private Sub Label4_Click(sender As Object, e As EventArgs) Handles Label3.Click
+	Private Sub Label3_Click(sender As Object, e As EventArgs) Handles Label3.Click
 		AfficherURL("http://cartography.example/00_index/index/CV_2017.pdf")
 	End Sub
 
-	Private Sub Label6_Click(sender As Object, e As EventArgs) Handles Label5.Click
+	Private Sub Label5_Click(sender As Object, e As EventArgs) Handles Label5.Click
 		AfficherURL("http://cartography.example")
 	End Sub
 
-	Private Sub Label12_Click(sender As Object, e As EventArgs) Handles Label7.Click
+	Private Sub Label7_Click(sender As Object, e As EventArgs) Handles Label7.Click
 		AfficherURL("https://www.drapeaux-shop.com/Pins-de-l-amitie-Gif-Drapeau-Anime.html")
 	End Sub
 
