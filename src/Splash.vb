@@ -17,7 +17,7 @@ Public Class Splash
 
 		Try
 			' Any failure leaves the designer text "Framework" in place.
-			Label8.Text = GetWinVersion() + " " + My.Computer.Info.OSPlatform + " " + Runtime.InteropServices.RuntimeInformation.FrameworkDescription.ToString()
+			Label8.Text = GetWinVersion() + " " + My.Computer.Info.OSPlatform + " " + Runtime.InteropServices.RuntimeInformation.FrameworkDescription
 		Catch
 		End Try
 
