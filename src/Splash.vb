@@ -96,16 +96,16 @@ Public Class Splash
 	End Sub
 
 	Private Sub AfficherURL(URL As String)
-		Dim T As String
+		Dim TexteErreur As String
 
-		T = RechercheResource("T0243")
+		TexteErreur = RechercheResource("T0243")
 
 		Try
 			' Explorer opens the file or URL with its default handler. The message appears only if
 			' explorer itself cannot be started.
 			Shell("explorer.exe """ & URL & """", AppWinStyle.MaximizedFocus)
 		Catch
-			MsgBox(T, MsgBoxStyle.Exclamation, "Lanlero")
+			MsgBox(TexteErreur, MsgBoxStyle.Exclamation, "Lanlero")
 		End Try
 
 	End Sub
