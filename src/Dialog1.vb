@@ -619,13 +619,11 @@ ErreurColler:
                     vbCrLf + RechercheResource("T0471") + vbCrLf +
                      "https://maps.google.com/intl/fr/earth/download/gep/agree.html",
                      MsgBoxStyle.Exclamation, "Rennodex")
-            Dim resultat As Object = False
             Application.DoEvents()
             Exit Sub
         End If
 
         Try
-            Dim resultat As Object = True
             ' recherche du dossier Mes documents de l'utilisateur
             monKmlMonDossierDocuments = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
 
@@ -642,7 +640,6 @@ ErreurColler:
                 MsgBox(RechercheResource("T1028") + vbCrLf + vbCrLf + cheminFichierKML + vbCrLf + vbCrLf +
                     RechercheResource("T1029"),
                      MsgBoxStyle.Critical, "Rennodex")
-                resultat = False
                 Application.DoEvents()
                 Exit Sub
             End If
@@ -668,8 +665,6 @@ ErreurColler:
                 monSoftware = Mid(monSoftware, 2, finGuillemet - 2)
             End If
             Process.Start(monSoftware, newCheminFichierKMZ)
-
-            resultat = False
         Catch myerror As Exception
             MsgBox(RechercheResource("T0472") + vbCrLf + vbCrLf +
                     RechercheResource("T0473") + vbCrLf + myerror.Message,
