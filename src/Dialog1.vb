@@ -178,7 +178,7 @@ Public Class Dialog1
 
     Private Sub CollerGeo_Button_Click(sender As Object, e As EventArgs) Handles CollerGeo_Button.Click
         Dim symboleSeparateurDecimal As String
-        symboleSeparateurDecimal = CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator.ToString  'le caractère séparateur décimal du système utilisé
+        symboleSeparateurDecimal = CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator  'le caractère séparateur décimal du système utilisé
 
         Dim chaine As String
         chaine = My.Computer.Clipboard.GetText() 'le contenu du presse papier
