@@ -7,10 +7,7 @@ Public Class Splash
 
     Private Sub Splash_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 		Dim pStr As String, pValue As Integer
-		Dim Mesdocuments As Boolean
 		Dim I As Long
-
-		Mesdocuments = True
 
 		' Loaded before the saved language is applied, so the box is not empty when no button gets
 		' checked.
@@ -20,7 +17,7 @@ Public Class Splash
 
 		Try
 			' Any failure leaves the designer text "Framework" in place.
-			Label8.Text = GetWinVersion() + " " + My.Computer.Info.OSPlatform + " " + Runtime.InteropServices.RuntimeInformation.FrameworkDescription.ToString()
+			Label8.Text = GetWinVersion() + " " + My.Computer.Info.OSPlatform + " " + Runtime.InteropServices.RuntimeInformation.FrameworkDescription
 		Catch
 		End Try
 
@@ -34,9 +31,7 @@ Public Class Splash
 		' default.
 		Select Case ExisteMesDocumentsLanlero
 			Case True
-				If Mesdocuments = True Then
-					Langue = LireLangue()
-				End If
+				Langue = LireLangue()
 			Case False
 				Directory.CreateDirectory(CheminMesDocumentsLanlero)
 				ExisteMesDocumentsLanlero = True
@@ -101,16 +96,16 @@ Public Class Splash
 	End Sub
 
 	Private Sub AfficherURL(URL As String)
-		Dim T As String
+		Dim TexteErreur As String
 
-		T = RechercheResource("T0243")
+		TexteErreur = RechercheResource("T0243")
 
 		Try
 			' Explorer opens the file or URL with its default handler. The message appears only if
 			' explorer itself cannot be started.
 			Shell("explorer.exe """ & URL & """", AppWinStyle.MaximizedFocus)
 		Catch
-			MsgBox(T, MsgBoxStyle.Exclamation, "Lanlero")
+			MsgBox(TexteErreur, MsgBoxStyle.Exclamation, "Lanlero")
 		End Try
 
 	End Sub
@@ -230,7 +225,7 @@ Public Class Splash
         End
     End Sub
 
-    Private Sub Button7_Click(sender As Object, e As EventArgs) Handles Button4.Click
+    Private Sub Button4_Click(sender As Object, e As EventArgs) Handles Button4.Click
         Dim URL As String
         URL = Application.StartupPath & "\CVS\PW_CV_2017.pdf"
         AfficherURL(URL)
@@ -446,19 +441,19 @@ Public Class Splash
 
 	End Sub
 
-	Private Sub PictureBox27_Click(sender As Object, e As EventArgs) Handles PictureBox12.Click
+	Private Sub PictureBox12_Click(sender As Object, e As EventArgs) Handles PictureBox12.Click
 		AfficherURL("http://cartography.example/")
 	End Sub
 
-	Private Sub Label4_Click(sender As Object, e As EventArgs) Handles Label3.Click
+	Private Sub Label3_Click(sender As Object, e As EventArgs) Handles Label3.Click
 		AfficherURL("http://cartography.example/00_index/index/CV_2017.pdf")
 	End Sub
 
-	Private Sub Label6_Click(sender As Object, e As EventArgs) Handles Label5.Click
+	Private Sub Label5_Click(sender As Object, e As EventArgs) Handles Label5.Click
 		AfficherURL("http://cartography.example")
 	End Sub
 
-	Private Sub Label12_Click(sender As Object, e As EventArgs) Handles Label7.Click
+	Private Sub Label7_Click(sender As Object, e As EventArgs) Handles Label7.Click
 		AfficherURL("https://www.drapeaux-shop.com/Pins-de-l-amitie-Gif-Drapeau-Anime.html")
 	End Sub
 
