@@ -12,9 +12,6 @@ Partial Class Form1
         MyBase.Dispose(disposing)
     End Sub
 
-    'REMARQUE : la procédure suivante est requise par le Concepteur Windows Form
-    'Elle peut être modifiée à l'aide du Concepteur Windows Form.  
-    'Ne la modifiez pas à l'aide de l'éditeur de code.
     Private components As System.ComponentModel.IContainer
 
     Friend WithEvents BoutonStockageIcone5X As Button
