@@ -1,7 +1,7 @@
 ''' <summary>
 ''' The project's .AI file: EnregistrerDigitalisation writes the layers, LireFichierAI reads them
 ''' back. FichierAIDigit is set, so no dialog opens; no layer is selected, so ListBox1 never calls
-''' DessinerFond (whose layer drawing belongs to issue 3).
+''' DessinerFond.
 ''' </summary>
 Public Class FichierAI
     Private ReadOnly Dossier As String
